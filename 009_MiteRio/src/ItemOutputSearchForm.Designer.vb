@@ -1,0 +1,780 @@
+Partial Class ItemOutputSearchForm
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponentPart2()
+        Me.spdOutputItem_Sheet2.FilterBar.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.FilterBar.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.FilterBarHeaderHorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.FilterBarHeaderStyle.BackColor = System.Drawing.Color.Empty
+        Me.spdOutputItem_Sheet2.FilterBarHeaderStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spdOutputItem_Sheet2.FilterBarHeaderStyle.Locked = False
+        Me.spdOutputItem_Sheet2.FilterBarHeaderStyle.Parent = "RowHeaderEnhanced"
+        Me.spdOutputItem_Sheet2.FilterBarHeaderStyle.VisualStyles = FarPoint.Win.VisualStyles.Auto
+        Me.spdOutputItem_Sheet2.FilterBarHeaderVerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.GrayAreaBackColor = System.Drawing.Color.FromArgb(CType(CType(208, Byte), Integer), CType(CType(208, Byte), Integer), CType(CType(208, Byte), Integer))
+        Me.spdOutputItem_Sheet2.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Flat, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.Protect = True
+        Me.spdOutputItem_Sheet2.RowHeader.Columns.Default.Resizable = False
+        Me.spdOutputItem_Sheet2.RowHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spdOutputItem_Sheet2.RowHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spdOutputItem_Sheet2.RowHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spdOutputItem_Sheet2.RowHeader.DefaultStyle.Locked = False
+        Me.spdOutputItem_Sheet2.RowHeader.DefaultStyle.Parent = "RowHeaderDefault"
+        Me.spdOutputItem_Sheet2.RowHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spdOutputItem_Sheet2.RowHeader.HorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.RowHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spdOutputItem_Sheet2.RowHeader.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.RowHeader.Visible = False
+        Me.spdOutputItem_Sheet2.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer))
+        Me.spdOutputItem_Sheet2.SelectionForeColor = System.Drawing.Color.White
+        Me.spdOutputItem_Sheet2.SheetCornerHorizontalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.SheetCornerStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spdOutputItem_Sheet2.SheetCornerStyle.ForeColor = System.Drawing.Color.Black
+        Me.spdOutputItem_Sheet2.SheetCornerStyle.Locked = False
+        Me.spdOutputItem_Sheet2.SheetCornerStyle.Parent = "CornerDefault"
+        Me.spdOutputItem_Sheet2.SheetCornerStyle.VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spdOutputItem_Sheet2.SheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spdOutputItem_Sheet2.SheetCornerVerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Lowered, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.VerticalGridLine = New FarPoint.Win.Spread.GridLine(FarPoint.Win.Spread.GridLineType.Flat, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)))
+        Me.spdOutputItem_Sheet2.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.A1
+        Me.btnMoveLeft.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnMoveLeft.ForeColor = System.Drawing.Color.White
+        Me.btnMoveLeft.Location = New System.Drawing.Point(165, 152)
+        Me.btnMoveLeft.Name = "btnMoveLeft"
+        Me.btnMoveLeft.Size = New System.Drawing.Size(151, 23)
+        Me.btnMoveLeft.TabIndex = 1
+        Me.btnMoveLeft.Text = "<　列を左へ移動(&L)"
+        Me.btnMoveLeft.UseVisualStyleBackColor = False
+        Me.btnAddColumn.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnAddColumn.ForeColor = System.Drawing.Color.White
+        Me.btnAddColumn.Location = New System.Drawing.Point(497, 152)
+        Me.btnAddColumn.Name = "btnAddColumn"
+        Me.btnAddColumn.Size = New System.Drawing.Size(105, 23)
+        Me.btnAddColumn.TabIndex = 1
+        Me.btnAddColumn.Text = "列を追加(&T)"
+        Me.btnAddColumn.UseVisualStyleBackColor = False
+        Me.btnMoveRight.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnMoveRight.ForeColor = System.Drawing.Color.White
+        Me.btnMoveRight.Location = New System.Drawing.Point(322, 152)
+        Me.btnMoveRight.Name = "btnMoveRight"
+        Me.btnMoveRight.Size = New System.Drawing.Size(151, 23)
+        Me.btnMoveRight.TabIndex = 1
+        Me.btnMoveRight.Text = "列を右へ移動(&R) ＞"
+        Me.btnMoveRight.UseVisualStyleBackColor = False
+        Me.btnSelectOutput.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnSelectOutput.ForeColor = System.Drawing.Color.White
+        Me.btnSelectOutput.Location = New System.Drawing.Point(18, 145)
+        Me.btnSelectOutput.Name = "btnSelectOutput"
+        Me.btnSelectOutput.Size = New System.Drawing.Size(131, 36)
+        Me.btnSelectOutput.TabIndex = 1
+        Me.btnSelectOutput.Text = "出力項目変更(&C)"
+        Me.btnSelectOutput.UseVisualStyleBackColor = False
+        Me.TabPage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.TabPage1.Controls.Add(Me.pnlTab1)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 23)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage1.Size = New System.Drawing.Size(832, 267)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "抜粋条件１"
+        Me.TabPage1.UseVisualStyleBackColor = True
+        Me.pnlTab1.Controls.Add(Me.Label35)
+        Me.pnlTab1.Controls.Add(Me.txtSimeYmd)
+        Me.pnlTab1.Controls.Add(Me.Label4)
+        Me.pnlTab1.Controls.Add(Me.chkKykYmd_Ari)
+        Me.pnlTab1.Controls.Add(Me.chkKykUriTypeFl_TeikiUri)
+        Me.pnlTab1.Controls.Add(Me.cboKazeiRm)
+        Me.pnlTab1.Controls.Add(Me.chkKykYmd_Nasi)
+        Me.pnlTab1.Controls.Add(Me.chkKykUriTypeFl_MaeSeiq)
+        Me.pnlTab1.Controls.Add(Me.Label5)
+        Me.pnlTab1.Controls.Add(Me.lblSyouninState)
+        Me.pnlTab1.Controls.Add(Me.Label29)
+        Me.pnlTab1.Controls.Add(Me.Label34)
+        Me.pnlTab1.Controls.Add(Me.txtKinFr)
+        Me.pnlTab1.Controls.Add(Me.txtTankaFr)
+        Me.pnlTab1.Controls.Add(Me.Label25)
+        Me.pnlTab1.Controls.Add(Me.Label79)
+        Me.pnlTab1.Controls.Add(Me.Label13)
+        Me.pnlTab1.Controls.Add(Me.lblHinNm2Title)
+        Me.pnlTab1.Controls.Add(Me.Label33)
+        Me.pnlTab1.Controls.Add(Me.Label28)
+        Me.pnlTab1.Controls.Add(Me.txtTankaTo)
+        Me.pnlTab1.Controls.Add(Me.Label78)
+        Me.pnlTab1.Controls.Add(Me.txtKinTo)
+        Me.pnlTab1.Controls.Add(Me.Label24)
+        Me.pnlTab1.Controls.Add(Me.txtSurFr)
+        Me.pnlTab1.Controls.Add(Me.Label56)
+        Me.pnlTab1.Controls.Add(Me.txtSurTo)
+        Me.pnlTab1.Controls.Add(Me.lblHinRmFr)
+        Me.pnlTab1.Controls.Add(Me.Label57)
+        Me.pnlTab1.Controls.Add(Me.txtKeijoDD)
+        Me.pnlTab1.Controls.Add(Me.txtChgYmdTo)
+        Me.pnlTab1.Controls.Add(Me.txtKikaku)
+        Me.pnlTab1.Controls.Add(Me.lblHinRmTo)
+        Me.pnlTab1.Controls.Add(Me.txtHinmei)
+        Me.pnlTab1.Controls.Add(Me.txtKikanYmTo)
+        Me.pnlTab1.Controls.Add(Me.txtKikanYmFrom)
+        Me.pnlTab1.Controls.Add(Me.txtChgYmdFr)
+        Me.pnlTab1.Controls.Add(Me.Label73)
+        Me.pnlTab1.Controls.Add(Me.Label11)
+        Me.pnlTab1.Controls.Add(Me.Label8)
+        Me.pnlTab1.Controls.Add(Me.Label60)
+        Me.pnlTab1.Controls.Add(Me.txtHinCdTo)
+        Me.pnlTab1.Controls.Add(Me.Label61)
+        Me.pnlTab1.Controls.Add(Me.txtHinCdFr)
+        Me.pnlTab1.Controls.Add(Me.Label10)
+        Me.pnlTab1.Controls.Add(Me.Label6)
+        Me.pnlTab1.Controls.Add(Me.Label71)
+        Me.pnlTab1.Controls.Add(Me.Label7)
+        Me.pnlTab1.Controls.Add(Me.Label15)
+        Me.pnlTab1.Controls.Add(Me.Label16)
+        Me.pnlTab1.Controls.Add(Me.lblInpmanRm)
+        Me.pnlTab1.Controls.Add(Me.Label9)
+        Me.pnlTab1.Controls.Add(Me.txtInpman)
+        Me.pnlTab1.Controls.Add(Me.Label14)
+        Me.pnlTab1.Controls.Add(Me.txtMitNo)
+        Me.pnlTab1.Controls.Add(Me.txtKykNoFr)
+        Me.pnlTab1.Controls.Add(Me.txtKykNoTo)
+        Me.pnlTab1.Controls.Add(Me.lblTanRm)
+        Me.pnlTab1.Controls.Add(Me.cboJigyou)
+        Me.pnlTab1.Controls.Add(Me.txtTokskCd)
+        Me.pnlTab1.Controls.Add(Me.lblBukaRm)
+        Me.pnlTab1.Controls.Add(Me.txtBukaCd)
+        Me.pnlTab1.Controls.Add(Me.lblTokskRm)
+        Me.pnlTab1.Controls.Add(Me.txtTanCd)
+        Me.pnlTab1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlTab1.Location = New System.Drawing.Point(3, 3)
+        Me.pnlTab1.Name = "pnlTab1"
+        Me.pnlTab1.Size = New System.Drawing.Size(826, 261)
+        Me.pnlTab1.TabIndex = 0
+        Me.Label35.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label35.Location = New System.Drawing.Point(445, 165)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(77, 19)
+        Me.Label35.TabIndex = 78
+        Me.Label35.Text = "税区分"
+        Me.Label35.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtSimeYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSimeYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtSimeYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtSimeYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtSimeYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSimeYmd.Location = New System.Drawing.Point(523, 99)
+        Me.txtSimeYmd.Name = "txtSimeYmd"
+        Me.txtSimeYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtSimeYmd.orgMaxValue = "9999/12/31"
+        Me.txtSimeYmd.orgMinValue = "0001/01/01"
+        Me.txtSimeYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtSimeYmd.Size = New System.Drawing.Size(99, 19)
+        Me.txtSimeYmd.Spin.AllowSpin = False
+        Me.txtSimeYmd.TabIndex = 14
+        Me.txtSimeYmd.Value = New Date(2010, 7, 7, 2, 6, 22, 0)
+        Me.Label4.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label4.Location = New System.Drawing.Point(446, 99)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(77, 19)
+        Me.Label4.TabIndex = 107
+        Me.Label4.Text = "請求締日"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.chkKykYmd_Ari.AutoSize = True
+        Me.chkKykYmd_Ari.Location = New System.Drawing.Point(91, 101)
+        Me.chkKykYmd_Ari.Name = "chkKykYmd_Ari"
+        Me.chkKykYmd_Ari.Size = New System.Drawing.Size(40, 17)
+        Me.chkKykYmd_Ari.TabIndex = 12
+        Me.chkKykYmd_Ari.Text = "済"
+        Me.chkKykYmd_Ari.UseVisualStyleBackColor = True
+        Me.chkKykUriTypeFl_TeikiUri.AutoSize = True
+        Me.chkKykUriTypeFl_TeikiUri.Location = New System.Drawing.Point(529, 35)
+        Me.chkKykUriTypeFl_TeikiUri.Name = "chkKykUriTypeFl_TeikiUri"
+        Me.chkKykUriTypeFl_TeikiUri.Size = New System.Drawing.Size(82, 17)
+        Me.chkKykUriTypeFl_TeikiUri.TabIndex = 4
+        Me.chkKykUriTypeFl_TeikiUri.Text = "定期売上"
+        Me.chkKykUriTypeFl_TeikiUri.UseVisualStyleBackColor = True
+        Me.cboKazeiRm.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.cboKazeiRm.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboKazeiRm.DropDown.AllowResize = False
+        Me.cboKazeiRm.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboKazeiRm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboKazeiRm.ForeColor = System.Drawing.Color.Black
+        Me.cboKazeiRm.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.cboKazeiRm.ListHeaderPane.Visible = False
+        Me.cboKazeiRm.Location = New System.Drawing.Point(522, 165)
+        Me.cboKazeiRm.Name = "cboKazeiRm"
+        Me.cboKazeiRm.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboKazeiRm.Size = New System.Drawing.Size(71, 19)
+        Me.cboKazeiRm.TabIndex = 21
+        Me.chkKykYmd_Nasi.AutoSize = True
+        Me.chkKykYmd_Nasi.Location = New System.Drawing.Point(139, 101)
+        Me.chkKykYmd_Nasi.Name = "chkKykYmd_Nasi"
+        Me.chkKykYmd_Nasi.Size = New System.Drawing.Size(40, 17)
+        Me.chkKykYmd_Nasi.TabIndex = 13
+        Me.chkKykYmd_Nasi.Text = "未"
+        Me.chkKykYmd_Nasi.UseVisualStyleBackColor = True
+        Me.chkKykUriTypeFl_MaeSeiq.AutoSize = True
+        Me.chkKykUriTypeFl_MaeSeiq.Location = New System.Drawing.Point(630, 35)
+        Me.chkKykUriTypeFl_MaeSeiq.Name = "chkKykUriTypeFl_MaeSeiq"
+        Me.chkKykUriTypeFl_MaeSeiq.Size = New System.Drawing.Size(82, 17)
+        Me.chkKykUriTypeFl_MaeSeiq.TabIndex = 5
+        Me.chkKykUriTypeFl_MaeSeiq.Text = "前受請求"
+        Me.chkKykUriTypeFl_MaeSeiq.UseVisualStyleBackColor = True
+        Me.Label5.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label5.Location = New System.Drawing.Point(8, 99)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(77, 19)
+        Me.Label5.TabIndex = 97
+        Me.Label5.Text = "契約"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblSyouninState.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblSyouninState.Location = New System.Drawing.Point(446, 33)
+        Me.lblSyouninState.Name = "lblSyouninState"
+        Me.lblSyouninState.Size = New System.Drawing.Size(77, 19)
+        Me.lblSyouninState.TabIndex = 97
+        Me.lblSyouninState.Text = "計上形式"
+        Me.lblSyouninState.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label29.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label29.Location = New System.Drawing.Point(8, 187)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(77, 19)
+        Me.Label29.TabIndex = 1
+        Me.Label29.Text = "単価"
+        Me.Label29.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label34.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label34.Location = New System.Drawing.Point(445, 187)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(77, 19)
+        Me.Label34.TabIndex = 1
+        Me.Label34.Text = "金額"
+        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtKinFr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKinFr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtKinFr.DropDown.AllowDrop = False
+        Me.txtKinFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKinFr.HighlightText = True
+        Me.txtKinFr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKinFr.Location = New System.Drawing.Point(522, 187)
+        Me.txtKinFr.Name = "txtKinFr"
+        Me.txtKinFr.orgDisableArrowKeys = False
+        Me.txtKinFr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtKinFr.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtKinFr.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtKinFr.Size = New System.Drawing.Size(99, 19)
+        Me.txtKinFr.Spin.AllowSpin = False
+        Me.txtKinFr.Spin.SpinOnKeys = False
+        Me.txtKinFr.Spin.SpinOnWheel = False
+        Me.txtKinFr.Spin.Wrap = False
+        Me.txtKinFr.TabIndex = 24
+        Me.txtTankaFr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtTankaFr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtTankaFr.DropDown.AllowDrop = False
+        Me.txtTankaFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTankaFr.HighlightText = True
+        Me.txtTankaFr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTankaFr.Location = New System.Drawing.Point(85, 187)
+        Me.txtTankaFr.Name = "txtTankaFr"
+        Me.txtTankaFr.orgDisableArrowKeys = False
+        Me.txtTankaFr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtTankaFr.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtTankaFr.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtTankaFr.Size = New System.Drawing.Size(99, 19)
+        Me.txtTankaFr.Spin.AllowSpin = False
+        Me.txtTankaFr.Spin.SpinOnKeys = False
+        Me.txtTankaFr.Spin.SpinOnWheel = False
+        Me.txtTankaFr.Spin.Wrap = False
+        Me.txtTankaFr.TabIndex = 22
+        Me.Label25.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label25.Location = New System.Drawing.Point(8, 143)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(77, 19)
+        Me.Label25.TabIndex = 1
+        Me.Label25.Text = "品名"
+        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label79.AutoSize = True
+        Me.Label79.Location = New System.Drawing.Point(190, 190)
+        Me.Label79.Name = "Label79"
+        Me.Label79.Size = New System.Drawing.Size(21, 13)
+        Me.Label79.TabIndex = 14
+        Me.Label79.Text = "～"
+        Me.Label13.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label13.Location = New System.Drawing.Point(446, 55)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(77, 19)
+        Me.Label13.TabIndex = 1
+        Me.Label13.Text = "計上日"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblHinNm2Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHinNm2Title.Location = New System.Drawing.Point(445, 143)
+        Me.lblHinNm2Title.Name = "lblHinNm2Title"
+        Me.lblHinNm2Title.Size = New System.Drawing.Size(77, 19)
+        Me.lblHinNm2Title.TabIndex = 1
+        Me.lblHinNm2Title.Text = "規格・型番"
+        Me.lblHinNm2Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label33.AutoSize = True
+        Me.Label33.Location = New System.Drawing.Point(627, 190)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(21, 13)
+        Me.Label33.TabIndex = 14
+        Me.Label33.Text = "～"
+        Me.Label28.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label28.Location = New System.Drawing.Point(8, 165)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(77, 19)
+        Me.Label28.TabIndex = 1
+        Me.Label28.Text = "数量"
+        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtTankaTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtTankaTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtTankaTo.DropDown.AllowDrop = False
+        Me.txtTankaTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTankaTo.HighlightText = True
+        Me.txtTankaTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTankaTo.Location = New System.Drawing.Point(212, 187)
+        Me.txtTankaTo.Name = "txtTankaTo"
+        Me.txtTankaTo.orgDisableArrowKeys = False
+        Me.txtTankaTo.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtTankaTo.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtTankaTo.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtTankaTo.Size = New System.Drawing.Size(99, 19)
+        Me.txtTankaTo.Spin.AllowSpin = False
+        Me.txtTankaTo.Spin.SpinOnKeys = False
+        Me.txtTankaTo.Spin.SpinOnWheel = False
+        Me.txtTankaTo.Spin.Wrap = False
+        Me.txtTankaTo.TabIndex = 23
+        Me.Label78.AutoSize = True
+        Me.Label78.Location = New System.Drawing.Point(190, 168)
+        Me.Label78.Name = "Label78"
+        Me.Label78.Size = New System.Drawing.Size(21, 13)
+        Me.Label78.TabIndex = 14
+        Me.Label78.Text = "～"
+        Me.txtKinTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKinTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtKinTo.DropDown.AllowDrop = False
+        Me.txtKinTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKinTo.HighlightText = True
+        Me.txtKinTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKinTo.Location = New System.Drawing.Point(653, 187)
+        Me.txtKinTo.Name = "txtKinTo"
+        Me.txtKinTo.orgDisableArrowKeys = False
+        Me.txtKinTo.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtKinTo.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtKinTo.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtKinTo.Size = New System.Drawing.Size(99, 19)
+        Me.txtKinTo.Spin.AllowSpin = False
+        Me.txtKinTo.Spin.SpinOnKeys = False
+        Me.txtKinTo.Spin.SpinOnWheel = False
+        Me.txtKinTo.Spin.Wrap = False
+        Me.txtKinTo.TabIndex = 25
+        Me.Label24.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label24.Location = New System.Drawing.Point(8, 121)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(77, 19)
+        Me.Label24.TabIndex = 1
+        Me.Label24.Text = "商品"
+        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtSurFr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSurFr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSurFr.DropDown.AllowDrop = False
+        Me.txtSurFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtSurFr.HighlightText = True
+        Me.txtSurFr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSurFr.Location = New System.Drawing.Point(85, 165)
+        Me.txtSurFr.Name = "txtSurFr"
+        Me.txtSurFr.orgDisableArrowKeys = False
+        Me.txtSurFr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtSurFr.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtSurFr.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtSurFr.Size = New System.Drawing.Size(99, 19)
+        Me.txtSurFr.Spin.AllowSpin = False
+        Me.txtSurFr.Spin.SpinOnKeys = False
+        Me.txtSurFr.Spin.SpinOnWheel = False
+        Me.txtSurFr.TabIndex = 19
+        Me.Label56.AutoSize = True
+        Me.Label56.Location = New System.Drawing.Point(217, 146)
+        Me.Label56.Name = "Label56"
+        Me.Label56.Size = New System.Drawing.Size(49, 13)
+        Me.Label56.TabIndex = 14
+        Me.Label56.Text = "を含む"
+        Me.txtSurTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtSurTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtSurTo.DropDown.AllowDrop = False
+        Me.txtSurTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtSurTo.HighlightText = True
+        Me.txtSurTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSurTo.Location = New System.Drawing.Point(212, 165)
+        Me.txtSurTo.Name = "txtSurTo"
+        Me.txtSurTo.orgDisableArrowKeys = False
+        Me.txtSurTo.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtSurTo.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtSurTo.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtSurTo.Size = New System.Drawing.Size(99, 19)
+        Me.txtSurTo.Spin.AllowSpin = False
+        Me.txtSurTo.Spin.SpinOnKeys = False
+        Me.txtSurTo.Spin.SpinOnWheel = False
+        Me.txtSurTo.Spin.Wrap = False
+        Me.txtSurTo.TabIndex = 20
+        Me.lblHinRmFr.AutoSize = True
+        Me.lblHinRmFr.Location = New System.Drawing.Point(217, 124)
+        Me.lblHinRmFr.Name = "lblHinRmFr"
+        Me.lblHinRmFr.Size = New System.Drawing.Size(147, 13)
+        Me.lblHinRmFr.TabIndex = 10
+        Me.lblHinRmFr.Text = "商品略名ＱＫＫＫＫＱ"
+        Me.Label57.AutoSize = True
+        Me.Label57.Location = New System.Drawing.Point(654, 146)
+        Me.Label57.Name = "Label57"
+        Me.Label57.Size = New System.Drawing.Size(49, 13)
+        Me.Label57.TabIndex = 16
+        Me.Label57.Text = "を含む"
+        Me.txtKeijoDD.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKeijoDD.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtKeijoDD.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtKeijoDD.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtKeijoDD.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKeijoDD.Format = "9"
+        Me.txtKeijoDD.HighlightText = True
+        Me.txtKeijoDD.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKeijoDD.Location = New System.Drawing.Point(523, 55)
+        Me.txtKeijoDD.MaxLength = 2
+        Me.txtKeijoDD.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtKeijoDD.Name = "txtKeijoDD"
+        Me.txtKeijoDD.Size = New System.Drawing.Size(42, 19)
+        Me.txtKeijoDD.TabIndex = 8
+        Me.txtChgYmdTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtChgYmdTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtChgYmdTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtChgYmdTo.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtChgYmdTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtChgYmdTo.Location = New System.Drawing.Point(654, 209)
+        Me.txtChgYmdTo.Name = "txtChgYmdTo"
+        Me.txtChgYmdTo.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtChgYmdTo.orgMaxValue = "9999/12/31"
+        Me.txtChgYmdTo.orgMinValue = "0001/01/01"
+        Me.txtChgYmdTo.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.GcShortcut1.SetShortcuts(Me.txtChgYmdTo, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Space, System.Windows.Forms.Keys.F3}, New Object() {Me.txtChgYmdTo, Me.txtChgYmdTo}, New String() {"SwitchDropDown", "SetNow"}))
+        Me.txtChgYmdTo.Size = New System.Drawing.Size(97, 19)
+        Me.txtChgYmdTo.Spin.AllowSpin = False
+        Me.txtChgYmdTo.TabIndex = 28
+        Me.txtChgYmdTo.Value = New Date(2010, 7, 8, 18, 8, 46, 0)
+        Me.txtKikaku.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKikaku.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtKikaku.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtKikaku.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtKikaku.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKikaku.HighlightText = True
+        Me.txtKikaku.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtKikaku.Location = New System.Drawing.Point(522, 143)
+        Me.txtKikaku.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtKikaku.Name = "txtKikaku"
+        Me.txtKikaku.Size = New System.Drawing.Size(126, 19)
+        Me.txtKikaku.TabIndex = 18
+        Me.lblHinRmTo.AutoSize = True
+        Me.lblHinRmTo.Location = New System.Drawing.Point(582, 124)
+        Me.lblHinRmTo.Name = "lblHinRmTo"
+        Me.lblHinRmTo.Size = New System.Drawing.Size(63, 13)
+        Me.lblHinRmTo.TabIndex = 10
+        Me.lblHinRmTo.Text = "商品略名"
+        Me.txtHinmei.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinmei.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtHinmei.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinmei.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinmei.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtHinmei.HighlightText = True
+        Me.txtHinmei.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtHinmei.Location = New System.Drawing.Point(85, 143)
+        Me.txtHinmei.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtHinmei.Name = "txtHinmei"
+        Me.txtHinmei.Size = New System.Drawing.Size(126, 19)
+        Me.txtHinmei.TabIndex = 17
+        Me.txtKikanYmTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKikanYmTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtKikanYmTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKikanYmTo.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtKikanYmTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKikanYmTo.Location = New System.Drawing.Point(291, 55)
+        Me.txtKikanYmTo.Name = "txtKikanYmTo"
+        Me.txtKikanYmTo.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtKikanYmTo.orgMaxValue = "9999/12/31"
+        Me.txtKikanYmTo.orgMinValue = "0001/01/01"
+        Me.txtKikanYmTo.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtKikanYmTo.Size = New System.Drawing.Size(99, 19)
+        Me.txtKikanYmTo.Spin.AllowSpin = False
+        Me.txtKikanYmTo.TabIndex = 7
+        Me.txtKikanYmTo.Value = New Date(2010, 7, 8, 18, 8, 47, 0)
+        Me.txtKikanYmFrom.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKikanYmFrom.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtKikanYmFrom.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKikanYmFrom.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtKikanYmFrom.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKikanYmFrom.Location = New System.Drawing.Point(85, 55)
+        Me.txtKikanYmFrom.Name = "txtKikanYmFrom"
+        Me.txtKikanYmFrom.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtKikanYmFrom.orgMaxValue = "9999/12/31"
+        Me.txtKikanYmFrom.orgMinValue = "0001/01/01"
+        Me.txtKikanYmFrom.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtKikanYmFrom.Size = New System.Drawing.Size(99, 19)
+        Me.txtKikanYmFrom.Spin.AllowSpin = False
+        Me.txtKikanYmFrom.TabIndex = 6
+        Me.txtKikanYmFrom.Value = New Date(2010, 7, 8, 18, 8, 47, 0)
+        Me.txtChgYmdFr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtChgYmdFr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtChgYmdFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtChgYmdFr.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtChgYmdFr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtChgYmdFr.Location = New System.Drawing.Point(522, 209)
+        Me.txtChgYmdFr.Name = "txtChgYmdFr"
+        Me.txtChgYmdFr.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.Restore
+        Me.txtChgYmdFr.orgMaxValue = "9999/12/31"
+        Me.txtChgYmdFr.orgMinValue = "0001/01/01"
+        Me.txtChgYmdFr.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtChgYmdFr.Size = New System.Drawing.Size(99, 19)
+        Me.txtChgYmdFr.Spin.AllowSpin = False
+        Me.txtChgYmdFr.TabIndex = 27
+        Me.txtChgYmdFr.Value = New Date(2010, 7, 8, 18, 8, 47, 0)
+        Me.Label73.AutoSize = True
+        Me.Label73.Location = New System.Drawing.Point(414, 124)
+        Me.Label73.Name = "Label73"
+        Me.Label73.Size = New System.Drawing.Size(21, 13)
+        Me.Label73.TabIndex = 14
+        Me.Label73.Text = "～"
+        Me.Label11.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label11.Location = New System.Drawing.Point(214, 55)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(77, 19)
+        Me.Label11.TabIndex = 63
+        Me.Label11.Text = "契約終了"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label8.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label8.Location = New System.Drawing.Point(8, 55)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(77, 19)
+        Me.Label8.TabIndex = 63
+        Me.Label8.Text = "契約開始"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label60.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label60.Location = New System.Drawing.Point(445, 209)
+        Me.Label60.Name = "Label60"
+        Me.Label60.Size = New System.Drawing.Size(77, 19)
+        Me.Label60.TabIndex = 63
+        Me.Label60.Text = "更新日"
+        Me.Label60.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtHinCdTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinCdTo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinCdTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinCdTo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinCdTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtHinCdTo.Format = "Aa9#"
+        Me.txtHinCdTo.HighlightText = True
+        Me.txtHinCdTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinCdTo.Location = New System.Drawing.Point(448, 121)
+        Me.txtHinCdTo.MaxLength = 14
+        Me.txtHinCdTo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtHinCdTo.Name = "txtHinCdTo"
+        Me.txtHinCdTo.orgInvalidCdClear = True
+        Me.txtHinCdTo.orgLabelNm1 = Nothing
+        Me.txtHinCdTo.orgLabelNm2 = Nothing
+        Me.txtHinCdTo.orgLabelRm = Me.lblHinRmTo
+        Me.txtHinCdTo.orgNeedKeyDownSansyo = True
+        Me.txtHinCdTo.orgNeedValidCheck = True
+        Me.txtHinCdTo.orgNeedZaikoYou = False
+        Me.txtHinCdTo.orgSiyoFlg = UsageClassification.SiyoAll
+        Me.txtHinCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtHinCdTo.Size = New System.Drawing.Size(126, 19)
+        Me.txtHinCdTo.TabIndex = 16
+        Me.txtHinCdTo.Text = "12345678901234"
+        Me.Label61.AutoSize = True
+        Me.Label61.Location = New System.Drawing.Point(627, 212)
+        Me.Label61.Name = "Label61"
+        Me.Label61.Size = New System.Drawing.Size(21, 13)
+        Me.Label61.TabIndex = 64
+        Me.Label61.Text = "～"
+        Me.txtHinCdFr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtHinCdFr.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtHinCdFr.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHinCdFr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtHinCdFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtHinCdFr.Format = "Aa9#"
+        Me.txtHinCdFr.HighlightText = True
+        Me.txtHinCdFr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHinCdFr.Location = New System.Drawing.Point(85, 121)
+        Me.txtHinCdFr.MaxLength = 14
+        Me.txtHinCdFr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtHinCdFr.Name = "txtHinCdFr"
+        Me.txtHinCdFr.orgInvalidCdClear = True
+        Me.txtHinCdFr.orgLabelNm1 = Nothing
+        Me.txtHinCdFr.orgLabelNm2 = Nothing
+        Me.txtHinCdFr.orgLabelRm = Me.lblHinRmFr
+        Me.txtHinCdFr.orgNeedKeyDownSansyo = True
+        Me.txtHinCdFr.orgNeedValidCheck = True
+        Me.txtHinCdFr.orgNeedZaikoYou = False
+        Me.txtHinCdFr.orgSiyoFlg = UsageClassification.SiyoAll
+        Me.txtHinCdFr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)
+        Me.txtHinCdFr.TabIndex = 15
+        Me.txtHinCdFr.Text = "12345678901234"
+        Me.Label10.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label10.Location = New System.Drawing.Point(445, 11)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(77, 19)
+        Me.Label10.TabIndex = 0
+        Me.Label10.Text = "見積No"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label6.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label6.Location = New System.Drawing.Point(8, 11)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(77, 19)
+        Me.Label6.TabIndex = 0
+        Me.Label6.Text = "契約No"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label71.AutoSize = True
+        Me.Label71.Location = New System.Drawing.Point(188, 14)
+        Me.Label71.Name = "Label71"
+        Me.Label71.Size = New System.Drawing.Size(21, 13)
+        Me.Label71.TabIndex = 20
+        Me.Label71.Text = "～"
+        Me.Label7.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label7.Location = New System.Drawing.Point(8, 77)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(77, 19)
+        Me.Label7.TabIndex = 0
+        Me.Label7.Text = "事業所"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label15.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label15.Location = New System.Drawing.Point(445, 77)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(77, 19)
+        Me.Label15.TabIndex = 0
+        Me.Label15.Text = "担当者"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label16.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label16.Location = New System.Drawing.Point(214, 77)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(77, 19)
+        Me.Label16.TabIndex = 0
+        Me.Label16.Text = "部課"
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblInpmanRm.AutoSize = True
+        Me.lblInpmanRm.Location = New System.Drawing.Point(144, 212)
+        Me.lblInpmanRm.Name = "lblInpmanRm"
+        Me.lblInpmanRm.Size = New System.Drawing.Size(77, 13)
+        Me.lblInpmanRm.TabIndex = 17
+        Me.lblInpmanRm.Text = "入力者略名"
+        Me.Label9.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label9.Location = New System.Drawing.Point(8, 33)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(77, 19)
+        Me.Label9.TabIndex = 0
+        Me.Label9.Text = "得意先"
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtInpman.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtInpman.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtInpman.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtInpman.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtInpman.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtInpman.Format = "Aa9#"
+        Me.txtInpman.HighlightText = True
+        Me.txtInpman.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtInpman.Location = New System.Drawing.Point(85, 209)
+        Me.txtInpman.MaxLength = 4
+        Me.txtInpman.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtInpman.Name = "txtInpman"
+        Me.txtInpman.orgInvalidCdClear = True
+        Me.txtInpman.orgLabelNm1 = Nothing
+        Me.txtInpman.orgLabelNm2 = Nothing
+        Me.txtInpman.orgLabelRm = Me.lblInpmanRm
+        Me.txtInpman.orgNeedKeyDownSansyo = True
+        Me.txtInpman.orgNeedValidCheck = True
+        Me.txtInpman.orgNeedZaikoYou = False
+        Me.txtInpman.orgSiyoFlg = UsageClassification.SiyoAll
+        Me.txtInpman.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
+        Me.txtInpman.Size = New System.Drawing.Size(55, 19)
+        Me.txtInpman.TabIndex = 26
+        Me.txtInpman.Text = "1234"
+        Me.Label14.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label14.Location = New System.Drawing.Point(8, 209)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(77, 19)
+        Me.Label14.TabIndex = 0
+        Me.Label14.Text = "入力者"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtMitNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtMitNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtMitNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.Narrow
+        Me.txtMitNo.BackColor = System.Drawing.Color.White
+        Me.txtMitNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtMitNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtMitNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtMitNo.ForeColor = System.Drawing.Color.Black
+        Me.txtMitNo.Format = "Aa9"
+        Me.txtMitNo.HighlightText = True
+        Me.txtMitNo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtMitNo.Location = New System.Drawing.Point(522, 11)
+        Me.txtMitNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtMitNo.Name = "txtMitNo"
+        Me.txtMitNo.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton21})
+        Me.txtMitNo.Size = New System.Drawing.Size(99, 19)
+        Me.txtMitNo.TabIndex = 2
+        Me.txtMitNo.Text = "123456789"
+        Me.DropDownButton21.Name = "DropDownButton21"
+        Me.txtKykNoFr.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKykNoFr.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtKykNoFr.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtKykNoFr.BackColor = System.Drawing.Color.White
+        Me.txtKykNoFr.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtKykNoFr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtKykNoFr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKykNoFr.ForeColor = System.Drawing.Color.Black
+        Me.txtKykNoFr.Format = "Aa9"
+        Me.txtKykNoFr.HighlightText = True
+        Me.txtKykNoFr.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKykNoFr.Location = New System.Drawing.Point(85, 11)
+        Me.txtKykNoFr.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtKykNoFr.Name = "txtKykNoFr"
+        Me.txtKykNoFr.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton11})
+        Me.txtKykNoFr.Size = New System.Drawing.Size(99, 19)
+        Me.txtKykNoFr.TabIndex = 0
+        Me.txtKykNoFr.Text = "123456789"
+        Me.DropDownButton11.Name = "DropDownButton11"
+        Me.txtKykNoTo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtKykNoTo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Cut
+        Me.txtKykNoTo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtKykNoTo.BackColor = System.Drawing.Color.White
+        Me.txtKykNoTo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtKykNoTo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtKykNoTo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKykNoTo.ForeColor = System.Drawing.Color.Black
+        Me.txtKykNoTo.Format = "Aa9"
+        Me.txtKykNoTo.HighlightText = True
+        Me.txtKykNoTo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtKykNoTo.Location = New System.Drawing.Point(212, 11)
+        Me.txtKykNoTo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtKykNoTo.Name = "txtKykNoTo"
+        Me.txtKykNoTo.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton12})
+        Me.txtKykNoTo.Size = New System.Drawing.Size(99, 19)
+        Me.txtKykNoTo.TabIndex = 1
+        Me.txtKykNoTo.Text = "123456789"
+        Me.DropDownButton12.Name = "DropDownButton12"
+        Me.lblTanRm.AutoSize = True
+        Me.lblTanRm.Location = New System.Drawing.Point(582, 80)
+        Me.lblTanRm.Name = "lblTanRm"
+        Me.lblTanRm.Size = New System.Drawing.Size(63, 13)
+        Me.lblTanRm.TabIndex = 8
+        Me.lblTanRm.Text = "担当略名"
+        Me.cboJigyou.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.cboJigyou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboJigyou.DropDown.AllowResize = False
+        Me.cboJigyou.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboJigyou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboJigyou.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.cboJigyou.ListHeaderPane.Visible = False
+        Me.cboJigyou.Location = New System.Drawing.Point(85, 77)
+        Me.cboJigyou.Name = "cboJigyou"
+        Me.cboJigyou.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboJigyou.Size = New System.Drawing.Size(126, 19)
+        Me.cboJigyou.TabIndex = 9
+        Me.txtTokskCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtTokskCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTokskCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtTokskCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+    End Sub
+
+End Class

@@ -1,0 +1,55 @@
+Partial Class FRM_LU54_001
+    Inherits FRM_COM01_001
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents btnSyosai As System.Windows.Forms.Button
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents lblTokskRm As System.Windows.Forms.Label
+    Friend WithEvents txtTokskCd As Ctl_GcCdBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents lblDenNo_Title As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents txtDenNoFr As Ctl_GcColorText
+    Friend WithEvents DropDownButton11 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtDenNoTo As Ctl_GcColorText
+    Friend WithEvents DropDownButton12 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtDenYmdTo As Ctl_GcColorDate
+    Friend WithEvents txtDenYmdFr As Ctl_GcColorDate
+    Friend WithEvents lblDenYmd_Title As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents lblHinRm As System.Windows.Forms.Label
+    Friend WithEvents txtHinCd As Ctl_GcCdBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents lblDenJigyo As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskCd As Ctl_GcCdBox
+    Friend WithEvents lblSirskRm As System.Windows.Forms.Label
+    Friend WithEvents pnlTaisyo As System.Windows.Forms.Panel
+    Friend WithEvents radSir As Ctl_ColorRadio
+    Friend WithEvents radHtu As Ctl_ColorRadio
+    Friend WithEvents radUri As Ctl_ColorRadio
+    Friend WithEvents radJyu As Ctl_ColorRadio
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents chkUri As Ctl_ColorCheck
+    Friend WithEvents chkJyu As Ctl_ColorCheck
+    Friend WithEvents chkPrd As Ctl_ColorCheck
+    Friend WithEvents chkHtu As Ctl_ColorCheck
+    Friend WithEvents chkSir As Ctl_ColorCheck
+    Friend WithEvents chkSyukko As Ctl_ColorCheck
+    Friend WithEvents chkKyk As Ctl_ColorCheck
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents chkHyoji_HinNm As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_TankaKin As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_Sur As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_LineNo As Ctl_ColorCheck
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents chkHyoji_HdTokSir As Ctl_ColorCheck
+End Class
