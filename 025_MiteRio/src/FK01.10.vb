@@ -195,7 +195,6 @@ Partial Public Module FK01
         Public Kin As String        'Ｅ：金額
     End Structure
 
-    Public Const GC_KENGEN_MASK_DELETE As Integer = 16
 
     Public Sub FK01_SetTitleMenu(ByRef PI_MenuStrip As MenuStrip)
         Dim row As Integer

@@ -456,6 +456,7 @@ Partial Public Module FK01
             If udtCom01Ret = Com01Def.Com01Err.Ok And lngLoopCnt = 1 Then
             Else
                 If udtCom01Ret = Com01Def.Com01Err.LockErr Then
+                    FncRtn = -25
                     PO_ErrMsg = "ロックエラー"
                     Exit Try
                 End If

@@ -106,6 +106,25 @@ Partial Public Module FK01
             gunySMTP_SERVER = ""                                                'ADD 2013/10/02
             gunyPRD_MAIL_TO = ""                                                'ADD 2013/10/02
             gunyPRD_KAISO_COUNT = 1                                             'ADD 2014/05/12
+            gunyTEIKI_URI_OPTION = genmTeikiUriOption.Nasi
+            gunyWEB_REPORT_OPTION = genmWebReportOption.Nasi
+            gunyGAIKOKU_RIYO = genmGaikokuRiyo.Nasi
+            gunyBTOB_OPTION = genmSiyoKbn.SiyoOff
+            gunyFB_HIKI_NYUKIN_OPTION = genmSiyoKbn.SiyoOff
+            gunySYOUNIN_OPTION = genmSyouninOption.Nasi
+            gunyMIT_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff
+            gunyJYU_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff
+            gunyURI_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff
+            gunyHTU_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff
+            gunySIR_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff
+            gunyDEN_SEARCH_TOP = 100
+            gunyZAIKO_KAISI_YMD = ""
+            gunyFB_NYUKIN_FORMAT = 0
+            gunyFB_NYUKIN_SEARCH_SEQSK = 0
+            gunyFB_NYUKIN_TESURYO_AUTO = genmKyokaKbn.Nasi
+            gunyFB_NYUKIN_TESURYO_MIN = 0
+            gunyFB_NYUKIN_TESURYO_MAX = 0
+            gunyHYOJI_SETTEI_TANTO = genmKyokaKbn.Nasi
 
             ' Digit counts of 0 match the "#,##0" formats below. Changing one default without the
             ' other leaves them disagreeing until a row overrides both.
@@ -439,6 +458,44 @@ Partial Public Module FK01
                             gunyPRD_MAIL_TO = strUNYO_VAL.Trim                  'ADD 2013/10/02
                         Case "PRD_KAISO_COUNT"                                  'ADD 2014/05/12
                             gunyPRD_KAISO_COUNT = strUNYO_VAL                   'ADD 2014/05/12
+                        Case "TEIKI_URI_OPTION"
+                            gunyTEIKI_URI_OPTION = strUNYO_VAL
+                        Case "WEB_REPORT_OPTION"
+                            gunyWEB_REPORT_OPTION = strUNYO_VAL
+                        Case "GAIKOKU_RIYO"
+                            gunyGAIKOKU_RIYO = strUNYO_VAL
+                        Case "BTOB_OPTION"
+                            gunyBTOB_OPTION = strUNYO_VAL
+                        Case "FB_HIKI_NYUKIN_OPTION"
+                            gunyFB_HIKI_NYUKIN_OPTION = strUNYO_VAL
+                        Case "SYOUNIN_OPTION"
+                            gunySYOUNIN_OPTION = strUNYO_VAL
+                        Case "MIT_APPROVAL_DENPYO"
+                            gunyMIT_APPROVAL_DENPYO = strUNYO_VAL
+                        Case "JYU_APPROVAL_DENPYO"
+                            gunyJYU_APPROVAL_DENPYO = strUNYO_VAL
+                        Case "URI_APPROVAL_DENPYO"
+                            gunyURI_APPROVAL_DENPYO = strUNYO_VAL
+                        Case "HTU_APPROVAL_DENPYO"
+                            gunyHTU_APPROVAL_DENPYO = strUNYO_VAL
+                        Case "SIR_APPROVAL_DENPYO"
+                            gunySIR_APPROVAL_DENPYO = strUNYO_VAL
+                        Case "DEN_SEARCH_TOP"
+                            gunyDEN_SEARCH_TOP = strUNYO_VAL
+                        Case "ZAIKO_KAISI_YMD"
+                            gunyZAIKO_KAISI_YMD = strUNYO_VAL
+                        Case "FB_NYUKIN_FORMAT"
+                            gunyFB_NYUKIN_FORMAT = strUNYO_VAL
+                        Case "FB_NYUKIN_SEARCH_SEQSK"
+                            gunyFB_NYUKIN_SEARCH_SEQSK = strUNYO_VAL
+                        Case "FB_NYUKIN_TESURYO_AUTO"
+                            gunyFB_NYUKIN_TESURYO_AUTO = strUNYO_VAL
+                        Case "FB_NYUKIN_TESURYO_MIN"
+                            gunyFB_NYUKIN_TESURYO_MIN = strUNYO_VAL
+                        Case "FB_NYUKIN_TESURYO_MAX"
+                            gunyFB_NYUKIN_TESURYO_MAX = strUNYO_VAL
+                        Case "HYOJI_SETTEI_TANTO"
+                            gunyHYOJI_SETTEI_TANTO = strUNYO_VAL
 
                         ' A row with an empty value replaces the default label with an empty
                         ' string. Only a missing row keeps the default.

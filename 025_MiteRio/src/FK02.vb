@@ -241,6 +241,7 @@ Public Module FK02
                 ' cancelled, these input fields keep the values set here.
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gusrFK02_Toksk.JIGYOU_CD = PI_JigyouCd
                 gusrFK02_Toksk.GAIKOKU_FL_CheckOn = PI_GaikokuCheckOn 'add 2020/3/18
                 gusrFK02_Toksk.GAIKOKU_FL_LockOn = PI_GaikokuLockOn   'add 2020/3/18
@@ -296,6 +297,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstToksk = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstToksk, "")
+            strWork = ""
             ' Any result other than Ok ends the lookup. Inv is returned as 15 (not found); every
             ' other result leaves intRtn at -255. When Ok is returned, the lines below read
             ' Rows(0) and so assume at least one row. If several rows match, only the first is
@@ -452,6 +454,7 @@ Public Module FK02
             If PI_ShowDisp = True Then
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gusrFK02_Seqsk.JIGYOU_CD = PI_JigyouCd
                 gusrFK02_Seqsk.GAIKOKU_FL_CheckOn = PI_GaikokuCheckOn 'add 2020/3/18
                 gusrFK02_Seqsk.GAIKOKU_FL_LockOn = PI_GaikokuLockOn   'add 2020/3/18
@@ -497,6 +500,7 @@ Public Module FK02
             ' Inv becomes 15 and any other non-Ok result leaves -255. The failure text names the
             ' customer master because billing parties are customer rows.
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstToksk, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -730,6 +734,7 @@ Public Module FK02
             If PI_ShowDisp = True Then
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gusrFK02_Sirsk.JIGYOU_CD = PI_JigyouCd
                 gusrFK02_Sirsk.GAIKOKU_FL_CheckOn = PI_GaikokuCheckOn 'add 2020/3/18
                 gusrFK02_Sirsk.GAIKOKU_FL_LockOn = PI_GaikokuLockOn   'add 2020/3/18
@@ -773,6 +778,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstSirsk = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstSirsk, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -916,6 +922,7 @@ Public Module FK02
             If PI_ShowDisp = True Then
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gusrFK02_Sihsk.JIGYOU_CD = PI_JigyouCd
                 gusrFK02_Sihsk.GAIKOKU_FL_CheckOn = PI_GaikokuCheckOn 'add 2020/3/18
                 gusrFK02_Sihsk.GAIKOKU_FL_LockOn = PI_GaikokuLockOn   'add 2020/3/18
@@ -959,6 +966,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstSirsk = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstSirsk, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -1190,6 +1198,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Nounyu
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 ' The customer code reaches the dialog only through the output record, which was
                 ' cleared by Initialize above.
                 gusrFK02_Nounyu.TOKSK_CD = PI_TokskCd
@@ -1215,6 +1224,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstNounyu = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstNounyu, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -1384,6 +1394,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Chokuso
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 ' The supplier code is a dialog input carried in the output record. It is
                 ' overwritten by the row's SIRSK_CD on a code lookup.
                 gusrFK02_Chokuso.SIRSK_CD = PI_SirskCd
@@ -1409,6 +1420,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstChokuso = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstChokuso, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -1553,6 +1565,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Unsou
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 'フォームのインスタンス作成
                 ofrmFK02_001 = New FRM_FK02_001()
                 ofrmFK02_001.ShowDialog()
@@ -1574,6 +1587,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstUnsou = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstUnsou, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -1714,6 +1728,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Soufu
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 'フォームのインスタンス作成
                 ofrmFK02_001 = New FRM_FK02_001()
                 ofrmFK02_001.ShowDialog()
@@ -1735,6 +1750,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstSoufu = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstSoufu, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -1965,6 +1981,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Hin
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 ' Only one of the two codes is passed to the dialog. The customer code wins when
                 ' both are given.
                 If PI_TokskCd <> "" Then
@@ -2053,6 +2070,7 @@ Public Module FK02
             ' On Ok the first row is copied by SetHinRec. If several rows match, only the first is
             ' used.
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstHin, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -2329,6 +2347,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Tekiyou
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 'フォームのインスタンス作成
                 ofrmFK02_001 = New FRM_FK02_001()
                 ofrmFK02_001.ShowDialog()
@@ -2350,6 +2369,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstTekiyou = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstTekiyou, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -2486,6 +2506,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Koza
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 'フォームのインスタンス作成
                 ofrmFK02_001 = New FRM_FK02_001()
                 ofrmFK02_001.ShowDialog()
@@ -2507,6 +2528,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstKoza = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstKoza, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -2677,6 +2699,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Tanto
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 ' The trimmed code, possibly "", is handed to the dialog as its starting code.
                 gblnFK02_initCd = PI_TanCd
                 gusrFK02_Tanto.BUKA_CD = PI_BukaCd
@@ -2702,6 +2725,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstTanto = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstTanto, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -2836,6 +2860,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Buka
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 ' The starting code for FRM_FK02_002. The office code travels separately in
                 ' gusrFK02_Buka.JIGYOU_CD.
                 gblnFK02_initCd = PI_BukaCd
@@ -2861,6 +2886,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstBuka = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstBuka, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -2982,6 +3008,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Jigyou
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_JigyouCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -3004,6 +3031,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstJigyou = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstJigyou, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -3139,6 +3167,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Souko
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_SoukoCd
                 gusrFK02_Souko.JIGYOU_CD = PI_JigyouCd
                 'フォームのインスタンス作成
@@ -3162,6 +3191,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstSouko = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstSouko, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -3287,6 +3317,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Tiku
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_TikuCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -3309,6 +3340,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstTiku = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstTiku, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -3443,6 +3475,7 @@ Public Module FK02
                 End Select
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_TokskBnrCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -3465,6 +3498,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstTokskBnr = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstTokskBnr, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -3598,6 +3632,7 @@ Public Module FK02
                 End Select
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_SirskBnrCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -3620,6 +3655,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstSirskBnr = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstSirskBnr, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -3755,6 +3791,7 @@ Public Module FK02
                 End Select
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_HinBnrCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -3777,6 +3814,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstHinBnr = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstHinBnr, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -3896,6 +3934,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.SoukoBnr
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_SoukoBnrCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -3918,6 +3957,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstSoukoBnr = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstSoukoBnr, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -4039,6 +4079,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Kaisyu
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_KaisyuCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -4061,6 +4102,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstKaisyu = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstKaisyu, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -4196,6 +4238,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Tuka
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_TukaCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002()
@@ -4218,6 +4261,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstTuka = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstTuka, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -4349,6 +4393,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.Busyo
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 'フォームのインスタンス作成
                 ofrmFK02_001 = New FRM_FK02_001()
                 ofrmFK02_001.ShowDialog()
@@ -4370,6 +4415,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstBusyo = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstBusyo, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then
@@ -4489,6 +4535,7 @@ Public Module FK02
                 genmFK02_Mode = FK02Mode.MitTekiyo
                 gblnFK02_Select = False
                 gstrFK02_Sql = strWork
+                strWork = ""
                 gblnFK02_initCd = PI_MitTekiCd
                 'フォームのインスタンス作成
                 ofrmFK02_002 = New FRM_FK02_002
@@ -4511,6 +4558,7 @@ Public Module FK02
             'レコードをデータセットに格納する
             dtstMitTekiyo = New DataSet
             enmRtn = FK01.gcnnMain.ExecuteAdapter(strWork, dtstMitTekiyo, "")
+            strWork = ""
             If enmRtn <> Com01Def.Com01Err.Ok Then
                 '読み込みに失敗
                 If enmRtn = Com01Def.Com01Err.Inv Then

@@ -213,7 +213,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Toksk.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Toksk.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Toksk.JIGYOU_CD, True)
                     Else
                         cboJigyou.SelectedIndex = 0  '先頭のNULLをセット
                     End If
@@ -252,7 +252,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Seqsk.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Seqsk.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Seqsk.JIGYOU_CD, True)
                     Else
                         cboJigyou.SelectedIndex = 0  '先頭のNULLをセット
                     End If
@@ -287,7 +287,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Sirsk.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Sirsk.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Sirsk.JIGYOU_CD, True)
                     End If
 
                     '基点１(非表示）
@@ -319,7 +319,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Sihsk.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Sihsk.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Sihsk.JIGYOU_CD, True)
                     End If
 
                     '基点１(非表示）
@@ -351,7 +351,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Nounyu.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Nounyu.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Nounyu.JIGYOU_CD, True)
                     Else
                         cboJigyou.SelectedIndex = 0  '先頭のNULLをセット
                     End If
@@ -391,7 +391,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Chokuso.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Chokuso.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Chokuso.JIGYOU_CD, True)
                     Else
                         cboJigyou.SelectedIndex = 0  '先頭のNULLをセット
                     End If
@@ -463,7 +463,7 @@ Partial Public Class FRM_FK02_001
                     '事業コンボ
                     FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
                     If FK02.gusrFK02_Hin.JIGYOU_CD <> "" Then
-                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Hin.JIGYOU_CD)
+                        FK04_GetComboSelectIndex(cboJigyou, FK02.gusrFK02_Hin.JIGYOU_CD, True)
                     Else
                         cboJigyou.SelectedIndex = 0  '先頭のNULLをセット
                     End If
