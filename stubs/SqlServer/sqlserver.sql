@@ -1,0 +1,40 @@
+-- ==========================================================================================
+--   Stand-in for Microsoft SQL Server: the built-in functions, operators and collations of
+--   SQL Server that the program's T-SQL uses, made in PostgreSQL (the rest of the dialect is
+--   rewritten by TSqlRewriter.vb). db/setup.sh loads this file into the database; it can be
+--   loaded again at any time.
+-- ==========================================================================================
+
+-- ISNULL(a, b): a, or b when a is NULL
+CREATE OR REPLACE FUNCTION isnull(anycompatible, anycompatible) RETURNS anycompatible
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, $2)';
+
+-- string + string (NULL + 'x' is NULL, as with CONCAT_NULL_YIELDS_NULL ON)
+DO $$
+BEGIN
+    IF NOT EXISTS (SELECT 1 FROM pg_operator
+                   WHERE oprname = '+' AND oprleft = 'text'::regtype AND oprright = 'text'::regtype) THEN
+        CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = textcat);
+    END IF;
+END
+$$;
+
+-- GETDATE(): the server's local date and time
+CREATE OR REPLACE FUNCTION getdate() RETURNS timestamp
+    LANGUAGE sql STABLE AS 'SELECT localtimestamp(3)';
+
+-- SPACE(n): n blanks
+CREATE OR REPLACE FUNCTION space(integer) RETURNS text
+    LANGUAGE sql IMMUTABLE AS 'SELECT repeat('' '', $1)';
+
+-- ROUND(x, n, f): f = 0 rounds, any other f truncates
+CREATE OR REPLACE FUNCTION round(numeric, integer, integer) RETURNS numeric
+    LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $3 = 0 THEN round($1, $2) ELSE trunc($1, $2) END';
+
+-- POWER(int, int) is an int on SQL Server (exact, no floating point)
+CREATE OR REPLACE FUNCTION power(integer, integer) RETURNS numeric
+    LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $2 >= 0 THEN trunc(power($1::numeric, $2::numeric)) ELSE 0 END';
+
+-- COLLATE Japanese_CI_AS_KS / Japanese_CI_AI (the statements compare LOWER() values)
+CREATE COLLATION IF NOT EXISTS japanese_ci_as_ks (provider = icu, locale = 'ja-JP');
+CREATE COLLATION IF NOT EXISTS japanese_ci_ai (provider = icu, locale = 'ja-JP');
