@@ -27,10 +27,12 @@ INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN)
 VALUES ('0001', '9999', 'システム管理者', '管理者', '001', 1)
 ON CONFLICT DO NOTHING;
 
--- 決算月日 (99 = 月末) と運用開始日
+-- 決算月日 (99 = 月末) と運用開始日。伝票機能 (PG_ID 'Kinou') は一つ以上が '1' でないと
+-- FK01_GetKinou が失敗し FK01_Initialize が止まる。
 INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, UNYO_VAL) VALUES
     ('0001', '', '', 'KESSAN_MD', '決算月日', '0399'),
-    ('0001', '', '', 'KAISI_YMD', '運用開始日', '20260401')
+    ('0001', '', '', 'KAISI_YMD', '運用開始日', '20260401'),
+    ('0001', 'Kinou', '', 'URI_USE_TEKIYOU', '売上_摘要使用', '1')
 ON CONFLICT DO NOTHING;
 
 INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, KISU, FROM_YMD, TO_YMD,
