@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports ContractDefs
+Imports MiteRio.FKDef
 Imports FarPoint.Win.Spread                         'FpSpread関連
 Imports FarPoint.Win.Spread.Model                   'FpSpread関連
 
@@ -533,9 +533,9 @@ Partial Public Class ContractHistoryForm
                 lblTokskNm2.Text = .TOKSK_NM2
                 SetZeiKbnText(.TAX_PROC_FL)
 
-                ' Any value other than TeikiUriage, including unexpected ones, is shown as 前受請求.
+                ' Any value other than TeikiUri, including unexpected ones, is shown as 前受請求.
                 Select Case .KYK_URI_TYPE_FL
-                    Case genmKykUriTypeFl.TeikiUriage
+                    Case genmKykUriTypeFl.TeikiUri
                         lblKykUriType.Text = "定期売上"
                     Case Else
                         lblKykUriType.Text = "前受請求"
@@ -549,7 +549,7 @@ Partial Public Class ContractHistoryForm
             If SetSpdFromList(m_Rireki(0).Bd, Msg) <> 0 Then Exit Sub
             With m_Rireki(0)
                 ' In quick view the notice shows only when this record's LOG_FL is Delete.
-                lblNotice.Visible = .LOG_FL = ContractDefs.genmLogKbn.Delete
+                lblNotice.Visible = .LOG_FL = FKDef.genmLogKbn.Delete
                 SetNumericLabelText(lblSumKin, .GokeiKin)
                 SetNumericLabelText(lblSumGenka, .GokeiGenka)
             End With

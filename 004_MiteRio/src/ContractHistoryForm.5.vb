@@ -236,7 +236,7 @@ Partial Public Class ContractHistoryForm
         ' Returns 0 only when the header query and every line read succeed, 15 when no header rows
         ' are found, and -255 otherwise.
         Dim result As Integer = -255
-        Dim res As CommonDefinitions.Com01Err
+        Dim res As Com01Def.Com01Err
         Dim WW_Sql As New System.Text.StringBuilder
         Dim dsFroSql As DataSet = Nothing
         Dim WW_Hd As ContractHeader = New ContractHeader
@@ -326,7 +326,7 @@ Partial Public Class ContractHistoryForm
             If (res <> 0) Then
                 ' Inv means the query returned no rows. That returns 15 with an empty message; any
                 ' other code returns -255 with a message.
-                If (res = CommonDefinitions.Com01Err.Inv) Then
+                If (res = Com01Def.Com01Err.Inv) Then
                     ' エラー：伝票Noに紐づくログが存在しない(もしくは抹消区分なし)
                     result = 15
                     Return result
@@ -393,7 +393,7 @@ Partial Public Class ContractHistoryForm
         ' Returns 0 on success, 15 when the snapshot has no lines, and -255 on a read error or
         ' exception.
         Dim result As Integer = -255
-        Dim res As CommonDefinitions.Com01Err
+        Dim res As Com01Def.Com01Err
         Dim WW_Sql As New System.Text.StringBuilder
         Dim dsFroSql As DataSet = Nothing
         Dim WW_Bd As ContractBody = New ContractBody
@@ -437,7 +437,7 @@ Partial Public Class ContractHistoryForm
 
             res = gcnnMain.ExecuteAdapter(WW_Sql.ToString, dsFroSql, "")
             If (res <> 0) Then
-                If (res = CommonDefinitions.Com01Err.Inv) Then
+                If (res = Com01Def.Com01Err.Inv) Then
                     ' エラー：ヘッダーNoに紐づくボディが存在しない
                     result = 15
                     Return result
@@ -501,7 +501,7 @@ Partial Public Class ContractHistoryForm
         ' Returns 0 when the header and its lines load, 15 when no header exists, and -255
         ' otherwise. Only the first row returned is used.
         Dim result As Integer = -255
-        Dim res As CommonDefinitions.Com01Err
+        Dim res As Com01Def.Com01Err
         Dim WW_Sql As New System.Text.StringBuilder
         Dim dsFroSql As DataSet = Nothing
         Dim WW_Hd As ContractHeader = New ContractHeader
@@ -582,7 +582,7 @@ Partial Public Class ContractHistoryForm
             ' 契約データヘッダ 読込SQL実行
             res = gcnnMain.ExecuteAdapter(WW_Sql.ToString, dsFroSql, "")
             If (res <> 0) Then
-                If (res = CommonDefinitions.Com01Err.Inv) Then
+                If (res = Com01Def.Com01Err.Inv) Then
                     ' エラー：DBに存在しない
                     result = 15
                     ' The jump skips the list add and the result = 0 step, so the function returns
@@ -645,7 +645,7 @@ Exit_P:
     Private Function Read_D46_KYK_BD(ByRef P_OneHd As ContractHeader,
                                         ByRef PO_ErrMsg As String) As Integer
         Dim result As Integer = -255
-        Dim res As CommonDefinitions.Com01Err
+        Dim res As Com01Def.Com01Err
         Dim WW_Sql As New System.Text.StringBuilder
         Dim dsFroSql As DataSet = Nothing
         Dim WW_Bd As ContractBody = New ContractBody
@@ -688,7 +688,7 @@ Exit_P:
 
             res = gcnnMain.ExecuteAdapter(WW_Sql.ToString, dsFroSql, "")
             If (res <> 0) Then
-                If (res = CommonDefinitions.Com01Err.Inv) Then
+                If (res = Com01Def.Com01Err.Inv) Then
                     ' エラー：ヘッダーNoに紐づくボディが存在しない
                     result = 15
                     Return result

@@ -19,7 +19,7 @@ Partial Public Class ContractHistoryForm
         PO_Struct.TOKSK_CD = CStr(PI_dr.Item("TOKSK_CD")).Trim
         PO_Struct.TOKSK_NM1 = CStr(PI_dr.Item("TOKSK_NM1")).Trim
         PO_Struct.TOKSK_NM2 = CStr(PI_dr.Item("TOKSK_NM2")).Trim
-        PO_Struct.TAX_PROC_FL = CInt(PI_dr.Item("TAX_PROC_FL"))            '課税区分（ContractDefs.genmTaxProcFl）
+        PO_Struct.TAX_PROC_FL = CInt(PI_dr.Item("TAX_PROC_FL"))            '課税区分（FKDef.genmTaxProcFl）
         PO_Struct.KIKAN_YM_FROM = CStr(PI_dr.Item("KIKAN_YM_FROM")).Trim
         PO_Struct.KIKAN_YM_TO = CStr(PI_dr.Item("KIKAN_YM_TO")).Trim
         PO_Struct.KAISU = CInt(PI_dr.Item("KAISU"))
@@ -213,18 +213,18 @@ Partial Public Class ContractHistoryForm
 
     End Sub
 
-    Private Sub SetZeiKbnText(PI_TaxProcFl As ContractDefs.genmTaxProcFl)
+    Private Sub SetZeiKbnText(PI_TaxProcFl As FKDef.genmTaxProcFl)
         Dim sText As String = ""
         ' Any value other than these four cases shows as non-taxable, including values not handled
         ' here.
         Select Case PI_TaxProcFl
-            Case ContractDefs.genmTaxProcFl.SeiqSoto
+            Case FKDef.genmTaxProcFl.SeiqSoto
                 sText = sText & "請求時－外税"
-            Case ContractDefs.genmTaxProcFl.DenSoto
+            Case FKDef.genmTaxProcFl.DenSoto
                 sText = sText & "伝票毎－外税"
-            Case ContractDefs.genmTaxProcFl.DenUti
+            Case FKDef.genmTaxProcFl.DenUti
                 sText = sText & "伝票毎－内税"
-            Case ContractDefs.genmTaxProcFl.DenMeisaiSoto
+            Case FKDef.genmTaxProcFl.DenMeisaiSoto
                 sText = sText & "明細毎－外税"
             Case Else
                 sText = sText & "不課税"
@@ -325,7 +325,7 @@ Partial Public Class ContractHistoryForm
                     objData.Fld_0 = CStr(PI_DataLst(ii).DATA_NO)
                     ' Deleted log entries are marked with a filled square and all others with an
                     ' empty one.
-                    If PI_DataLst(ii).LOG_FL = ContractDefs.genmLogKbn.Delete Then
+                    If PI_DataLst(ii).LOG_FL = FKDef.genmLogKbn.Delete Then
                         objData.Fld_1 = "■"
                     Else
                         objData.Fld_1 = "□"

@@ -53,12 +53,12 @@ Partial Public Class ContractHistoryForm
         Public KYK_NO As String
         Public MIT_NO As String
         Public MIT_LINE_NO As Integer
-        Public KYK_URI_TYPE_FL As ContractDefs.genmKykUriTypeFl
+        Public KYK_URI_TYPE_FL As FKDef.genmKykUriTypeFl
         Public SEQSK_CD As String
         Public TOKSK_CD As String
         Public TOKSK_NM1 As String
         Public TOKSK_NM2 As String
-        Public TAX_PROC_FL As ContractDefs.genmTaxProcFl
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl
         Public DEN_YMD As String
         Public KYK_YMD As String
         Public KIKAN_YM_FROM As String
@@ -102,7 +102,7 @@ Partial Public Class ContractHistoryForm
         Public TEKI_NM1 As String
         Public TEKI_NM2 As String
         Public MEMO As String
-        Public LOG_FL As ContractDefs.genmLogKbn
+        Public LOG_FL As FKDef.genmLogKbn
         Public MNT_PG_ID As String
         Public MNT_PC_NM As String
         Public MNT_YMD As String
@@ -205,16 +205,16 @@ Partial Public Class ContractHistoryForm
                 ' 修正後 is the state after an update, 削除前 the state before a delete, 現在 the current
                 ' record; any other value shows (不明).
                 Select Case m_Rireki(m_nRirekiPos).LOG_FL
-                    Case ContractDefs.genmLogKbn.Insert
+                    Case FKDef.genmLogKbn.Insert
                         .Text = "新規"
                         .ForeColor = Color.Green
-                    Case ContractDefs.genmLogKbn.Update
+                    Case FKDef.genmLogKbn.Update
                         .Text = "修正後"
                         .ForeColor = Color.Blue
-                    Case ContractDefs.genmLogKbn.Delete
+                    Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case ContractDefs.genmLogKbn.Init
+                    Case FKDef.genmLogKbn.Init
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

@@ -750,7 +750,7 @@ static partial class ProfitLossQueries
             }
             // The company-wide valuation basis decides whether the cut-off date is compared with
             // the in/out date or with the slip date.
-            if (AppGlobals.gunyZAIKO_KJN == AppDefinitions.InventoryValuationBasis.HaitYmd) //全社在庫計算基準日
+            if (AppGlobals.gunyZAIKO_KJN == FKDef.genmZaikoKjn.HaitYmd) //全社在庫計算基準日
             {
                 stbSql.AppendLine(" R31.INOUT_YMD <= '" + EscapeSqlText(Convert.ToString(MDL_LZ21_Main.m_Joken.KikanTo)) + "' AND ");
             }

@@ -1680,7 +1680,7 @@ FinishNoMsg:
                         If CBool(.Cells(gyoIdx, enmCol.AddNykDen).Value) Then
                             ' 請求先マスタ取得（採番のために必要）
                             FK02_Search_Seqsk(.Cells(gyoIdx, enmCol.SeqskCd).Text.Trim(), False, FK02Siyokbn.SiyoAll, "", 0, 0)
-                            If gusrFK02_Seqsk.SIYO_KBN = genmSiyo_KBN.SiyoSinai Then
+                            If gusrFK02_Seqsk.SIYO_KBN = genmSiyoKbn.SiyoOff Then
 
                                 PO_ErrMsg = "使用区分が「使用しない」に設定されているため入金伝票を登録できません" & vbCrLf &
                                             "(" & .Cells(gyoIdx, enmCol.SeqskRm).Text.Trim() & "、請求先ｺｰﾄﾞ= " &

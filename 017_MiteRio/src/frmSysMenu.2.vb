@@ -459,7 +459,7 @@ Partial Public Class frmSysMenu
                     End If
 
                     ' Ids in m_gaikokuPgID are dropped when gunyGAIKOKU_RIYO is Nasi.
-                    If gunyGAIKOKU_RIYO = genmGaikokuRiyo.Nasi Then
+                    If gunyGAIKOKU_RIYO = genmKyokaKbn.Nasi Then
                         If m_gaikokuPgID.Contains(strPgid) Then
                             strPgid = "99999999"
                         End If

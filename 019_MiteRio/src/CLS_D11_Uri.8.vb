@@ -68,13 +68,13 @@ Partial Public Class CLS_D11_Uri
 
         ' Builds the collection schedule rows for one billing target and closing date, then
         ' replaces the stored rows with them. At most two rows are written: a type-2 row for
-        ' the split-off share, and a type-1 row for whatever remains. Returns RET_OK only when
-        ' every step succeeds; otherwise it returns DB_ERR and PO_ErrMsg carries the reason.
+        ' the split-off share, and a type-1 row for whatever remains. Returns RTN_OK only when
+        ' every step succeeds; otherwise it returns RTN_ERR and PO_ErrMsg carries the reason.
         Dim trnBegan As Boolean
         Dim ComRtn As Com01Def.Com01Err
 
         Dim Ret As Integer
-        InsertKaisyuYoteiDataToDB = FKDef.DB_ERR
+        InsertKaisyuYoteiDataToDB = FKDef.RTN_ERR
 
         Dim KaisyuList As New List(Of typKaisyuYotei)
         Dim RemainKin As Decimal
@@ -118,7 +118,7 @@ Partial Public Class CLS_D11_Uri
                                                          PI_KaisyuMstRec.KAISYU_MON_2,
                                                          PI_KaisyuMstRec.KAISYU_DAY_2,
                                                          DefRec.KAISYU_YMD)
-                            If Ret <> FKDef.RET_OK Then
+                            If Ret <> FKDef.RTN_OK Then
                                 PO_ErrMsg = "回収予定日を算出できませんでした。" & vbCrLf & _
                                             "(請求先コード[" & PI_SeqskCd & "]　請求締日[" & PI_SimeYmd & "]　回収加算月[" & PI_KaisyuMstRec.KAISYU_MON_2 & "]　回収日[" & PI_KaisyuMstRec.KAISYU_DAY_2 & "])"
                                 Exit Try
@@ -145,7 +145,7 @@ Partial Public Class CLS_D11_Uri
                                                          PI_KaisyuMstRec.KAISYU_MON_2,
                                                          PI_KaisyuMstRec.KAISYU_DAY_2,
                                                          DefRec.KAISYU_YMD)
-                            If Ret <> FKDef.RET_OK Then
+                            If Ret <> FKDef.RTN_OK Then
                                 PO_ErrMsg = "回収予定日を算出できませんでした。" & vbCrLf & _
                                             "(請求先コード[" & PI_SeqskCd & "]　請求締日[" & PI_SimeYmd & "]　回収加算月[" & PI_KaisyuMstRec.KAISYU_MON_2 & "]　回収日[" & PI_KaisyuMstRec.KAISYU_DAY_2 & "])"
                                 Exit Try
@@ -169,7 +169,7 @@ Partial Public Class CLS_D11_Uri
                                                  PI_KaisyuMstRec.KAISYU_MON_1,
                                                  PI_KaisyuMstRec.KAISYU_DAY_1,
                                                  DefRec.KAISYU_YMD)
-                    If Ret <> FKDef.RET_OK Then
+                    If Ret <> FKDef.RTN_OK Then
                         PO_ErrMsg = "回収予定日を算出できませんでした。" & vbCrLf & _
                                     "(請求先コード[" & PI_SeqskCd & "]　請求締日[" & PI_SimeYmd & "]　回収加算月[" & PI_KaisyuMstRec.KAISYU_MON_1 & "]　回収日[" & PI_KaisyuMstRec.KAISYU_DAY_1 & "])"
                         Exit Try
@@ -200,7 +200,7 @@ Partial Public Class CLS_D11_Uri
                 Ret = Delete_R13_KAISYU_YOTEI(PI_KaisyaCd, PI_DataNo, PO_ErrMsg)
             End If
 
-            If Ret <> FKDef.RET_OK Then Exit Try
+            If Ret <> FKDef.RTN_OK Then Exit Try
 
             '   回収予定データ保存
             If PI_UriKin <> 0 Then
@@ -208,7 +208,7 @@ Partial Public Class CLS_D11_Uri
                     Ret = Insert_R13_KAISYU_YOTEI(KaisyuList(i),
                                                   PI_MntYmd,
                                                   PO_ErrMsg)
-                    If Ret <> FKDef.RET_OK Then Exit Try
+                    If Ret <> FKDef.RTN_OK Then Exit Try
                 Next
             End If
 
@@ -219,7 +219,7 @@ Partial Public Class CLS_D11_Uri
                 trnBegan = False
             End If
 
-            InsertKaisyuYoteiDataToDB = FKDef.RET_OK
+            InsertKaisyuYoteiDataToDB = FKDef.RTN_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names this class and method after the
@@ -265,10 +265,10 @@ Partial Public Class CLS_D11_Uri
         ' Takes an update lock on one order header and, when asked, checks its update counter.
         ' The lock lasts only while a transaction is open on m_Com01, so call it inside
         ' BeginTrans and Commit. Returns -100 if the counter has changed, -150 if the row is
-        ' gone, and DB_ERR for lock conflicts and other failures.
+        ' gone, and RTN_ERR for lock conflicts and other failures.
         Dim ComRtn As Com01Def.Com01Err
         Dim DB_Resc As DataSet
-        Lock_D06_JYU_HD = FKDef.DB_ERR
+        Lock_D06_JYU_HD = FKDef.RTN_ERR
         DB_Resc = Nothing
 
         Try
@@ -309,7 +309,7 @@ Partial Public Class CLS_D11_Uri
                                 "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
                     Exit Try
 
-                ' No distinct code is set for this case, so a lock conflict returns DB_ERR.
+                ' No distinct code is set for this case, so a lock conflict returns RTN_ERR.
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbCrLf & _
                                 "(受注データヘッダ　データNo[" & PI_JDataNo & "])"
@@ -322,7 +322,7 @@ Partial Public Class CLS_D11_Uri
 
             End Select
 
-            Lock_D06_JYU_HD = FKDef.RET_OK
+            Lock_D06_JYU_HD = FKDef.RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -367,10 +367,10 @@ Partial Public Class CLS_D11_Uri
                                    Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
         ' Same locking and counter rules as Lock_D06_JYU_HD, applied to one customer master
-        ' row: -100 for a changed counter, -150 for a deleted row, DB_ERR otherwise.
+        ' row: -100 for a changed counter, -150 for a deleted row, RTN_ERR otherwise.
         Dim ComRtn As Com01Def.Com01Err
         Dim DB_Resc As DataSet
-        Lock_M32_TOKSK = FKDef.DB_ERR
+        Lock_M32_TOKSK = FKDef.RTN_ERR
         DB_Resc = Nothing
 
         Try
@@ -419,7 +419,7 @@ Partial Public Class CLS_D11_Uri
 
             End Select
 
-            Lock_M32_TOKSK = FKDef.RET_OK
+            Lock_M32_TOKSK = FKDef.RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -463,10 +463,10 @@ Partial Public Class CLS_D11_Uri
                                      Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
         ' Same locking and counter rules as Lock_D06_JYU_HD, applied to one sales header: -100
-        ' for a changed counter, -150 for a deleted row, DB_ERR otherwise.
+        ' for a changed counter, -150 for a deleted row, RTN_ERR otherwise.
         Dim ComRtn As Com01Def.Com01Err
         Dim DB_Resc As DataSet
-        Lock_D11_URI_HD = FKDef.DB_ERR
+        Lock_D11_URI_HD = FKDef.RTN_ERR
         DB_Resc = Nothing
 
         Try
@@ -515,7 +515,7 @@ Partial Public Class CLS_D11_Uri
 
             End Select
 
-            Lock_D11_URI_HD = FKDef.RET_OK
+            Lock_D11_URI_HD = FKDef.RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -559,7 +559,7 @@ Partial Public Class CLS_D11_Uri
         ' check here.
         Dim ComRtn As Com01Def.Com01Err
         Dim DB_Resc As DataSet
-        Lock_M52_HIN = FKDef.DB_ERR
+        Lock_M52_HIN = FKDef.RTN_ERR
         DB_Resc = Nothing
 
         Try
@@ -589,17 +589,17 @@ Partial Public Class CLS_D11_Uri
                         ' uses the unit end date.
                         If PI_EndTnk.TANKA_FL = FKDef.genmTankaFl.parCase Then
                             ' A NULL end date fails the cast to String and is reported through
-                            ' the Catch as DB_ERR.
+                            ' the Catch as RTN_ERR.
                             PO_EndUDay = CType(.Item("ENDU_CASE_DAY"), String).Trim
                         Else
                             PO_EndUDay = CType(.Item("ENDU_DAY"), String).Trim
                         End If
                     End With
 
-                ' A missing product returns DB_KEY_NASI with an empty PO_ErrMsg, so callers
+                ' A missing product returns RTN_INV with an empty PO_ErrMsg, so callers
                 ' must handle that code on its own rather than show the message.
                 Case Com01Def.Com01Err.Inv
-                    Lock_M52_HIN = FKDef.DB_KEY_NASI
+                    Lock_M52_HIN = FKDef.RTN_INV
                     Exit Try
 
                 Case Com01Def.Com01Err.LockErr
@@ -614,7 +614,7 @@ Partial Public Class CLS_D11_Uri
 
             End Select
 
-            Lock_M52_HIN = FKDef.RET_OK
+            Lock_M52_HIN = FKDef.RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -659,7 +659,7 @@ Partial Public Class CLS_D11_Uri
         ' here.
         Dim ComRtn As Com01Def.Com01Err
         Dim DB_Resc As DataSet
-        Lock_M54_TOKSK_HIN_TNK = FKDef.DB_ERR
+        Lock_M54_TOKSK_HIN_TNK = FKDef.RTN_ERR
         DB_Resc = Nothing
 
         Try
@@ -690,9 +690,9 @@ Partial Public Class CLS_D11_Uri
                     '   ロックにより終了日を取得
                     PO_EndUDay = CType(DB_Resc.Tables(0).Rows(0).Item("ENDU_DAY"), String).Trim
 
-                ' A missing price row returns DB_KEY_NASI with no message.
+                ' A missing price row returns RTN_INV with no message.
                 Case Com01Def.Com01Err.Inv
-                    Lock_M54_TOKSK_HIN_TNK = FKDef.DB_KEY_NASI
+                    Lock_M54_TOKSK_HIN_TNK = FKDef.RTN_INV
                     Exit Try
 
                 Case Com01Def.Com01Err.LockErr
@@ -707,7 +707,7 @@ Partial Public Class CLS_D11_Uri
 
             End Select
 
-            Lock_M54_TOKSK_HIN_TNK = FKDef.RET_OK
+            Lock_M54_TOKSK_HIN_TNK = FKDef.RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

@@ -23,5 +23,6 @@ Public Module Com01Def
     Public Enum genmDBServerFl
         Local = 0
         Cloud = 1
+        Self = 2
     End Enum
 End Module

@@ -720,7 +720,7 @@ Public Module FK03Htu
         End If
         ' From the log table, only rows marked as deleted vouchers are returned. Other log kinds
         ' never appear in the result.
-        sbSql.AppendLine(" HHL.LOG_FL = " & FKDef.genmLogKbn.VoucherDelete & " AND ")
+        sbSql.AppendLine(" HHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND ")
         sbSql.AppendLine(" HHL.KAISYA_CD = '" & Com06.Com06_ForSql(FK01.gstrKaiCd, False) & "' ")
         sbSql.AppendLine(")")
         '

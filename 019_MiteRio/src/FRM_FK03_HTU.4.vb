@@ -91,21 +91,21 @@ Partial Public Class FRM_FK03_HTU
                     If strHtuState <> "" Then
                         strHtuState &= ", "
                     End If
-                    strHtuState &= CDEF_HTU_STATE_MITUMORI
+                    strHtuState &= genmHtuState.Mitumori
                 End If
 
                 If chkHtuState_Htu.Checked Then
                     If strHtuState <> "" Then
                         strHtuState &= ", "
                     End If
-                    strHtuState &= CDEF_HTU_STATE_HATYU
+                    strHtuState &= genmHtuState.Hatyu
                 End If
 
                 If chkHtuState_Sit.Checked Then
                     If strHtuState <> "" Then
                         strHtuState &= ", "
                     End If
-                    strHtuState &= CDEF_HTU_STATE_SITTYU
+                    strHtuState &= genmHtuState.Sittyu
                 End If
 
                 vl_sbSql.AppendLine(" HH.HTU_STATE IN (" & strHtuState & ") AND ")
@@ -131,10 +131,10 @@ Partial Public Class FRM_FK03_HTU
                 Case Me.radNyuukaFl_Mi.Checked
                     vl_sbSql.AppendLine(" HB.DENKU_CD <> '090' AND ")
                     vl_sbSql.AppendLine(" HB.DENKU_CD <> '091' AND ")
-                    vl_sbSql.AppendLine(" HB.NYUUKA_FL <> " & CDEF_NYUUKA_FL_Finish & " AND ")
+                    vl_sbSql.AppendLine(" HB.NYUUKA_FL <> " & 1 & " AND ")
                     wk_NyuukaFL = True
                 Case Me.radNyuukaFl_All.Checked
-                    vl_sbSql.AppendLine(" HB.NYUUKA_FL = " & CDEF_NYUUKA_FL_Finish & " AND ")
+                    vl_sbSql.AppendLine(" HB.NYUUKA_FL = " & 1 & " AND ")
                     wk_NyuukaFL = True
             End Select
             ''-- 発注日
@@ -386,9 +386,9 @@ Partial Public Class FRM_FK03_HTU
             vl_sbSql.AppendLine(" HH.FAXNO, ")
             vl_sbSql.AppendLine(" HH.HTU_STATE, ")
             vl_sbSql.AppendLine(" (CASE HH.HTU_STATE ")
-            vl_sbSql.AppendLine("   WHEN " & CDEF_HTU_STATE_MITUMORI & " THEN '見積' ")
-            vl_sbSql.AppendLine("   WHEN " & CDEF_HTU_STATE_HATYU & " THEN '発注' ")
-            vl_sbSql.AppendLine("   WHEN " & CDEF_HTU_STATE_SITTYU & " THEN '失注' ")
+            vl_sbSql.AppendLine("   WHEN " & genmHtuState.Mitumori & " THEN '見積' ")
+            vl_sbSql.AppendLine("   WHEN " & genmHtuState.Hatyu & " THEN '発注' ")
+            vl_sbSql.AppendLine("   WHEN " & genmHtuState.Sittyu & " THEN '失注' ")
             vl_sbSql.AppendLine("   ELSE '' ")
             vl_sbSql.AppendLine("  END) AS HTU_STATE_NM, ")
             vl_sbSql.AppendLine(" HH.TEKI_CD, ")
@@ -564,9 +564,9 @@ Partial Public Class FRM_FK03_HTU
                 vl_sbSql.AppendLine(" HHL.FAXNO, ")
                 vl_sbSql.AppendLine(" HHL.HTU_STATE, ")
                 vl_sbSql.AppendLine(" (CASE HHL.HTU_STATE ")
-                vl_sbSql.AppendLine("   WHEN " & CDEF_HTU_STATE_MITUMORI & " THEN '見積' ")
-                vl_sbSql.AppendLine("   WHEN " & CDEF_HTU_STATE_HATYU & " THEN '発注' ")
-                vl_sbSql.AppendLine("   WHEN " & CDEF_HTU_STATE_SITTYU & " THEN '失注' ")
+                vl_sbSql.AppendLine("   WHEN " & genmHtuState.Mitumori & " THEN '見積' ")
+                vl_sbSql.AppendLine("   WHEN " & genmHtuState.Hatyu & " THEN '発注' ")
+                vl_sbSql.AppendLine("   WHEN " & genmHtuState.Sittyu & " THEN '失注' ")
                 vl_sbSql.AppendLine("   ELSE '' ")
                 vl_sbSql.AppendLine("  END) AS HTU_STATE_NM, ")
                 vl_sbSql.AppendLine(" HHL.TEKI_CD, ")
@@ -678,21 +678,21 @@ Partial Public Class FRM_FK03_HTU
                         If strHtuState <> "" Then
                             strHtuState &= ", "
                         End If
-                        strHtuState &= CDEF_HTU_STATE_MITUMORI
+                        strHtuState &= genmHtuState.Mitumori
                     End If
 
                     If chkHtuState_Htu.Checked Then
                         If strHtuState <> "" Then
                             strHtuState &= ", "
                         End If
-                        strHtuState &= CDEF_HTU_STATE_HATYU
+                        strHtuState &= genmHtuState.Hatyu
                     End If
 
                     If chkHtuState_Sit.Checked Then
                         If strHtuState <> "" Then
                             strHtuState &= ", "
                         End If
-                        strHtuState &= CDEF_HTU_STATE_SITTYU
+                        strHtuState &= genmHtuState.Sittyu
                     End If
 
                     vl_sbSql.AppendLine(" HHL.HTU_STATE IN (" & strHtuState & ") AND ")
@@ -718,9 +718,9 @@ Partial Public Class FRM_FK03_HTU
                     Case Me.radNyuukaFl_Mi.Checked
                         vl_sbSql.AppendLine(" HBL.DENKU_CD <> '090' AND ")
                         vl_sbSql.AppendLine(" HBL.DENKU_CD <> '091' AND ")
-                        vl_sbSql.AppendLine(" HBL.NYUUKA_FL <> " & CDEF_NYUUKA_FL_Finish & " AND ")
+                        vl_sbSql.AppendLine(" HBL.NYUUKA_FL <> " & 1 & " AND ")
                     Case Me.radNyuukaFl_All.Checked
-                        vl_sbSql.AppendLine(" HBL.NYUUKA_FL = " & CDEF_NYUUKA_FL_Finish & " AND ")
+                        vl_sbSql.AppendLine(" HBL.NYUUKA_FL = " & 1 & " AND ")
                 End Select
                 ''-- 発注日
                 If Trim(Me.txtHtuYmd_Fr.Text) <> "" Then

@@ -83,9 +83,9 @@ Partial Public Class FRM_FK03_JYU
 
     Private Function MyInitialize(ByRef PO_ErrMsg As String) As Integer
 
-        ' The result starts as C_ERROR, so every early Exit Function reports failure along with
+        ' The result starts as -255, so every early Exit Function reports failure along with
         ' the message in PO_ErrMsg.
-        MyInitialize = C_ERROR
+        MyInitialize = -255
 
 
         Dim stack As StackFrame
@@ -155,7 +155,7 @@ Partial Public Class FRM_FK03_JYU
 
             ' ショートカットキー設定
             ' ショートカットキー用Shortcut オブジェクトの初期化
-            If SetShortcutsAll(PO_ErrMsg) <> C_OK Then
+            If SetShortcutsAll(PO_ErrMsg) <> 0 Then
                 Exit Function
             End If
 
@@ -182,7 +182,7 @@ Partial Public Class FRM_FK03_JYU
             InitJoken()
 
             '　使いそうもない検索条件を使用不能にする。
-            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> C_OK Then
+            If DispSetting_By_DenpyoKinou(PO_ErrMsg) <> 0 Then
                 Exit Function
             End If
 
@@ -234,8 +234,8 @@ Partial Public Class FRM_FK03_JYU
             '------------------------------------------------
             btnSelect.Enabled = False
 
-            ' C_OK is reached only when every setup step above succeeded.
-            MyInitialize = C_OK
+            ' 0 is returned only when every setup step above succeeded.
+            MyInitialize = 0
 
         Catch ex As Exception
             stack = New StackTrace().GetFrame(0)

@@ -85,25 +85,25 @@ Partial Public Class FRM_FK03_JYU
                     If strinState <> "" Then
                         strinState = strinState & ", "
                     End If
-                    strinState = strinState & JYU_STATE_NAI
+                    strinState = strinState & genmJyuState.Naiji
                 End If
                 If Me.chkJyuState_Mit.Checked = True Then  ' 見積(=2)
                     If strinState <> "" Then
                         strinState = strinState & ", "
                     End If
-                    strinState = strinState & JYU_STATE_MIT
+                    strinState = strinState & genmJyuState.Mitumori
                 End If
                 If Me.chkJyuState_Jyu.Checked = True Then  ' 受注(=3)
                     If strinState <> "" Then
                         strinState = strinState & ", "
                     End If
-                    strinState = strinState & JYU_STATE_JYU
+                    strinState = strinState & genmJyuState.Jyutyu
                 End If
                 If Me.chkJyuState_Sit.Checked = True Then  ' 失注(=0)
                     If strinState <> "" Then
                         strinState = strinState & ", "
                     End If
-                    strinState = strinState & JYU_STATE_SIT
+                    strinState = strinState & genmJyuState.Sittyu
                 End If
                 strSql.AppendLine(" JH.JYU_STATE IN (" & strinState & ") AND ")
             End If
@@ -402,13 +402,13 @@ Partial Public Class FRM_FK03_JYU
             ' filter values cannot drift apart. Any other value shows as an empty string.
             strSql.AppendLine(" (CASE JH.JYU_STATE ")
             '状態名称（見積/発注）
-            strSql.AppendLine("   WHEN " & JYU_STATE_NAI & " THEN '内示' ")
+            strSql.AppendLine("   WHEN " & genmJyuState.Naiji & " THEN '内示' ")
             '状態名称（見積/発注）
-            strSql.AppendLine("   WHEN " & JYU_STATE_MIT & " THEN '見積' ")
+            strSql.AppendLine("   WHEN " & genmJyuState.Mitumori & " THEN '見積' ")
             '状態名称（見積/発注）
-            strSql.AppendLine("   WHEN " & JYU_STATE_JYU & " THEN '受注' ")
+            strSql.AppendLine("   WHEN " & genmJyuState.Jyutyu & " THEN '受注' ")
             '状態名称（見積/発注）
-            strSql.AppendLine("   WHEN " & JYU_STATE_SIT & " THEN '失注' ")
+            strSql.AppendLine("   WHEN " & genmJyuState.Sittyu & " THEN '失注' ")
             '状態名称（見積/発注）
             strSql.AppendLine("   ELSE '' ")
             '状態名称（見積/発注）
@@ -595,13 +595,13 @@ Partial Public Class FRM_FK03_JYU
                 strSql.AppendLine(" JHL.JYU_STATE, ")                '見積 /発注状態
                 strSql.AppendLine(" (CASE JHL.JYU_STATE ")
                 '状態名称（見積/発注）
-                strSql.AppendLine("   WHEN " & JYU_STATE_NAI & " THEN '内示' ")
+                strSql.AppendLine("   WHEN " & genmJyuState.Naiji & " THEN '内示' ")
                 '状態名称（見積/発注）
-                strSql.AppendLine("   WHEN " & JYU_STATE_MIT & " THEN '見積' ")
+                strSql.AppendLine("   WHEN " & genmJyuState.Mitumori & " THEN '見積' ")
                 '状態名称（見積/発注）
-                strSql.AppendLine("   WHEN " & JYU_STATE_JYU & " THEN '受注' ")
+                strSql.AppendLine("   WHEN " & genmJyuState.Jyutyu & " THEN '受注' ")
                 '状態名称（見積/発注）
-                strSql.AppendLine("   WHEN " & JYU_STATE_SIT & " THEN '失注' ")
+                strSql.AppendLine("   WHEN " & genmJyuState.Sittyu & " THEN '失注' ")
                 '状態名称（見積/発注）
                 strSql.AppendLine("   ELSE '' ")
                 '状態名称（見積/発注）
@@ -725,25 +725,25 @@ Partial Public Class FRM_FK03_JYU
                         If strinState <> "" Then
                             strinState = strinState & ", "
                         End If
-                        strinState = strinState & JYU_STATE_NAI
+                        strinState = strinState & genmJyuState.Naiji
                     End If
                     If Me.chkJyuState_Mit.Checked = True Then  ' 見積(=2)
                         If strinState <> "" Then
                             strinState = strinState & ", "
                         End If
-                        strinState = strinState & JYU_STATE_MIT
+                        strinState = strinState & genmJyuState.Mitumori
                     End If
                     If Me.chkJyuState_Jyu.Checked = True Then  ' 受注(=3)
                         If strinState <> "" Then
                             strinState = strinState & ", "
                         End If
-                        strinState = strinState & JYU_STATE_JYU
+                        strinState = strinState & genmJyuState.Jyutyu
                     End If
                     If Me.chkJyuState_Sit.Checked = True Then  ' 失注(=0)
                         If strinState <> "" Then
                             strinState = strinState & ", "
                         End If
-                        strinState = strinState & JYU_STATE_SIT
+                        strinState = strinState & genmJyuState.Sittyu
                     End If
                     strSql.AppendLine(" JHL.JYU_STATE IN (" & strinState & ") AND ")
                 End If

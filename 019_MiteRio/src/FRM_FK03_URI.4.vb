@@ -71,9 +71,9 @@ Partial Public Class FRM_FK03_URI
             ' no condition on KEIJO_FL is added.
             Select Case True
                 Case radKeijoFl_Mi.Checked
-                    sbSqlWhere.AppendLine(" UH.KEIJO_FL = " & CInt(FK01.KEIJO_FL.MI) & " AND ")
+                    sbSqlWhere.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mi) & " AND ")
                 Case radKeijoFl_Sumi.Checked
-                    sbSqlWhere.AppendLine(" UH.KEIJO_FL = " & CInt(FK01.KEIJO_FL.SUMI) & " AND ")
+                    sbSqlWhere.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             End Select
             If txtJyuNo_Fr.Text <> "" Then
                 ' Padding to nine characters with leading spaces makes string comparison follow
@@ -246,7 +246,7 @@ Partial Public Class FRM_FK03_URI
             ' Rows whose KEIJO_FL equals SUMI show '■', and every other value, including MI, shows
             ' '□'.
             sbSqlWhere.AppendLine(" (CASE UH.KEIJO_FL ")
-            sbSqlWhere.AppendLine("   WHEN " & CInt(FK01.KEIJO_FL.SUMI) & " THEN '■' ")
+            sbSqlWhere.AppendLine("   WHEN " & CInt(FKDef.genmKeijoFl.Sumi) & " THEN '■' ")
             sbSqlWhere.AppendLine("   ELSE '□' ")
             sbSqlWhere.AppendLine("  END) AS KEIJO_FL_Dsp, ")
             sbSqlWhere.AppendLine(" UH.TEKI_CD, ")
@@ -411,7 +411,7 @@ Partial Public Class FRM_FK03_URI
                 sbSqlWhere.AppendLine("  SUBSTRING(UHL.SIME_YMD, 7, 2)) AS SIME_YMD_Dsp, ")
                 sbSqlWhere.AppendLine(" UHL.KEIJO_FL, ")
                 sbSqlWhere.AppendLine(" (CASE UHL.KEIJO_FL ")
-                sbSqlWhere.AppendLine("   WHEN " & CInt(FK01.KEIJO_FL.SUMI) & " THEN '■' ")
+                sbSqlWhere.AppendLine("   WHEN " & CInt(FKDef.genmKeijoFl.Sumi) & " THEN '■' ")
                 sbSqlWhere.AppendLine("   ELSE '□' ")
                 sbSqlWhere.AppendLine("  END) AS KEIJO_FL_Dsp, ")
                 sbSqlWhere.AppendLine(" UHL.TEKI_CD, ")
@@ -501,9 +501,9 @@ Partial Public Class FRM_FK03_URI
                 End If
                 Select Case True
                     Case radKeijoFl_Mi.Checked
-                        sbSqlWhere.AppendLine(" UHL.KEIJO_FL = " & CInt(FK01.KEIJO_FL.MI) & " AND ")
+                        sbSqlWhere.AppendLine(" UHL.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mi) & " AND ")
                     Case radKeijoFl_Sumi.Checked
-                        sbSqlWhere.AppendLine(" UHL.KEIJO_FL = " & CInt(FK01.KEIJO_FL.SUMI) & " AND ")
+                        sbSqlWhere.AppendLine(" UHL.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
                 End Select
                 If txtJyuNo_Fr.Text <> "" Then
                     sbSqlWhere.AppendLine(" UBL.JYU_NO >= '" & Com06.Com06_ForSql(txtJyuNo_Fr.Text.Trim.PadLeft(9), False) & "' AND ")

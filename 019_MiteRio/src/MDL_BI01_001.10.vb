@@ -153,7 +153,7 @@ Partial Module MDL_BI01_001
             strSQL.AppendLine("WHERE ")
 
             ' Only items flagged for stock keeping are inserted.
-            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(enmZaikoYouhi.Zaiko) & " AND")
+            strSQL.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND")
             strSQL.AppendLine(" SHM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
             iRtn = gcnnMain.RunSql(strSQL.ToString(), 0)
@@ -248,9 +248,9 @@ Partial Module MDL_BI01_001
 
                 If intCnt = 0 Then
                     ' TANKA_FL selects unit or case purchase lines to match the column being set.
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.Su) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parSur) & " AND")
                 Else
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.CaseTanka) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parCase) & " AND")
                 End If
 
                 strSQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND ")
@@ -258,14 +258,14 @@ Partial Module MDL_BI01_001
 
                 strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
                 ' Only slip types flagged to update the unit price count as purchases.
-                strSQL.AppendLine(" DN.TANKA_UPD_FL = " & CInt(enmTankaUpdFl.Upd) & " AND")
+                strSQL.AppendLine(" DN.TANKA_UPD_FL = " & CInt(FKDef.genmTankaUpdFl.Kousin) & " AND")
                 strSQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND ")
                 strSQL.AppendLine(" DN.KAISYA_CD = SB.KAISYA_CD ")
 
                 strSQL.AppendLine(" INNER JOIN WBI01_ZAIKO_1 AS WK ON ")
                 ' Only last-purchase-cost items are considered, and the join also limits lines to
                 ' warehouses present in this terminal's work rows.
-                strSQL.AppendLine(" WK.TANA_HOU = " & CInt(enmTanaHou.SaisyuSir) & " AND")
+                strSQL.AppendLine(" WK.TANA_HOU = " & 1 & " AND")
                 strSQL.AppendLine(" WK.TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND ")
                 strSQL.AppendLine(" WK.SETL_YMD = '" & Replace(PI_KET_YMD, "'", "''") & "' AND ")
                 strSQL.AppendLine(" WK.HIN_CD = SB.HIN_CD AND ")
@@ -388,9 +388,9 @@ Partial Module MDL_BI01_001
                 strSQL.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
 
                 If intCnt = 0 Then
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.Su) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parSur) & " AND")
                 Else
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.CaseTanka) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parCase) & " AND")
                 End If
 
                 strSQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
@@ -404,20 +404,20 @@ Partial Module MDL_BI01_001
                 strSQL.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
 
                 If intCnt = 0 Then
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.Su) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parSur) & " AND")
                 Else
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.CaseTanka) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parCase) & " AND")
                 End If
 
 
                 strSQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
 
                 strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-                strSQL.AppendLine(" DN.TANKA_UPD_FL = " & CInt(enmTankaUpdFl.Upd) & " AND")
+                strSQL.AppendLine(" DN.TANKA_UPD_FL = " & CInt(FKDef.genmTankaUpdFl.Kousin) & " AND")
                 strSQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
 
                 strSQL.AppendLine(" INNER JOIN WBI01_ZAIKO_1 AS WK ON ")
-                strSQL.AppendLine(" WK.TANA_HOU = " & CInt(enmTanaHou.SaisyuSir) & " AND")
+                strSQL.AppendLine(" WK.TANA_HOU = " & 1 & " AND")
 
                 If intCnt = 0 Then
                     ' Items left without a last purchase date by the date step are skipped here.
@@ -556,19 +556,19 @@ Partial Module MDL_BI01_001
                 strSQL.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
 
                 If intCnt = 0 Then
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.Su) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parSur) & " AND")
                 Else
-                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(enmTankaFLSIR.CaseTanka) & " AND")
+                    strSQL.AppendLine(" SB.TANKA_FL = " & CInt(FKDef.genmTankaFl.parCase) & " AND")
                 End If
 
                 strSQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
 
                 strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-                strSQL.AppendLine(" DN.TANKA_UPD_FL = " & CInt(enmTankaUpdFl.Upd) & " AND")
+                strSQL.AppendLine(" DN.TANKA_UPD_FL = " & CInt(FKDef.genmTankaUpdFl.Kousin) & " AND")
                 strSQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
 
                 strSQL.AppendLine(" INNER JOIN WBI01_ZAIKO_1 AS WK ON ")
-                strSQL.AppendLine(" WK.TANA_HOU = " & CInt(enmTanaHou.SaisyuSir) & " AND")
+                strSQL.AppendLine(" WK.TANA_HOU = " & 1 & " AND")
 
                 If intCnt = 0 Then
                     ' Rows whose slip number is still 0 are skipped, and only lines of the chosen
@@ -675,9 +675,9 @@ Partial Module MDL_BI01_001
                     strSQL.AppendLine(" LSR_CASE_TANKA = ")
                 End If
 
-                ' Slips with TAX_PROC_FL = ZeiOff take TANKA_ZEIOFF, and all others take TANKA.
+                ' Slips with TAX_PROC_FL = DenUti take TANKA_ZEIOFF, and all others take TANKA.
                 strSQL.AppendLine(" CASE SH.TAX_PROC_FL  ")
-                strSQL.AppendLine(" WHEN " & CInt(enmTaxProcFl.ZeiOff) & " THEN  ")
+                strSQL.AppendLine(" WHEN " & CInt(FKDef.genmTaxProcFl.DenUti) & " THEN  ")
                 strSQL.AppendLine(" SB.TANKA_ZEIOFF  ")
                 strSQL.AppendLine(" ELSE ")
                 strSQL.AppendLine(" SB.TANKA  ")
@@ -708,7 +708,7 @@ Partial Module MDL_BI01_001
                 strSQL.AppendLine("WHERE")
 
                 ' Limits the price update to last-purchase-cost items.
-                strSQL.AppendLine(" WK1.TANA_HOU = " & CInt(enmTanaHou.SaisyuSir) & " AND")
+                strSQL.AppendLine(" WK1.TANA_HOU = " & 1 & " AND")
 
                 strSQL.AppendLine(" WK1.TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND WK1.SETL_YMD = '" & Replace(PI_KET_YMD, "'", "''") & "' AND WK1.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 

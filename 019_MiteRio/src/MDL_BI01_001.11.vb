@@ -49,9 +49,9 @@ Partial Module MDL_BI01_001
             strSQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND ")
             strSQL.AppendLine(" SH.KAISYA_CD = SB.KAISYA_CD ")
             strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            ' Only lines whose slip class has TANKA_UPD_FL equal to genmDenkuClTanka.Sts_Ari count
+            ' Only lines whose slip class has TANKA_UPD_FL equal to genmTankaUpdFl.Kousin count
             ' toward the last purchase date.
-            strSQL.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmDenkuClTanka.Sts_Ari & " AND")
+            strSQL.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmTankaUpdFl.Kousin & " AND")
             strSQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND ")
             strSQL.AppendLine(" DN.KAISYA_CD = SB.KAISYA_CD ")
             strSQL.AppendLine(" INNER JOIN WBI01_ZAIKO_1 AS WK ON ")
@@ -151,7 +151,7 @@ Partial Module MDL_BI01_001
             strSQL.AppendLine(" UH.DATA_NO = UB.DATA_NO AND ")
             strSQL.AppendLine(" UH.KAISYA_CD = UB.KAISYA_CD ")
             strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            strSQL.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmDenkuClTanka.Sts_Ari & " AND")
+            strSQL.AppendLine(" DN.TANKA_UPD_FL = " & FKDef.genmTankaUpdFl.Kousin & " AND")
             strSQL.AppendLine(" DN.DENKU_CD = UB.DENKU_CD AND ")
             strSQL.AppendLine(" DN.KAISYA_CD = UB.KAISYA_CD ")
             strSQL.AppendLine(" INNER JOIN WBI01_ZAIKO_1 AS WK ON ")
@@ -251,7 +251,7 @@ Partial Module MDL_BI01_001
             strSQL.AppendLine(" INNER JOIN WBI01_ZAIKO_1 AS WK ON ")
             ' Only moving-average rows are accumulated; rows under other valuation methods keep
             ' whatever AVG_RUI_* values they already hold.
-            strSQL.AppendLine(" WK.TANA_HOU = " & FK_TANA_HOU.移動平均法 & " AND")
+            strSQL.AppendLine(" WK.TANA_HOU = " & 2 & " AND")
             strSQL.AppendLine(" WK.SOUKO_CD = SHR.SOUKO_CD AND ")
             strSQL.AppendLine(" WK.HIN_CD = SHR.HIN_CD AND ")
             strSQL.AppendLine(" WK.TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND WK.SETL_YMD = '" & Replace(PI_KET_YMD, "'", "''") & "' AND WK.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
@@ -345,11 +345,11 @@ Partial Module MDL_BI01_001
             ' Each branch rounds to gKetaTANKA_SYOSU_CALC decimals, chosen per row by KNG_HSU_FL.
             strSQL.AppendLine("CASE KNG_HSU_FL")
 
-            strSQL.AppendLine(" WHEN " & FKDef.genmKngHsuFl.Truncate & " THEN")
+            strSQL.AppendLine(" WHEN " & FKDef.genmKngHsuFl.Up & " THEN")
             ' Moves the magnitude up to the next step and restores the sign. With 2 decimals,
             ' 12.341 gives 12.35 and -12.341 gives -12.35.
             strSQL.AppendLine(" (CEILING(ABS(" & strSQL_TANKA_SOTO_WK & ") * POWER(10, " & gKetaTANKA_SYOSU_CALC & ")) / POWER(10, " & gKetaTANKA_SYOSU_CALC & ") * SIGN(" & strSQL_TANKA_SOTO_WK & "))")
-            strSQL.AppendLine(" WHEN " & FKDef.genmKngHsuFl.Roundup & " THEN")
+            strSQL.AppendLine(" WHEN " & FKDef.genmKngHsuFl.UpDown & " THEN")
             ' ROUND with a third argument of 0 rounds half away from zero: 12.345 gives 12.35.
             strSQL.AppendLine(" ROUND((" & strSQL_TANKA_SOTO_WK & "), " & gKetaTANKA_SYOSU_CALC & ", 0)")
             strSQL.AppendLine(" ELSE")
@@ -362,7 +362,7 @@ Partial Module MDL_BI01_001
             strSQL.AppendLine(") ")
             strSQL.AppendLine("WHERE")
             ' Depends on AVG_RUI_* from chkZai_FncMakeWk1_AvgRuikei, so that step must run first.
-            strSQL.AppendLine(" TANA_HOU = " & FK_TANA_HOU.移動平均法 & " AND")
+            strSQL.AppendLine(" TANA_HOU = " & 2 & " AND")
             strSQL.AppendLine(" TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND SETL_YMD = '" & Replace(PI_KET_YMD, "'", "''") & "' AND KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
 
@@ -386,7 +386,7 @@ Partial Module MDL_BI01_001
                 strSQL.AppendLine(" AVG_CASE_TANKA = AVG_TANKA * HIRI_SUR ")
 
                 strSQL.AppendLine("WHERE")
-                strSQL.AppendLine(" TANA_HOU = " & FK_TANA_HOU.移動平均法 & " AND")
+                strSQL.AppendLine(" TANA_HOU = " & 2 & " AND")
                 strSQL.AppendLine(" TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
                 If gcnnMain.RunSql(strSQL.ToString(), 0) <> Com01Def.Com01Err.Ok Then
@@ -443,14 +443,14 @@ Partial Module MDL_BI01_001
             ' A zero price under the last-purchase or moving-average method falls back to
             ' HGEN_TNK_NUKI. Any unlisted TANA_HOU value gets 0.
             strSQL.AppendLine("CASE TANA_HOU")
-            strSQL.AppendLine(" WHEN " & FK_TANA_HOU.出荷原単価法 & " THEN HGEN_TNK_NUKI")
-            strSQL.AppendLine(" WHEN " & FK_TANA_HOU.出荷原価法 & " THEN (")
+            strSQL.AppendLine(" WHEN " & FKDef.genmTanaHou.StandardCost & " THEN HGEN_TNK_NUKI")
+            strSQL.AppendLine(" WHEN " & 1 & " THEN (")
             strSQL.AppendLine("CASE LSR_TANKA")
             strSQL.AppendLine(" WHEN 0 THEN HGEN_TNK_NUKI")
             strSQL.AppendLine(" ELSE LSR_TANKA ")
             strSQL.AppendLine("END")
             strSQL.AppendLine(" )")
-            strSQL.AppendLine(" WHEN " & FK_TANA_HOU.移動平均法 & " THEN (")
+            strSQL.AppendLine(" WHEN " & 2 & " THEN (")
             ' A NULL AVG_TANKA does not match WHEN 0 and is carried through as NULL.
             strSQL.AppendLine("CASE AVG_TANKA")
 
@@ -468,14 +468,14 @@ Partial Module MDL_BI01_001
             strSQL.AppendLine(",")
             strSQL.AppendLine(" CASE_TANKA = (")
             strSQL.AppendLine("CASE TANA_HOU")
-            strSQL.AppendLine(" WHEN " & FK_TANA_HOU.出荷原単価法 & " THEN HGEN_CASE_TNK_NUKI")
-            strSQL.AppendLine(" WHEN " & FK_TANA_HOU.出荷原価法 & " THEN (")
+            strSQL.AppendLine(" WHEN " & FKDef.genmTanaHou.StandardCost & " THEN HGEN_CASE_TNK_NUKI")
+            strSQL.AppendLine(" WHEN " & 1 & " THEN (")
             strSQL.AppendLine("CASE LSR_CASE_TANKA")
             strSQL.AppendLine(" WHEN 0 THEN HGEN_CASE_TNK_NUKI")
             strSQL.AppendLine(" ELSE LSR_CASE_TANKA ")
             strSQL.AppendLine("END")
             strSQL.AppendLine(" )")
-            strSQL.AppendLine(" WHEN " & FK_TANA_HOU.移動平均法 & " THEN (")
+            strSQL.AppendLine(" WHEN " & 2 & " THEN (")
             strSQL.AppendLine("CASE AVG_CASE_TANKA")
             strSQL.AppendLine(" WHEN 0 THEN HGEN_CASE_TNK_NUKI")
             strSQL.AppendLine(" ELSE AVG_CASE_TANKA ")

@@ -262,7 +262,7 @@ Partial Module MDL_BI01_001
                 Exit Try
             End If
 
-            chkKai_GetData = Com01Def.GSI_OK
+            chkKai_GetData = 0
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message shows the exception text followed by the
@@ -333,7 +333,7 @@ Partial Module MDL_BI01_001
                 End If
             End If
 
-            chkZai_GetData = Com01Def.GSI_OK
+            chkZai_GetData = 0
 
         Catch ex As Exception
             With New System.Diagnostics.StackTrace().GetFrame(0)

@@ -199,7 +199,7 @@ Partial Public Class FRM_D45_001
                 txtTokskNm2.Modified = False
 
                 ' 契約請求形態
-                If .KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiHouki Then
+                If .KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri Then
                     radKykUriType_TeikiUri.Checked = True
                 Else
                     radKykUriType_MaeSeiq.Checked = True

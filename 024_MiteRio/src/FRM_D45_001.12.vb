@@ -685,10 +685,10 @@ EndSub:
         Dim decKin As Decimal = 0
 
         Try
-            ' Only Normal contracts multiply by the period count; every other type ignores
-            ' PI_Kaisu. Example: 10 × 1500 × 12 periods = 180000 for Normal, and 15000 otherwise.
+            ' Only TeikiUri contracts multiply by the period count; every other type ignores
+            ' PI_Kaisu. Example: 10 × 1500 × 12 periods = 180000 for TeikiUri, and 15000 otherwise.
             Select Case m_Target.KYK_URI_TYPE_FL
-                Case FKDef.genmKykUriTypeFl.Normal
+                Case FKDef.genmKykUriTypeFl.TeikiUri
                     decKin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka * PI_Kaisu, 0, PI_KngHsuFl, True)
 
                 Case Else

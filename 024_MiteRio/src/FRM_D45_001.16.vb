@@ -419,7 +419,7 @@ Ext:
             recTable = New DataSet
 
             Com01Err = FK01.gcnnMain.ExecuteAdapter(strSql, recTable, "")
-            If Com01Err <> Com01Def.Com01Err.Suc Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 If Com01Err = Com01Def.Com01Err.Inv Then
                     funcRet = 15
                     GoTo Ext

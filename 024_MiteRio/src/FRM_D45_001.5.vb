@@ -457,11 +457,11 @@ Partial Public Class FRM_D45_001
                 ' before it is stored.
                 clsKykBd.URI_YMD = Com06.Com06_99toDD(strYMD)
                 clsKykBd.YOTEI_SUR = txtSur.Value
-                ' Jidou prices each row per unit: quantity times unit price, rounded by
+                ' TeikiUri prices each row per unit: quantity times unit price, rounded by
                 ' AutoCalc_Kin using the customer's KNG_HSU_FL, with the product's warehouse.
                 ' Every other type splits txtKin and txtGenZeioff evenly over the months.
                 Select Case m_Target.KYK_URI_TYPE_FL
-                    Case FKDef.genmKykUriTypeFl.Jidou          '売上ｾｯﾄ自動
+                    Case FKDef.genmKykUriTypeFl.TeikiUri          '売上ｾｯﾄ自動
                         clsKykBd.YOTEI_TANKA = txtTanka.Value
                         Call AutoCalc_Kin(txtSur.Value, clsKykBd.YOTEI_TANKA, m_Toksk.KNG_HSU_FL, clsKykBd.YOTEI_KIN)
                         clsKykBd.YOTEI_GENTANKA = txtGentanka.Value

@@ -278,7 +278,7 @@ SetSpdInfo_EndPath:
             dstMst = New DataSet
             typErr = gcnnMain.ExecuteAdapter(strSelect, dstMst, "")
             Select Case typErr
-                Case Com01Def.Com01Err.Nomal
+                Case Com01Def.Com01Err.Ok
                     ' 処理なし
 
                 Case Com01Def.Com01Err.Inv
@@ -300,7 +300,7 @@ SetSpdInfo_EndPath:
                     dstMst = New DataSet
                     typErr = gcnnMain.ExecuteAdapter(strSelect, dstMst, "")
                     Select Case typErr
-                        Case Com01Def.Com01Err.Nomal
+                        Case Com01Def.Com01Err.Ok
                             ' 処理なし
 
                         Case Com01Def.Com01Err.Inv

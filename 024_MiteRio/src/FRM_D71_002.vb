@@ -92,12 +92,12 @@ Public Class FRM_D71_002
             SetNrmCtlProperty()         ' 通常コントロールのプロパティ設定
             ' Start-up stops at the first failed initialisation, and the Finally below then
             ' disables the dialog.
-            If SetShortcutsAll(strErrMsg) <> C_OK Then     ' ショートカット設定
+            If SetShortcutsAll(strErrMsg) <> RTN_OK Then     ' ショートカット設定
                 Exit Try
             End If
 
             ' Spread初期設定
-            If SpdInitialize(strErrMsg) <> C_OK Then
+            If SpdInitialize(strErrMsg) <> RTN_OK Then
                 Exit Try
             End If
             '初期処理　END
@@ -498,7 +498,7 @@ Public Class FRM_D71_002
 
             ' The exclusion list is empty, so every shortcut is registered.
             CtlDef.SetShortcuts(Me, GcShortcut1, noSetKeyAry.ToArray, True)
-            nFncRtn = C_OK
+            nFncRtn = RTN_OK
 
         Catch ex As Exception
             Dim stTrace As New StackTrace(0)
@@ -565,7 +565,7 @@ Public Class FRM_D71_002
 
             End With
 
-            nFncRtn = C_OK
+            nFncRtn = RTN_OK
 
         Catch ex As Exception
             Dim stTrace As New StackTrace(0)
@@ -593,7 +593,7 @@ Public Class FRM_D71_002
                     If .Visible = True Then
                         ' Saved widths below C_DISPCOL_WIDTH_MIN are ignored and the designer
                         ' width is kept.
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(i, colIdx).ToString, strBufData) = C_OK AndAlso
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(i, colIdx).ToString, strBufData) = RTN_OK AndAlso
                             IsNumeric(strBufData) AndAlso
                             CInt(strBufData) >= C_DISPCOL_WIDTH_MIN Then
 
@@ -681,7 +681,7 @@ Public Class FRM_D71_002
     ''' </summary>
     ''' <param name="PO_ErrMsg">[out]エラーメッセージ</param>
     ''' <param name="PO_FocusCtl">エラー時フォーカスセットコントロール格納バッファ</param>
-    ''' <returns>C_OK:エラーなし、C_ERROR_BACK_INPUT_ERR:入力エラー、C_ERROR_BACK_SYS_ERR_START以降:システムエラー</returns>
+    ''' <returns>RTN_OK:エラーなし、C_ERROR_BACK_INPUT_ERR:入力エラー、C_ERROR_BACK_SYS_ERR_START以降:システムエラー</returns>
     ''' <remarks></remarks>
     Private Function ErrCheck_Joken(ByRef PO_FocusCtl As Control, ByRef PO_ErrMsg As String) As Integer
         Dim nFncRtn As Integer = -255
@@ -706,7 +706,7 @@ Public Class FRM_D71_002
                 Exit Try
             End If
 
-            nFncRtn = C_OK
+            nFncRtn = RTN_OK
 
         Catch ex As Exception
             Dim stTrace As New StackTrace(0)
@@ -731,15 +731,15 @@ Public Class FRM_D71_002
             spd1_Main.RowCount = 0
 
             '入力チェック ----------------------------------------
-            If ErrCheck_Joken(ctlFocus, strErrMsg) <> C_OK Then
+            If ErrCheck_Joken(ctlFocus, strErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
             'SQL文作成 ----------------------------------------
-            If MakeSqlRead(m_sSql, strErrMsg) <> C_OK Then
+            If MakeSqlRead(m_sSql, strErrMsg) <> RTN_OK Then
                 Exit Try
             End If
-            If MakeSqlRead_Mae(m_sSql_Mae, strErrMsg) <> C_OK Then
+            If MakeSqlRead_Mae(m_sSql_Mae, strErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
@@ -979,7 +979,7 @@ Public Class FRM_D71_002
 
             PO_Sql = sbSql.ToString
 
-            nFncRtn = C_OK
+            nFncRtn = RTN_OK
 
         Catch ex As Exception
             Dim stTrace As New StackTrace(0)
@@ -1077,7 +1077,7 @@ Public Class FRM_D71_002
 
             PO_Sql = sbSql.ToString
 
-            nFncRtn = C_OK
+            nFncRtn = RTN_OK
 
         Catch ex As Exception
             Dim stTrace As New StackTrace(0)

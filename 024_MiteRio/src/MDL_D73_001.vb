@@ -906,7 +906,7 @@ Module MDL_D73_001
 
             iRet = MDL_FK14.FK14_SetKazeiInfo(m_Kazei, PO_ErrMsg)
             If iRet <> RTN_OK Then
-                If iRet = RTN_ERR_NOEXISTS Then
+                If iRet = RTN_INV Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & _
                                 "（課税区分マスタのデータが空です。）"
                 End If
@@ -964,7 +964,7 @@ Module MDL_D73_001
                     '入金する得意先を取得
                     iRet = m_clsToksk.GetOneToksk(CStr(dr("TOKSK_CD")).Trim, PO_ErrMsg, defFindSiyoKbn.All)
                     If iRet <> RTN_OK Then
-                        If iRet = RTN_ERR_NOEXISTS Then
+                        If iRet = RTN_INV Then
                             PO_ErrMsg = "得意先マスタに得意先ﾃﾞｰﾀが見つかりませんでした。（得意先コード=" & CStr(dr("TOKSK_CD")) & "）"
                         End If
                         Exit Function
@@ -974,7 +974,7 @@ Module MDL_D73_001
                         '前受請求大金計上ありの場合の処理
                         iRet = Read_MaeUri_D11(m_clsToksk.myData.CD, CStr(dr("FURI_YMD")), PO_ErrMsg)
                         ' RTN_OK from Read_MaeUri_D11 means a matching sales slip exists, and that
-                        ' blocks the whole import. RTN_ERR_NOEXISTS lets this row continue.
+                        ' blocks the whole import. RTN_INV lets this row continue.
                         If iRet < RTN_OK Then
                             Exit Function
                         ElseIf iRet = RTN_OK Then
@@ -1385,7 +1385,7 @@ Module MDL_D73_001
             ' result is an error.
             If iRet <> RTN_OK Then
                 If iRet = Com01Err.Inv Then
-                    Return RTN_ERR_NOEXISTS
+                    Return RTN_INV
                 Else
                     PO_ErrMsg = "前受請求の売上データの読み込みに失敗しました。"
                     Exit Function

@@ -251,13 +251,13 @@ Partial Public Class FRM_FK02_001
                 '両方にチェックがある場合は条件指定無し
             ElseIf chkGaikoku_No.Checked = True Then
                 '日本人のみ条件の場合
-                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(Com01Def.Com02_Flag_FLG.OFF, String) & ") "
+                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(FKDef.genmGaikokuFl.Uti, String) & ") "
             ElseIf chkGaikoku_Yes.Checked = True Then
                 '外国人のみ条件の場合
-                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(Com01Def.Com02_Flag_FLG.ON, String) & ") "
+                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(FKDef.genmGaikokuFl.Soto, String) & ") "
             Else
-                ' With both boxes cleared the filter compares against -1, which is neither the OFF
-                ' nor the ON flag, so rows carrying either flag are excluded rather than every row
+                ' With both boxes cleared the filter compares against -1, which is neither the Uti
+                ' nor the Soto flag, so rows carrying either flag are excluded rather than every row
                 ' being shown.
                 strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = -1) "
             End If
@@ -377,10 +377,10 @@ Partial Public Class FRM_FK02_001
                 '両方にチェックがある場合は条件指定無し
             ElseIf chkGaikoku_No.Checked = True Then
                 '日本人のみ条件の場合
-                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(Com01Def.Com02_Flag_FLG.OFF, String) & ") "
+                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(FKDef.genmGaikokuFl.Uti, String) & ") "
             ElseIf chkGaikoku_Yes.Checked = True Then
                 '外国人のみ条件の場合
-                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(Com01Def.Com02_Flag_FLG.ON, String) & ") "
+                strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = " & CType(FKDef.genmGaikokuFl.Soto, String) & ") "
             Else
                 strSql_Wk = strSql_Wk & " AND (TK.GAIKOKU_FL = -1) "
             End If

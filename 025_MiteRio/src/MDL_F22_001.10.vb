@@ -124,18 +124,18 @@ Partial Module MDL_F22_001
             strSQL += "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays intact.
             strSQL += "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL += "   BSM.TENKI_KBN = " & genmTenkiKbn.Uriage & ") "
+            strSQL += "   BSM.TENKI_KBN = " & 3 & ") "
             strSQL += "WHERE "
-            strSQL += " SW.KEIJO_FL = " & genmKeijoFl.Keijyou & " AND "
-            ' Rows whose tax handling is HKazei or HHutuu and whose ZEIDEN_FL is Atari are left
+            strSQL += " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
+            ' Rows whose tax handling is DenSoto or DenMeisaiSoto and whose ZEIDEN_FL is ZeiLine are left
             ' out.
-            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.HKazei & ", " & genmTaxProcFl.HHutuu & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.Atari & ") AND "
-            ' 赤伝 takes every row except DenSakuJyo with sums negated; 逆伝 takes only DenSakuJyo
+            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND "
+            ' 赤伝 takes every row except DATA_KBN 0 with sums negated; 逆伝 takes only DATA_KBN 0
             ' rows with sums as stored.
             If PI_IsAkaTenki = True Then
-                strSQL += " SW.DATA_KBN <> " & genmDenpyoKbn.DenSakuJyo & " "
+                strSQL += " SW.DATA_KBN <> " & 0 & " "
             Else
-                strSQL += " SW.DATA_KBN = " & genmDenpyoKbn.DenSakuJyo & " "
+                strSQL += " SW.DATA_KBN = " & 0 & " "
             End If
             strSQL += "GROUP BY "
             strSQL += " SW.TOKSK_CD, "
@@ -217,7 +217,7 @@ Partial Module MDL_F22_001
                     IsTotalDen = True
                     'グルーピングキーが異なるとき
                     With strGrpKey
-                        .DATA_NO = genmDenpyoKbn.Keijyou
+                        .DATA_NO = 0
                         .DEN_NO = C_DEN_NO_TOTAL
                         ' Every entry is dated with the end of the period.
                         .DEN_YMD = g_sDenYmdTo.Trim
@@ -270,7 +270,7 @@ Partial Module MDL_F22_001
 
                     .KARI_KMK = rst("KARI_KMK")
                     '借方補助科目
-                    If (CInt(rst("C82_KARI_HJO_FL")) = genmHjoKmkSetFl.Atai) Then
+                    If (CInt(rst("C82_KARI_HJO_FL")) = 1) Then
                         ' Right-aligns to four characters, e.g. "12" becomes "  12"; longer values
                         ' are not cut.
                         .KARI_HJO = strGrpKey.TORISK_BUGYO_HJO.Trim.PadLeft(4)
@@ -279,7 +279,7 @@ Partial Module MDL_F22_001
                     End If
                     '借方部門
                     If (gunySIWAKE_BMN = genmSiwakeBmn.Ari) Then
-                        If (CInt(rst("C82_KARI_BMN_FL")) = genmBmnSetFl.Atai) Then
+                        If (CInt(rst("C82_KARI_BMN_FL")) = 1) Then
                             .KARI_BMN = strGrpKey.BUKA_BUGYO_BMN.Trim.PadLeft(4)
                         Else
                             .KARI_BMN = rst("C82_KARI_BMN")
@@ -298,14 +298,14 @@ Partial Module MDL_F22_001
                     .KASI_KMK = rst("KASI_KMK")
 
                     '貸方補助科目
-                    If (CInt(rst("C82_KASI_HJO_FL")) = genmHjoKmkSetFl.Atai) Then
+                    If (CInt(rst("C82_KASI_HJO_FL")) = 1) Then
                         .KASI_HJO = strGrpKey.TORISK_BUGYO_HJO.Trim.PadLeft(4)
                     Else
                         .KASI_HJO = rst("C82_KASI_HJO")
                     End If
                     '貸方部門
                     If (gunySIWAKE_BMN = genmSiwakeBmn.Ari) Then
-                        If (CInt(rst("C82_KASI_BMN_FL")) = genmBmnSetFl.Atai) Then
+                        If (CInt(rst("C82_KASI_BMN_FL")) = 1) Then
                             .KASI_BMN = strGrpKey.BUKA_BUGYO_BMN.Trim.PadLeft(4)
                         Else
                             .KASI_BMN = rst("C82_KASI_BMN")

@@ -92,8 +92,8 @@ Partial Module MDL_F22_001
             '部門V7 07.10.15 ADD E N D -------------------------
 
             If PI_IsAkaTenki = True Then
-                ' The reversal pass negates every sum and takes the non-Zenki rows; the normal
-                ' pass keeps Zenki rows with their signs unchanged.
+                ' The reversal pass negates every sum and takes DATA_KBN other than 0; the normal
+                ' pass keeps DATA_KBN 0 rows with their signs unchanged.
                 strSQL += " SUM(SW.KIN) * -1 AS KIN, "
                 strSQL += " SUM(SW.ZEIOFF) * -1 AS ZEIOFF, "
                 strSQL += " SUM(SW.ZEI) * -1 AS ZEI, "
@@ -119,15 +119,15 @@ Partial Module MDL_F22_001
             '部門V7 07.10.15 ADD E N D -------------------------
             strSQL += "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             strSQL += "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL += "   BSM.TENKI_KBN = " & genmTenkiKbn.Sapuri & ") "
+            strSQL += "   BSM.TENKI_KBN = " & 4 & ") "
             strSQL += "WHERE "
-            strSQL += " SW.KEIJO_FL = " & genmKeijoFlag.keiKonkai & " AND "
-            ' Detail tax rows whose tax flag is Uchiire or Uchiwake are left out of the totals.
-            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.Uchiire & ", " & genmTaxProcFl.Uchiwake & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.Syousai & ") AND "
+            strSQL += " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
+            ' Detail tax rows whose tax flag is DenSoto or DenMeisaiSoto are left out of the totals.
+            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                strSQL += " SW.DATA_KBN <> " & genmDataKbn.Zenki & " "
+                strSQL += " SW.DATA_KBN <> " & 0 & " "
             Else
-                strSQL += " SW.DATA_KBN = " & genmDataKbn.Zenki & " "
+                strSQL += " SW.DATA_KBN = " & 0 & " "
             End If
             strSQL += "GROUP BY "
             ' GROUP BY must list the same non-aggregated columns as the SELECT. The department is
@@ -273,7 +273,7 @@ Partial Module MDL_F22_001
                     .KARI_HJO = Space(4)
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         '科目登録の部門フラグがありならば仕訳行の部門を採用し、それ以外は科目登録の値を採用する
-                        If CInt(CurrentRow("C82_KARI_BMN_FL")) = genmHojoFl.tki_Ari Then
+                        If CInt(CurrentRow("C82_KARI_BMN_FL")) = 1 Then
                             ' Right-aligns the row's department to four characters, e.g. "12"
                             ' becomes "  12". PadLeft does not cut longer values.
                             .KARI_BMN = keyBuf.BUKA_BUGYO_BMN.Trim.PadLeft(4)  '科目登録で部門ありになっていた場合
@@ -298,7 +298,7 @@ Partial Module MDL_F22_001
                     .KASI_HJO = Space(4)
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         '科目登録の部門フラグがありならば仕訳行の部門を採用し、それ以外は科目登録の値を採用する
-                        If CInt(CurrentRow("C82_KASI_BMN_FL")) = genmHojoFl.tki_Ari Then
+                        If CInt(CurrentRow("C82_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = keyBuf.BUKA_BUGYO_BMN.Trim.PadLeft(4)  '科目登録で部門ありになっていた場合
                         Else
                             .KASI_BMN = CStr(CurrentRow("C82_KASI_BMN"))

@@ -92,20 +92,20 @@ Partial Module MDL_F22_001
             ' Single quotes in the company code are doubled so the value can sit inside the SQL
             ' string literal.
             wSQL += "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            wSQL += "   BSM.TENKI_KBN = " & genmTenkiKbn.Sir & ") "
+            wSQL += "   BSM.TENKI_KBN = " & 2 & ") "
             wSQL += "WHERE "
-            ' Only unposted rows are read, and tax slips already created by consumption tax or
+            ' Only posted rows are read, and tax slips already created by consumption tax or
             ' combined-method processing are excluded.
-            wSQL += " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " AND "
+            wSQL += " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             '消費税転記済み
-            wSQL += " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.ShouhizeiSakusei & ", " & FKDef.genmTaxProcFl.GassanhouSakusei & ") AND " _
-                       & "SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Ari & ") AND "
+            wSQL += " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND " _
+                       & "SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             '赤黒データ区分
             If (PI_IsAkaTenki = True) Then
-                ' Any DATA_KBN other than Kari counts as red.
-                wSQL += " SW.DATA_KBN <> " & genmDataKbn.Kari & " "                          '赤データのみ抽出
+                ' Any DATA_KBN other than 0 counts as red.
+                wSQL += " SW.DATA_KBN <> " & 0 & " "                          '赤データのみ抽出
             Else
-                wSQL += " SW.DATA_KBN = " & genmDataKbn.Kari & " "                           '黒データのみ抽出
+                wSQL += " SW.DATA_KBN = " & 0 & " "                           '黒データのみ抽出
             End If
             wSQL += "GROUP BY "
             wSQL += " SW.DEN_YMD, "

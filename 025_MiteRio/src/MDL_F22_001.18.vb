@@ -119,19 +119,19 @@ Partial Module MDL_F22_001
             sSQL = sSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so the value stays one string literal.
             sSQL = sSQL & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sSQL = sSQL & "   BSM.TENKI_KBN = " & genmTenkiKbn.Kesanki & ") "
+            sSQL = sSQL & "   BSM.TENKI_KBN = " & 3 & ") "
             sSQL = sSQL & "WHERE "
-            sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijyoFl.Kesanki & " AND "
-            ' Rows whose tax is handled per tax voucher are skipped when TAX_PROC_FL is Ari or
-            ' Nothing.
-            sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.Ari & ", " & genmTaxProcFl.Nothing & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.Ari & ") AND "
+            sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
+            ' Rows whose tax is handled per tax voucher are skipped when TAX_PROC_FL is DenSoto or
+            ' DenMeisaiSoto.
+            sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND "
 
             ' A reversal takes every data kind except the one the normal pass takes, so the two
             ' passes never read the same rows.
             If PI_IsAkaTenki = True Then
-                sSQL = sSQL & " SW.DATA_KBN <> " & genmDataKbn.Zenki_Sir_Uri & " "
+                sSQL = sSQL & " SW.DATA_KBN <> " & 0 & " "
             Else
-                sSQL = sSQL & " SW.DATA_KBN = " & genmDataKbn.Zenki_Sir_Uri & " "
+                sSQL = sSQL & " SW.DATA_KBN = " & 0 & " "
             End If
 
             sSQL = sSQL & "GROUP BY "

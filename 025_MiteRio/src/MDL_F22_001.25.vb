@@ -152,10 +152,10 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
             strSQL = strSQL & "WHERE "
-            ' Only work rows already transferred or marked TensoMaeUpdate, and whose KEIJO_FL is
-            ' Zumi, mark their history.
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.enmTensoFl.Zumi & ", " & FKDef.enmTensoFl.TensoMaeUpdate & ") AND "
-            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.enmKeijoFl.Zumi & " AND "
+            ' Only work rows already transferred or with TENSO_FL 2, and whose KEIJO_FL is
+            ' Sumi, mark their history.
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Sumi & ", " & 2 & ") AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             'SQLを実行
@@ -192,7 +192,7 @@ Partial Module MDL_F22_001
 
     End Function
     ''' <summary>
-    ''' Resets TENSO_FL to HenkouAfter_Off on live purchase headers. The join also matches MNT_YMD,
+    ''' Resets TENSO_FL to Mi on live purchase headers. The join also matches MNT_YMD,
     ''' so only the exact version in the work table is touched.
     ''' </summary>
     Private Function Update_D31_SIR_HD_All_Off( _
@@ -207,7 +207,7 @@ Partial Module MDL_F22_001
 
         Try
             PO_ErrMsg = ""
-            CNT_TENSO = FKDef.enmTensoFl.HenkouAfter_Off  '0
+            CNT_TENSO = FKDef.genmTensoFl.Mi
 
             strSQL = ""
             strSQL = strSQL & "UPDATE D31_SIR_HD "
@@ -221,11 +221,11 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   SH.DATA_NO = SW.DATA_NO AND "
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
             strSQL = strSQL & "WHERE"
-            ' Restricted to live data (Jituyo), to rows marked TensoMaeUpdate, and to KEIJO_FL
-            ' Miharai.
-            strSQL = strSQL & " SW.DATA_KBN = " & FKDef.enmDataKbn.Jituyo & " AND "
-            strSQL = strSQL & " SW.TENSO_FL = " & FKDef.enmTensoFl.TensoMaeUpdate & " AND "
-            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.enmKeijoFl.Miharai & " AND "
+            ' Restricted to live data (DATA_KBN 0), to TENSO_FL 2, and to KEIJO_FL
+            ' Mi.
+            strSQL = strSQL & " SW.DATA_KBN = " & 0 & " AND "
+            strSQL = strSQL & " SW.TENSO_FL = " & 2 & " AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             'SQLを実行
@@ -289,8 +289,8 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   SH.DATA_NO = SW.DATA_NO AND "
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
             strSQL = strSQL & "WHERE"
-            strSQL = strSQL & " SW.DATA_KBN = " & FKDef.enmDataKbn.Jituyo & " AND "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.enmTensoFl.Zumi & ", " & FKDef.enmTensoFl.TensoMaeUpdate & ") AND "
+            strSQL = strSQL & " SW.DATA_KBN = " & 0 & " AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Sumi & ", " & 2 & ") AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             'SQLを実行
@@ -353,7 +353,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.enmTensoFl.Zumi & ", " & FKDef.enmTensoFl.TensoMaeUpdate & ") AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Sumi & ", " & 2 & ") AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             'SQLを実行

@@ -70,10 +70,10 @@ Partial Module MDL_F22_001
                 sSql = sSql + "FROM "
                 sSql = sSql + " WF22_SIWAKE_SHA AS SW "
                 sSql = sSql + "WHERE "
-                ' Only Hondata rows written with LOG_FL = Shori are reversed. DISTINCT makes each
+                ' Only Hondata rows written with LOG_FL = Init are reversed. DISTINCT makes each
                 ' DATA_NO get looked up and reversed once, however many rows it has in the work
                 ' table.
-                sSql = sSql + " SW.LOG_FL = " & enmLogFl.Shori & " AND "
+                sSql = sSql + " SW.LOG_FL = " & genmLogKbn.Init & " AND "
                 sSql = sSql + " SW.TENSO_FL = " & 2 & " AND "
                 sSql = sSql + " SW.DATA_KBN = " & enmDataKbn.Hondata & " "
 
@@ -131,7 +131,7 @@ Partial Module MDL_F22_001
                 sSql = sSql + "WHERE "
                 ' Step 3 reads cancellations straight from the payment history header for this
                 ' company, not from the work table.
-                sSql = sSql + " SHL.LOG_FL = " & enmLogFl.Torikesi & " AND "
+                sSql = sSql + " SHL.LOG_FL = " & genmLogKbn.Delete & " AND "
                 sSql = sSql + " SHL.TENSO_FL = " & 2 & " AND "
                 sSql = sSql + " SHL.KAISYA_CD = '" + Replace(gstrKaiCd, "'", "''") + "' "
                 '■５：支払計上取消
@@ -226,8 +226,8 @@ Partial Module MDL_F22_001
             sSql = sSql + " DR11_URI_HD_LOG AS UHL "
             sSql = sSql + "WHERE "
             sSql = sSql + " UHL.DATA_NO = " & PI_DataNo & " AND "
-            sSql = sSql + " UHL.TENSO_FL = " & enmTensoFl.Sumi & " AND "
-            sSql = sSql + " UHL.KEIJO_FL = " & enmKeijoFl.Sumi & " AND "
+            sSql = sSql + " UHL.TENSO_FL = " & genmTensoFl.Sumi & " AND "
+            sSql = sSql + " UHL.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             sSql = sSql + " UHL.KAISYA_CD = '" + Replace(gstrKaiCd, "'", "''") + "' "
             sSql = sSql + "ORDER BY "
             sSql = sSql + " UHL.MNT_YMD DESC "
@@ -295,7 +295,7 @@ Partial Module MDL_F22_001
             sSql = sSql + " DR71_NYUKN_HD_LOG AS NHL "
             sSql = sSql + "WHERE "
             sSql = sSql + " NHL.DATA_NO = " & PI_DataNo & " AND "
-            sSql = sSql + " NHL.TENSO_FL = " & enmTensoFl.Sumi & " AND "
+            sSql = sSql + " NHL.TENSO_FL = " & genmTensoFl.Sumi & " AND "
             sSql = sSql + " NHL.KAISYA_CD = '" + Replace(gstrKaiCd, "'", "''") + "' "
             sSql = sSql + "ORDER BY "
             sSql = sSql + " NHL.MNT_YMD DESC "
@@ -362,8 +362,8 @@ Partial Module MDL_F22_001
             sSql = sSql + " DR31_SIR_HD_LOG AS SHL "
             sSql = sSql + "WHERE "
             sSql = sSql + " SHL.DATA_NO = " & PI_DataNo & " AND "
-            sSql = sSql + " SHL.TENSO_FL = " & enmTensoFl.Sumi & " AND "
-            sSql = sSql + " SHL.KEIJO_FL = " & enmKeijoFl.Sumi & " AND "
+            sSql = sSql + " SHL.TENSO_FL = " & genmTensoFl.Sumi & " AND "
+            sSql = sSql + " SHL.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             sSql = sSql + " SHL.KAISYA_CD = '" + Replace(gstrKaiCd, "'", "''") + "' "
             sSql = sSql + "ORDER BY "
             sSql = sSql + " SHL.MNT_YMD DESC "
@@ -430,7 +430,7 @@ Partial Module MDL_F22_001
             sSql = sSql + " DR81_SHA_HD_LOG AS SHL "
             sSql = sSql + "WHERE "
             sSql = sSql + " SHL.DATA_NO = " & PI_DataNo & " AND "
-            sSql = sSql + " SHL.TENSO_FL = " & enmTensoFl.Sumi & " AND "
+            sSql = sSql + " SHL.TENSO_FL = " & genmTensoFl.Sumi & " AND "
             sSql = sSql + " SHL.KAISYA_CD = '" + Replace(gstrKaiCd, "'", "''") + "' "
             sSql = sSql + "ORDER BY "
             sSql = sSql + " SHL.MNT_YMD DESC "
@@ -528,7 +528,7 @@ Partial Module MDL_F22_001
             sSql = sSql + " KASI_KMK "
             sSql = sSql + ") "
             sSql = sSql + "SELECT "
-            ' Every row inserted here gets DATA_KBN Hondata and LOG_FL Shori, the same pair
+            ' Every row inserted here gets DATA_KBN Hondata and LOG_FL Init, the same pair
             ' MakeWkData_Sha selects on in the payment work table.
             sSql = sSql + " " & enmDataKbn.Hondata & " AS DATA_KBN, "
             sSql = sSql + " UH.DATA_NO, "
@@ -544,7 +544,7 @@ Partial Module MDL_F22_001
             sSql = sSql + " UH.TEKI_NM2, "
             sSql = sSql + " UH.KEIJO_FL, "
             sSql = sSql + " UH.TENSO_FL, "
-            sSql = sSql + " " & enmLogFl.Shori & " AS LOG_FL, "
+            sSql = sSql + " " & genmLogKbn.Init & " AS LOG_FL, "
             sSql = sSql + " UH.MNT_YMD, "
             sSql = sSql + " UB.DENKU_CD, "
             sSql = sSql + " DK.DENKU_RM, "
@@ -579,13 +579,13 @@ Partial Module MDL_F22_001
             sSql = sSql + "  (UH.KAISYA_CD = BK.KAISYA_CD AND "
             sSql = sSql + "   UH.BUKA_CD = BK.BUKA_CD) "
             sSql = sSql + "WHERE "
-            sSql = sSql + " DK.SIWAKE_FL = " & enmSiwakeFl.Shori & " AND "
+            sSql = sSql + " DK.SIWAKE_FL = " & 1 & " AND "
             ' Every condition fragment ends with " AND ", so the KAISYA_CD clause has to stay
             ' last, with none after it.
             If g_nOutKbn = genmOutKbn.Sumi Then
                 '転記済の場合
-                sSql = sSql + " UH.TENSO_FL = " & enmTensoFl.Sumi & " AND "
-                sSql = sSql + " UH.KEIJO_FL = " & enmKeijoFl.Sumi & " AND "
+                sSql = sSql + " UH.TENSO_FL = " & genmTensoFl.Sumi & " AND "
+                sSql = sSql + " UH.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             Else
                 If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
                     '未転記（赤黒同伝区分＝有り）の場合
@@ -596,23 +596,23 @@ Partial Module MDL_F22_001
 
                     sSql = sSql & " ("    '2
 
-                    sSql = sSql + " UH.TENSO_FL <> " & enmTensoFl.Sumi & " AND "
+                    sSql = sSql + " UH.TENSO_FL <> " & genmTensoFl.Sumi & " AND "
 
-                    sSql = sSql + " UH.KEIJO_FL = " & enmKeijoFl.Sumi & " "
+                    sSql = sSql + " UH.KEIJO_FL = " & genmKeijoFl.Sumi & " "
 
                     sSql = sSql + " )" + " OR ( "
 
                     sSql = sSql + " UH.TENSO_FL = " & 2 & " AND "
 
-                    sSql = sSql + " UH.KEIJO_FL = " & enmKeijoFl.Mi & " "
+                    sSql = sSql + " UH.KEIJO_FL = " & genmKeijoFl.Mi & " "
 
                     sSql = sSql + " )"  '2
 
                     sSql = sSql + " ) AND "    '1
 
                 Else
-                    sSql = sSql + " UH.TENSO_FL <> " & enmTensoFl.Sumi & " AND "
-                    sSql = sSql + " UH.KEIJO_FL = " & enmKeijoFl.Sumi & " AND "
+                    sSql = sSql + " UH.TENSO_FL <> " & genmTensoFl.Sumi & " AND "
+                    sSql = sSql + " UH.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
                 End If
             End If
             '転記日付From,To

@@ -78,8 +78,8 @@ Partial Module MDL_F22_001
             '取消時のUPDATEを考慮する
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
 
-                strSQL = strSQL & " " & Com01Def.enmTensoFlag.tensaku & " AS TENSO_FL, "
-                strSQL = strSQL & " " & enmLogDataKbn.Kousin_del & " AS LOG_FL, "
+                strSQL = strSQL & " " & 2 & " AS TENSO_FL, "
+                strSQL = strSQL & " " & genmLogKbn.Delete & " AS LOG_FL, "
                 strSQL = strSQL & " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "
             Else
                 strSQL = strSQL & " UHL.TENSO_FL, "
@@ -129,7 +129,7 @@ Partial Module MDL_F22_001
 
             ' Only slip kinds flagged for journal output are taken. Every condition ends with "
             ' AND " except the company condition, so that one has to stay last.
-            strSQL = strSQL & " DK.SIWAKE_FL = " & Com01Def.enmYesNo.Yes & " AND "
+            strSQL = strSQL & " DK.SIWAKE_FL = " & 1 & " AND "
             strSQL = strSQL & " UHL.DATA_NO = " & PI_DataNo & " AND "
             ' Doubling single quotes keeps the value inside one SQL string literal. Numeric
             ' arguments such as PI_DataNo are inserted as bare numbers.
@@ -178,7 +178,7 @@ Partial Module MDL_F22_001
     Private Function Insert_WF22_SIWAKE_NYK_Kuro(ByRef PO_ErrMsg As String) As Integer
 
         ' Copies, in one statement, every current receipt line that passes the module filters.
-        ' DATA_KBN and LOG_FL are fixed to Hyou, while the history version copies LOG_FL from the
+        ' DATA_KBN and LOG_FL are fixed to Hyou and Init, while the history version copies LOG_FL from the
         ' log.
         Dim cnErr As Com01Def.Com01Err
         Dim strSQL As String
@@ -227,7 +227,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & " NH.TEKI_NM1, "
             strSQL = strSQL & " NH.TEKI_NM2, "
             strSQL = strSQL & " NH.TENSO_FL, "
-            strSQL = strSQL & " " & enmLogDataKbn.Hyou & " AS LOG_FL, "
+            strSQL = strSQL & " " & genmLogKbn.Init & " AS LOG_FL, "
             strSQL = strSQL & " NH.MNT_YMD, "
             strSQL = strSQL & " NB.DENKU_CD, "
             strSQL = strSQL & " DK.DENKU_RM, "
@@ -239,14 +239,14 @@ Partial Module MDL_F22_001
             strSQL = strSQL & " NB.ZEIOFF, "
             strSQL = strSQL & " NB.ZEI, "
             ' When KARI_BUN_FL is 1, the debit account follows the type of the line's bank
-            ' account: Fu picks KARI_BUN_KMK1 and Jyo picks KARI_BUN_KMK2. Any other type falls
+            ' account: type 2 picks KARI_BUN_KMK1 and type 1 picks KARI_BUN_KMK2. Any other type falls
             ' back to KARI_KMK. A line with no M24_KOZA match also falls back, because its NULL
             ' KOZA_SYU matches no WHEN.
             strSQL = strSQL & " CASE BSM.KARI_BUN_FL "
             strSQL = strSQL & "  WHEN 1 THEN "
             strSQL = strSQL & "   CASE KZ.KOZA_SYU "
-            strSQL = strSQL & "    WHEN " & Com01Def.enmKozaSyu.Fu & " THEN BSM.KARI_BUN_KMK1 "
-            strSQL = strSQL & "    WHEN " & Com01Def.enmKozaSyu.Jyo & " THEN BSM.KARI_BUN_KMK2 "
+            strSQL = strSQL & "    WHEN " & 2 & " THEN BSM.KARI_BUN_KMK1 "
+            strSQL = strSQL & "    WHEN " & 1 & " THEN BSM.KARI_BUN_KMK2 "
             strSQL = strSQL & "    ELSE BSM.KARI_KMK "
             strSQL = strSQL & "   END "
             strSQL = strSQL & "  ELSE BSM.KARI_KMK "
@@ -276,14 +276,14 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   NB.KOZA_CD = KZ.KOZA_CD) "
             strSQL = strSQL & "WHERE "
 
-            strSQL = strSQL & " DK.SIWAKE_FL = " & Com01Def.enmYesNo.Yes & " AND "
+            strSQL = strSQL & " DK.SIWAKE_FL = " & 1 & " AND "
 
             ' Receipts are filtered on TENSO_FL only; unlike purchases, no KEIJO_FL condition is
             ' applied.
             If g_nOutKbn = genmOutKbn.Sumi Then
-                strSQL = strSQL & " NH.TENSO_FL = " & Com01Def.enmTensoFlag.tensoumi & " AND "
+                strSQL = strSQL & " NH.TENSO_FL = " & genmTensoFl.Sumi & " AND "
             Else
-                strSQL = strSQL & " NH.TENSO_FL <> " & Com01Def.enmTensoFlag.tensoumi & " AND "
+                strSQL = strSQL & " NH.TENSO_FL <> " & genmTensoFl.Sumi & " AND "
             End If
 
             '### 2020/03/03 ADD START ----------------------------------
@@ -395,8 +395,8 @@ Partial Module MDL_F22_001
             '取消時のUPDATEを考慮する
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
 
-                strSQL = strSQL & " " & Com01Def.enmTensoFlag.tensaku & " AS TENSO_FL, "
-                strSQL = strSQL & " " & enmLogDataKbn.Kousin_del & " AS LOG_FL, "
+                strSQL = strSQL & " " & 2 & " AS TENSO_FL, "
+                strSQL = strSQL & " " & genmLogKbn.Delete & " AS LOG_FL, "
                 strSQL = strSQL & " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "
             Else
                 strSQL = strSQL & " NHL.TENSO_FL, "
@@ -419,8 +419,8 @@ Partial Module MDL_F22_001
             strSQL = strSQL & " CASE BSM.KARI_BUN_FL "
             strSQL = strSQL & "  WHEN 1 THEN "
             strSQL = strSQL & "   CASE KZ.KOZA_SYU "
-            strSQL = strSQL & "    WHEN " & Com01Def.enmKozaSyu.Fu & " THEN BSM.KARI_BUN_KMK1 "
-            strSQL = strSQL & "    WHEN " & Com01Def.enmKozaSyu.Jyo & " THEN BSM.KARI_BUN_KMK2 "
+            strSQL = strSQL & "    WHEN " & 2 & " THEN BSM.KARI_BUN_KMK1 "
+            strSQL = strSQL & "    WHEN " & 1 & " THEN BSM.KARI_BUN_KMK2 "
             strSQL = strSQL & "    ELSE BSM.KARI_KMK "
             strSQL = strSQL & "   END "
             strSQL = strSQL & "  ELSE BSM.KARI_KMK "
@@ -451,7 +451,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   NBL.KOZA_CD = KZ.KOZA_CD) "
             strSQL = strSQL & "WHERE "
 
-            strSQL = strSQL & " DK.SIWAKE_FL = " & Com01Def.enmYesNo.Yes & " AND "
+            strSQL = strSQL & " DK.SIWAKE_FL = " & 1 & " AND "
             strSQL = strSQL & " NHL.DATA_NO = " & PI_DataNo & " AND "
             strSQL = strSQL & " NHL.MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "' AND "
             strSQL = strSQL & " BSM.TENKI_KBN = " & g_nNykTenkiKbn & " AND "
@@ -495,7 +495,7 @@ Partial Module MDL_F22_001
     Private Function Insert_WF22_SIWAKE_SIR_Kuro(ByRef PO_ErrMsg As String) As Integer
 
         ' Copies, in one statement, every current purchase line that passes the module filters
-        ' into WF22_SIWAKE_SIR, with DATA_KBN and LOG_FL fixed to Hyou.
+        ' into WF22_SIWAKE_SIR, with DATA_KBN and LOG_FL fixed to Hyou and Init.
         Dim cnErr As Com01Def.Com01Err
         Dim strSQL As String
         Dim nRet As Integer = -255
@@ -549,7 +549,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & " SH.TEKI_NM2, "
             strSQL = strSQL & " SH.KEIJO_FL, "
             strSQL = strSQL & " SH.TENSO_FL, "
-            strSQL = strSQL & " " & enmLogDataKbn.Hyou & " AS LOG_FL, "
+            strSQL = strSQL & " " & genmLogKbn.Init & " AS LOG_FL, "
             strSQL = strSQL & " SH.MNT_YMD, "
             strSQL = strSQL & " SB.DENKU_CD, "
             strSQL = strSQL & " DK.DENKU_RM, "
@@ -583,11 +583,11 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   SH.BUKA_CD = BK.BUKA_CD) "
             strSQL = strSQL & "WHERE "
 
-            strSQL = strSQL & " DK.SIWAKE_FL = " & Com01Def.enmYesNo.Yes & " AND "
+            strSQL = strSQL & " DK.SIWAKE_FL = " & 1 & " AND "
 
             If g_nOutKbn = genmOutKbn.Sumi Then
-                strSQL = strSQL & " SH.TENSO_FL = " & Com01Def.enmTensoFlag.tensoumi & " AND "
-                strSQL = strSQL & " SH.KEIJO_FL = " & Com01Def.enmYesNo.Yes & " AND "
+                strSQL = strSQL & " SH.TENSO_FL = " & genmTensoFl.Sumi & " AND "
+                strSQL = strSQL & " SH.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ElseIf (gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari) Then
                 ' The two alternatives are wrapped in one more pair of brackets because the group
                 ' is joined to the later conditions with AND. Without it the OR would split the
@@ -595,16 +595,16 @@ Partial Module MDL_F22_001
                 ' the second branch.
                 strSQL = strSQL & " ("
                 strSQL = strSQL & " ("
-                strSQL = strSQL & " SH.TENSO_FL <> " & Com01Def.enmTensoFlag.tensoumi & " AND "
-                strSQL = strSQL & " SH.KEIJO_FL = " & Com01Def.enmYesNo.Yes & " "
+                strSQL = strSQL & " SH.TENSO_FL <> " & genmTensoFl.Sumi & " AND "
+                strSQL = strSQL & " SH.KEIJO_FL = " & genmKeijoFl.Sumi & " "
                 strSQL = strSQL & " ) OR ( "
-                strSQL = strSQL & " SH.TENSO_FL = " & Com01Def.enmTensoFlag.tensaku & " AND "
-                strSQL = strSQL & " SH.KEIJO_FL = " & Com01Def.enmYesNo.No & " "
+                strSQL = strSQL & " SH.TENSO_FL = " & 2 & " AND "
+                strSQL = strSQL & " SH.KEIJO_FL = " & genmKeijoFl.Mi & " "
                 strSQL = strSQL & " )"
                 strSQL = strSQL & " ) AND "
             Else
-                strSQL = strSQL & " SH.TENSO_FL <> " & Com01Def.enmTensoFlag.tensoumi & " AND "
-                strSQL = strSQL & " SH.KEIJO_FL = " & Com01Def.enmYesNo.Yes & " AND "
+                strSQL = strSQL & " SH.TENSO_FL <> " & genmTensoFl.Sumi & " AND "
+                strSQL = strSQL & " SH.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             End If
 
             '### 2020/03/03 ADD START ----------------------------------

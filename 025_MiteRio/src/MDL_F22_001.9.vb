@@ -100,7 +100,7 @@ Partial Module MDL_F22_001
             strWork = strWork & " BSM.TEKIYOU AS C82_TEKIYOU, "
             If PI_IsAkaTenki Then
                 ' A reversing entry negates every total, e.g. sales of 1000 become -1000, and it
-                ' reads only rows whose DATA_KBN is not Sakusei.
+                ' reads only rows whose DATA_KBN is not 0.
                 strWork = strWork & " SUM(SW.KIN) * -1 AS KIN, "
                 strWork = strWork & " SUM(SW.ZEIOFF) * -1 AS ZEIOFF, "
                 strWork = strWork & " SUM(SW.ZEI) * -1 AS ZEI, "
@@ -126,19 +126,19 @@ Partial Module MDL_F22_001
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' literal.
             strWork = strWork & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strWork = strWork & "   BSM.TENKI_KBN = " & FKDef.genmTenkiKbnSyori.Uri & ") "
+            strWork = strWork & "   BSM.TENKI_KBN = " & 2 & ") "
             strWork = strWork & "WHERE "
-            strWork = strWork & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Taisyou & " AND "
-            ' Excludes rows whose TAX_PROC_FL is ZeinukiZeigaku or Hutukei when ZEIDEN_FL is also
-            ' ZeinukiZeigaku.
+            strWork = strWork & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
+            ' Excludes rows whose TAX_PROC_FL is DenSoto or DenMeisaiSoto when ZEIDEN_FL is
+            ' ZeiLine.
             strWork = strWork & " NOT (SW.TAX_PROC_FL IN ( " & _
-                                FKDef.genmTaxProcFl.ZeinukiZeigaku & ", " & _
-                                FKDef.genmTaxProcFl.Hutukei & ") AND " & _
-                                "SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeinukiZeigaku & ") AND "
+                                FKDef.genmTaxProcFl.DenSoto & ", " & _
+                                FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND " & _
+                                "SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki Then
-                strWork = strWork & " SW.DATA_KBN <> " & FKDef.genmDataKbn.Sakusei & " "
+                strWork = strWork & " SW.DATA_KBN <> " & 0 & " "
             Else
-                strWork = strWork & " SW.DATA_KBN = " & FKDef.genmDataKbn.Sakusei & " "
+                strWork = strWork & " SW.DATA_KBN = " & 0 & " "
             End If
 
             ' Every non-summed column of the inner select must appear here, so the department is

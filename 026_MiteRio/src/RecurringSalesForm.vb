@@ -455,7 +455,7 @@ Public Class RecurringSalesForm
         Try
             '検索条件の保持
             m_Joken.KeijoYm = txtKeijoYm.Text.Trim
-            m_Joken.KykUriTypeFl = If(radKykUriType_TeikiUri.Checked, genmKykUriTypeFl.TeikiUri, genmKykUriTypeFl.MaeSeiq)
+            m_Joken.KykUriTypeFl = If(radKykUriType_TeikiUri.Checked, genmKykUriTypeFl.TeikiUri, genmKykUriTypeFl.MaeSieq)
             m_Joken.TokskCd = txtTokskCd.Text.Trim
 
             ' The previous result set is disposed before a new one is filled.

@@ -320,9 +320,9 @@ Public Class BtoBOrderImportForm
 
                 'データを参照する
                 dsRet = New DataSet
-                Dim wf_ret As DbDefinitions.Com01Err = SystemModule.gcnnMain.ExecuteAdapter(stSQL, dsRet, "")
-                If wf_ret <> DbDefinitions.Com01Err.Norm0 Then
-                    If wf_ret = DbDefinitions.Com01Err.Inv Then
+                Dim wf_ret As Com01Def.Com01Err = SystemModule.gcnnMain.ExecuteAdapter(stSQL, dsRet, "")
+                If wf_ret <> Com01Def.Com01Err.Ok Then
+                    If wf_ret = Com01Def.Com01Err.Inv Then
                         RtnVal = 0
                         Exit Try
                     Else
@@ -1190,18 +1190,18 @@ Public Class BtoBOrderImportForm
                     SpdHideFld.Tok_TOKSK_NM1 = CStr(m_ds.Tables(0).Rows(i)("Tok_TOKSK_NM1"))
                     SpdHideFld.Tok_TOKSK_NM2 = CStr(m_ds.Tables(0).Rows(i)("Tok_TOKSK_NM2"))
                     SpdHideFld.Tok_EIG_TNT_CD = CStr(m_ds.Tables(0).Rows(i)("Tok_EIG_TNT_CD"))
-                    SpdHideFld.Tok_GENKAKE_FL = CType(CInt(m_ds.Tables(0).Rows(i)("Tok_GENKAKE_FL")), EnumDefinitions.genmGenKakeFl)
-                    SpdHideFld.TAX_PROC_FL = CType(CInt(m_ds.Tables(0).Rows(i)("TAX_PROC_FL")), EnumDefinitions.genmTaxProcFl)
-                    SpdHideFld.Tok_KNG_HSU_FL = CType(CInt(m_ds.Tables(0).Rows(i)("Tok_KNG_HSU_FL")), EnumDefinitions.genmKngHsuFl)
-                    SpdHideFld.TAX_HSU_FL = CType(CInt(m_ds.Tables(0).Rows(i)("TAX_HSU_FL")), EnumDefinitions.genmTaxHsuFl)
+                    SpdHideFld.Tok_GENKAKE_FL = CType(CInt(m_ds.Tables(0).Rows(i)("Tok_GENKAKE_FL")), FKDef.genmGenKakeFl)
+                    SpdHideFld.TAX_PROC_FL = CType(CInt(m_ds.Tables(0).Rows(i)("TAX_PROC_FL")), FKDef.genmTaxProcFl)
+                    SpdHideFld.Tok_KNG_HSU_FL = CType(CInt(m_ds.Tables(0).Rows(i)("Tok_KNG_HSU_FL")), FKDef.genmKngHsuFl)
+                    SpdHideFld.TAX_HSU_FL = CType(CInt(m_ds.Tables(0).Rows(i)("TAX_HSU_FL")), FKDef.genmTaxHsuFl)
                     SpdHideFld.Tok_BUKA_CD = CStr(m_ds.Tables(0).Rows(i)("Tok_BUKA_CD")).Trim
                     SpdHideFld.Tok_JIGYOU_CD = CStr(m_ds.Tables(0).Rows(i)("Tok_JIGYOU_CD")).Trim
-                    SpdHideFld.Hin_ZAIKO_YOUHI = CType(CInt(m_ds.Tables(0).Rows(i)("Hin_ZAIKO_YOUHI")), EnumDefinitions.genmZaikoYouhi)
+                    SpdHideFld.Hin_ZAIKO_YOUHI = CType(CInt(m_ds.Tables(0).Rows(i)("Hin_ZAIKO_YOUHI")), FKDef.genmZaikoYouhi)
                     SpdHideFld.Hin_SOUKO_CD = CStr(m_ds.Tables(0).Rows(i)("Hin_SOUKO_CD")).Trim
                     SpdHideFld.Hin_HIN_SYU_CD_JYU = CStr(m_ds.Tables(0).Rows(i)("Hin_HIN_SYU_CD_JYU")).Trim
                     SpdHideFld.KAZEI_URICD = CStr(m_ds.Tables(0).Rows(i)("KAZEI_URICD")).Trim
                     SpdHideFld.ZEIRIT = CInt(m_ds.Tables(0).Rows(i)("ZEIRIT"))
-                    SpdHideFld.Hin_GENKA_HOU = CType(CInt(m_ds.Tables(0).Rows(i)("Hin_GENKA_HOU")), EnumDefinitions.genmGenkaHou)
+                    SpdHideFld.Hin_GENKA_HOU = CType(CInt(m_ds.Tables(0).Rows(i)("Hin_GENKA_HOU")), FKDef.genmGenkaHou)
                     SpdHideFld.Hin_HGEN_TNK_NUKI = CDec(m_ds.Tables(0).Rows(i)("Hin_HGEN_TNK_NUKI"))
                     SpdHideFld.KAISYA_NM = CStr(m_ds.Tables(0).Rows(i)("KAISYA_NM"))
                     SpdHideFld.BUSYO_NM = CStr(m_ds.Tables(0).Rows(i)("BUSYO_NM"))

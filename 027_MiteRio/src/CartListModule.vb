@@ -93,13 +93,13 @@ Module CartListModule
             strSQL = strSQL & "ISNULL(CL.TANI_NM,'') AS TANI_NM, "
 
             ' The tax-inclusive price is used only when the customer's flag is SeiqSoto. A
-            ' missing customer row, or a NULL flag, counts as SeiqNaide and gives the
+            ' missing customer row, or a NULL flag, counts as DenUti and gives the
             ' tax-exclusive price.
-            strSQL = strSQL & "CASE WHEN ISNULL(M32.TAX_PROC_FL," & CStr(EnumDefinitions.genmTaxProcFl.SeiqNaide) & ") = " & CStr(EnumDefinitions.genmTaxProcFl.SeiqSoto) & " THEN CL.TANKA_KOMI "
+            strSQL = strSQL & "CASE WHEN ISNULL(M32.TAX_PROC_FL," & CStr(FKDef.genmTaxProcFl.DenUti) & ") = " & CStr(FKDef.genmTaxProcFl.SeiqSoto) & " THEN CL.TANKA_KOMI "
             strSQL = strSQL & " ELSE CL.TANKA_NUKI END AS TANKA, "
 
             ' Same rule as the unit price. The shipping fee below uses it too.
-            strSQL = strSQL & "CASE WHEN ISNULL(M32.TAX_PROC_FL," & CStr(EnumDefinitions.genmTaxProcFl.SeiqNaide) & ") = " & CStr(EnumDefinitions.genmTaxProcFl.SeiqSoto) & " THEN CL.KIN_KOMI "
+            strSQL = strSQL & "CASE WHEN ISNULL(M32.TAX_PROC_FL," & CStr(FKDef.genmTaxProcFl.DenUti) & ") = " & CStr(FKDef.genmTaxProcFl.SeiqSoto) & " THEN CL.KIN_KOMI "
             strSQL = strSQL & " ELSE CL.KIN_NUKI END AS KIN, "
 
 
@@ -125,7 +125,7 @@ Module CartListModule
 
 
             '送料
-            strSQL = strSQL & "CASE WHEN ISNULL(M32.TAX_PROC_FL," & CStr(EnumDefinitions.genmTaxProcFl.SeiqNaide) & ") = " & CStr(EnumDefinitions.genmTaxProcFl.SeiqSoto) & " THEN CL.GOKEI_SORYO_KOMI "
+            strSQL = strSQL & "CASE WHEN ISNULL(M32.TAX_PROC_FL," & CStr(FKDef.genmTaxProcFl.DenUti) & ") = " & CStr(FKDef.genmTaxProcFl.SeiqSoto) & " THEN CL.GOKEI_SORYO_KOMI "
             strSQL = strSQL & " ELSE CL.GOKEI_SORYO_NUKI END AS SORYO_KIN, "
 
             strSQL = strSQL & "ISNULL(CL.SORYO_KAZEI_URICD,'') AS SORYO_KAZEI_URICD, "
@@ -137,19 +137,19 @@ Module CartListModule
 
             strSQL = strSQL & "ISNULL(M32.TOKSK_NM1,'') AS Tok_TOKSK_NM1, "
             strSQL = strSQL & "ISNULL(M32.TOKSK_NM2,'') AS Tok_TOKSK_NM2, "
-            strSQL = strSQL & "ISNULL(M32.GENKAKE_FL," & CStr(EnumDefinitions.genmGenKakeFl.None) & ") AS Tok_GENKAKE_FL, "
+            strSQL = strSQL & "ISNULL(M32.GENKAKE_FL," & CStr(FKDef.genmGenKakeFl.None) & ") AS Tok_GENKAKE_FL, "
 
             'CL側
             strSQL = strSQL & "CL.TAX_PROC_FL AS TAX_PROC_FL, "
 
-            strSQL = strSQL & "ISNULL(M32.KNG_HSU_FL," & CStr(EnumDefinitions.genmKngHsuFl.Down) & ") AS Tok_KNG_HSU_FL, "
+            strSQL = strSQL & "ISNULL(M32.KNG_HSU_FL," & CStr(FKDef.genmKngHsuFl.Down) & ") AS Tok_KNG_HSU_FL, "
             'CL側
             strSQL = strSQL & "CL.TAX_HSU_FL AS TAX_HSU_FL, "
 
 
             strSQL = strSQL & "ISNULL(M28.BUKA_CD,'') AS Tok_BUKA_CD, "
             strSQL = strSQL & "ISNULL(M28.JIGYOU_CD,'') AS Tok_JIGYOU_CD, "
-            strSQL = strSQL & "ISNULL(M52.ZAIKO_YOUHI," & CStr(EnumDefinitions.genmZaikoYouhi.NotNeed) & ") AS Hin_ZAIKO_YOUHI, "
+            strSQL = strSQL & "ISNULL(M52.ZAIKO_YOUHI," & CStr(FKDef.genmZaikoYouhi.NotNeed) & ") AS Hin_ZAIKO_YOUHI, "
             strSQL = strSQL & "ISNULL(M52.SOUKO_CD,'') AS Hin_SOUKO_CD, "
             strSQL = strSQL & "ISNULL(M52.HIN_SYU_CD_JYU,'') AS Hin_HIN_SYU_CD_JYU, "
 
@@ -157,7 +157,7 @@ Module CartListModule
             'CL側
             strSQL = strSQL & "ISNULL(CL.ZEIRIT,0) AS ZEIRIT, "
 
-            strSQL = strSQL & "ISNULL(M52.GENKA_HOU," & CStr(EnumDefinitions.genmGenkaHou.StandardCost) & ") AS Hin_GENKA_HOU, "
+            strSQL = strSQL & "ISNULL(M52.GENKA_HOU," & CStr(FKDef.genmGenkaHou.StandardCost) & ") AS Hin_GENKA_HOU, "
 
             strSQL = strSQL & "ISNULL(M52.HGEN_TNK_NUKI,0) AS Hin_HGEN_TNK_NUKI "
 

@@ -50,23 +50,23 @@ Module MDL_F90_Main
         Dim Tok_SEQSK_CD As String              '得意先マスタ.請求先コード
         Dim Tok_TOKSK_NM1 As String             '得意先マスタ.得意先名１
         Dim Tok_TOKSK_NM2 As String             '得意先マスタ.得意先名２
-        Dim Tok_GENKAKE_FL As EnumDefinitions.genmGenKakeFl           '得意先マスタ.原価掛区分
-        Dim TAX_PROC_FL As EnumDefinitions.genmTaxProcFl          '税込区分
-        Dim Tok_KNG_HSU_FL As EnumDefinitions.genmKngHsuFl        '得意先マスタ.金額端数処理区分
-        Dim TAX_HSU_FL As EnumDefinitions.genmTaxHsuFl            '税積上方式
+        Dim Tok_GENKAKE_FL As FKDef.genmGenKakeFl           '得意先マスタ.原価掛区分
+        Dim TAX_PROC_FL As FKDef.genmTaxProcFl          '税込区分
+        Dim Tok_KNG_HSU_FL As FKDef.genmKngHsuFl        '得意先マスタ.金額端数処理区分
+        Dim TAX_HSU_FL As FKDef.genmTaxHsuFl            '税積上方式
 
         Dim Tok_BUKA_CD As String
 
         Dim Tok_JIGYOU_CD As String
 
 
-        Dim Hin_ZAIKO_YOUHI As EnumDefinitions.genmZaikoYouhi         '商品マスタ.在庫要否区分
+        Dim Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi         '商品マスタ.在庫要否区分
         Dim Hin_SOUKO_CD As String          '商品マスタ.倉庫コード
         Dim Hin_HIN_SYU_CD_JYU As String    '商品マスタ.商品種コード
         Dim KAZEI_URICD As String           '消費税売上コード
         Dim ZEIRIT As Integer                '消費税率
 
-        Dim Hin_GENKA_HOU As EnumDefinitions.genmGenkaHou             '商品マスタ.原価方法
+        Dim Hin_GENKA_HOU As FKDef.genmGenkaHou             '商品マスタ.原価方法
         Dim Hin_HGEN_TNK_NUKI As Decimal    '商品マスタ.標準原単価（抜）
 
         'M14_KAISYA
@@ -89,20 +89,20 @@ Module MDL_F90_Main
             Tok_SEQSK_CD = ""
             Tok_TOKSK_NM1 = ""
             Tok_TOKSK_NM2 = ""
-            Tok_GENKAKE_FL = EnumDefinitions.genmGenKakeFl.None
+            Tok_GENKAKE_FL = FKDef.genmGenKakeFl.None
             ' The default here is SeiqSoto. When no customer row exists, the query's default is
-            ' SeiqNaide.
-            TAX_PROC_FL = EnumDefinitions.genmTaxProcFl.SeiqSoto
-            Tok_KNG_HSU_FL = EnumDefinitions.genmKngHsuFl.Down
-            TAX_HSU_FL = EnumDefinitions.genmTaxHsuFl.Down
+            ' DenUti.
+            TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
+            Tok_KNG_HSU_FL = FKDef.genmKngHsuFl.Down
+            TAX_HSU_FL = FKDef.genmTaxHsuFl.Down
             Tok_BUKA_CD = ""
             Tok_JIGYOU_CD = ""
-            Hin_ZAIKO_YOUHI = EnumDefinitions.genmZaikoYouhi.NotNeed
+            Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
             Hin_SOUKO_CD = ""
             Hin_HIN_SYU_CD_JYU = ""
             KAZEI_URICD = ""
             ZEIRIT = 0
-            Hin_GENKA_HOU = EnumDefinitions.genmGenkaHou.StandardCost
+            Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
             Hin_HGEN_TNK_NUKI = 0
             KAISYA_NM = ""
             BUSYO_NM = ""

@@ -105,7 +105,7 @@ Module OrderImporter
     ''' </summary>
     Private Structure typSaiban
         Dim DATA_NO As Integer          'データNo.
-        Dim SAIBANHOU As EnumDefinitions.genmSaibanHou       '採番方法
+        Dim SAIBANHOU As FKDef.genmSaibanHou       '採番方法
         Dim DEN_NO As Integer           '伝票No.
 
         Dim MIN_NO As Integer           '取得した最小番号
@@ -479,7 +479,7 @@ Module OrderImporter
             PO_HdStruct.KAISYA_CD = SystemModule.gstrKaiCd
             ' With input numbering, JYU_NO is 9 characters from index 13 of HTU_NO. An HTU_NO
             ' shorter than 22 characters throws and aborts the list.
-            If m_Saiban.SAIBANHOU = EnumDefinitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 PO_HdStruct.JYU_NO = PI_ImpData("HTU_NO").ToString.Substring(13, 9)
             Else
                 PO_HdStruct.JYU_NO = ""
@@ -523,8 +523,8 @@ Module OrderImporter
             End If
             PO_HdStruct.TOKSK_NM1 = PI_ImpData("Tok_TOKSK_NM1").ToString
             PO_HdStruct.TOKSK_NM2 = PI_ImpData("Tok_TOKSK_NM2").ToString
-            PO_HdStruct.GENKAKE_FL = CType(PI_ImpData("Tok_GENKAKE_FL"), EnumDefinitions.genmGenKakeFl)
-            PO_HdStruct.TAX_PROC_FL = CType(PI_ImpData("TAX_PROC_FL"), EnumDefinitions.genmTaxProcFl)
+            PO_HdStruct.GENKAKE_FL = CType(PI_ImpData("Tok_GENKAKE_FL"), FKDef.genmGenKakeFl)
+            PO_HdStruct.TAX_PROC_FL = CType(PI_ImpData("TAX_PROC_FL"), FKDef.genmTaxProcFl)
 
             '担当者
             If SystemModule.gunyINP_TAN_KBN = 0 Then
@@ -582,7 +582,7 @@ Module OrderImporter
                                           PI_TaxProcFl As String, PI_SoryoKin As Decimal, ByRef PO_ErrMsg As String) As Integer
         SetJyuBdStructForAdd = -255
         Dim blnErr As Boolean = False
-        Dim intRet As DbDefinitions.Com01Err
+        Dim intRet As Com01Def.Com01Err
         Dim sql As String
         Dim ds As DataSet = Nothing
 
@@ -602,10 +602,10 @@ Module OrderImporter
 
                 ds = New DataSet
                 intRet = SystemModule.gcnnMain.ExecuteAdapter(sql, ds, "")
-                If intRet <> DbDefinitions.Com01Err.Success Then
+                If intRet <> Com01Def.Com01Err.Ok Then
                     ' When no shipping product row is found, the function returns 0 before
                     ' PO_BdStruct is initialised, so PO_BdStruct keeps its earlier contents.
-                    If intRet = DbDefinitions.Com01Err.Inv Then
+                    If intRet = Com01Def.Com01Err.Inv Then
                         SetJyuBdStructForAdd = 0
                         Exit Try
                     End If
@@ -619,12 +619,12 @@ Module OrderImporter
             PO_BdStruct.JMEI_SEQ = PI_BodySeq
             PO_BdStruct.LINE_NO = PI_BodySeq
             ' Credit (Kake) orders get line denku 410 and every other payment type gets 420.
-            If PO_HdStruct.GENKAKE_FL = EnumDefinitions.genmGenKakeFl.Kake Then
+            If PO_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake Then
                 PO_BdStruct.DENKU_CD = "410"
             Else
                 PO_BdStruct.DENKU_CD = "420"
             End If
-            PO_BdStruct.SYUKKA_FL = EnumDefinitions.genmSyukkaFl.Mi
+            PO_BdStruct.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
 
             If PI_SoryoFl = 0 Then
                 '-----------------
@@ -687,23 +687,23 @@ Module OrderImporter
                 If CInt(PO_ImpData("Hin_GENKA_HOU")) = 1 Then
                     ' A failed or empty lookup leaves LastSirTnk at 0, and no import error is
                     ' logged for it.
-                    GetLastSirTnk(PO_BdStruct.HIN_CD, PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, EnumDefinitions.genmTankaFl.parSur,
+                    GetLastSirTnk(PO_BdStruct.HIN_CD, PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, FKDef.genmTankaFl.parSur,
                                   PO_BdStruct.NOUKI_YMD, LastSirTnk, PO_ErrMsg)
                 Else
                     LastSirTnk = 0
                 End If
                 ' The warehouse moving average is used only when warehouse use is enabled.
                 ' Otherwise the price stays 0.
-                If CInt(PO_ImpData("Hin_GENKA_HOU")) = 12 AndAlso SystemModule.gunyUSE_SOUKO = EnumDefinitions.genmKyokaKbn.Ari Then
-                    CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, EnumDefinitions.genmTankaFl.parSur, 0D,
+                If CInt(PO_ImpData("Hin_GENKA_HOU")) = 12 AndAlso SystemModule.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                    CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, FKDef.genmTankaFl.parSur, 0D,
                                     PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, PO_BdStruct.NOUKI_YMD, SoukoAvgTnk, PO_ErrMsg)
                 Else
                     SoukoAvgTnk = 0
                 End If
-                Select Case CType(PO_ImpData("Hin_GENKA_HOU"), EnumDefinitions.genmGenkaHou)
-                    Case EnumDefinitions.genmGenkaHou.LastSir
+                Select Case CType(PO_ImpData("Hin_GENKA_HOU"), FKDef.genmGenkaHou)
+                    Case FKDef.genmGenkaHou.LastSir
                         PO_BdStruct.GENTANKA = LastSirTnk
-                    Case EnumDefinitions.genmGenkaHou.SoukoMovingAvg
+                    Case FKDef.genmGenkaHou.SoukoMovingAvg
                         PO_BdStruct.GENTANKA = SoukoAvgTnk
                     Case Else
                         PO_BdStruct.GENTANKA = HyoujunGenTnk
@@ -776,21 +776,21 @@ Module OrderImporter
                 Dim SoukoAvgTnk As Decimal = 0
                 HyoujunGenTnk = CDec(ds.Tables(0).Rows(0)("HGEN_TNK_NUKI"))
                 If CInt(ds.Tables(0).Rows(0)("GENKA_HOU")) = 1 Then
-                    GetLastSirTnk(PO_BdStruct.HIN_CD, PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, EnumDefinitions.genmTankaFl.parSur,
+                    GetLastSirTnk(PO_BdStruct.HIN_CD, PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, FKDef.genmTankaFl.parSur,
                                   PO_BdStruct.NOUKI_YMD, LastSirTnk, PO_ErrMsg)
                 Else
                     LastSirTnk = 0
                 End If
-                If CInt(ds.Tables(0).Rows(0)("GENKA_HOU")) = 12 AndAlso SystemModule.gunyUSE_SOUKO = EnumDefinitions.genmKyokaKbn.Ari Then
-                    CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, EnumDefinitions.genmTankaFl.parSur, 0D,
+                If CInt(ds.Tables(0).Rows(0)("GENKA_HOU")) = 12 AndAlso SystemModule.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                    CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, FKDef.genmTankaFl.parSur, 0D,
                                     PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, PO_BdStruct.NOUKI_YMD, SoukoAvgTnk, PO_ErrMsg)
                 Else
                     SoukoAvgTnk = 0
                 End If
-                Select Case CType(ds.Tables(0).Rows(0)("GENKA_HOU"), EnumDefinitions.genmGenkaHou)
-                    Case EnumDefinitions.genmGenkaHou.LastSir
+                Select Case CType(ds.Tables(0).Rows(0)("GENKA_HOU"), FKDef.genmGenkaHou)
+                    Case FKDef.genmGenkaHou.LastSir
                         PO_BdStruct.GENTANKA = LastSirTnk
-                    Case EnumDefinitions.genmGenkaHou.SoukoMovingAvg
+                    Case FKDef.genmGenkaHou.SoukoMovingAvg
                         PO_BdStruct.GENTANKA = SoukoAvgTnk
                     Case Else
                         PO_BdStruct.GENTANKA = HyoujunGenTnk
@@ -890,12 +890,12 @@ Module OrderImporter
 
             '伝票単位の消費税計算
             Select Case PO_HdStruct.TAX_PROC_FL
-                Case EnumDefinitions.genmTaxProcFl.DenUti
+                Case FKDef.genmTaxProcFl.DenUti
                     If AutoCalcDenpyoZei(PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, PO_ErrMsg, False) <> 0 Then
                         Exit Try
                     End If
                     blnUti = True
-                Case EnumDefinitions.genmTaxProcFl.DenSoto, EnumDefinitions.genmTaxProcFl.DenMeisaiSoto
+                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                     If AutoCalcDenpyoZei(PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, PO_ErrMsg, False) <> 0 Then
                         Exit Try
                     End If
@@ -910,7 +910,7 @@ Module OrderImporter
                             BdStruct = PO_HdStruct.Bd(j)
                             If BdStruct.KAZEI_CD = m_TotalByZeirit(i).KAZEI_CD AndAlso
                                BdStruct.ZEIRIT = m_TotalByZeirit(i).ZEIRIT Then
-                                If PO_HdStruct.TAX_PROC_FL = EnumDefinitions.genmTaxProcFl.DenUti Then
+                                If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                     BdStruct.ZEIOFF -= m_TotalByZeirit(i).HasuuZei
                                     BdStruct.ZEI += m_TotalByZeirit(i).HasuuZei
                                     ' The first line of the group also carries the group's whole
@@ -929,17 +929,17 @@ Module OrderImporter
 
             '消費税明細の伝区
             Select Case PO_HdStruct.GENKAKE_FL
-                Case EnumDefinitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     strDenkuCd = "971"
-                Case EnumDefinitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     strDenkuCd = "981"
                 Case Else
                     strDenkuCd = "961"
             End Select
 
             '外税の場合、消費税明細を追加
-            If PO_HdStruct.TAX_PROC_FL = EnumDefinitions.genmTaxProcFl.DenSoto OrElse
-               PO_HdStruct.TAX_PROC_FL = EnumDefinitions.genmTaxProcFl.DenMeisaiSoto Then
+            If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse
+               PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
                 If m_TotalByZeirit.Count > 0 Then
                     ' Sorting by KAZEI_CD and then ZEIRIT gives the tax lines a fixed order
                     ' whatever the product line order.
@@ -1001,21 +1001,21 @@ Module OrderImporter
 
             If SystemModule.gunyJYU_APPROVAL_DENPYO = 0 Then
                 '承認を使用しない
-                PO_HdStruct.APPROVAL_FL = EnumDefinitions.genmApprovalFl.EndApprove
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
             ElseIf ProductSearchModule.gusrFK02_Tanto.JYU_NOT_APPROVAL_FL = 1 And
                    (-ProductSearchModule.gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN <= m_BdTotal.ZEIOFF And
                     m_BdTotal.ZEIOFF <= ProductSearchModule.gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN) Then
                 '承認不要金額の範囲内
-                PO_HdStruct.APPROVAL_FL = EnumDefinitions.genmApprovalFl.EndApprove
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
             ElseIf ProductSearchModule.gusrFK02_Tanto.JYU_END_APPROVER_MAIN = "" Then
                 '最終承認者なし
-                PO_HdStruct.APPROVAL_FL = EnumDefinitions.genmApprovalFl.EndApprove
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
             Else
-                PO_HdStruct.APPROVAL_FL = EnumDefinitions.genmApprovalFl.Save
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.Save
             End If
 
             ' An auto-approved slip records its own rep as approver.
-            If PO_HdStruct.APPROVAL_FL = EnumDefinitions.genmApprovalFl.EndApprove Then
+            If PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove Then
                 PO_HdStruct.APPROVER_CD = PO_HdStruct.TAN_CD
             Else
                 PO_HdStruct.APPROVER_CD = ""
@@ -1153,7 +1153,7 @@ Module OrderImporter
     '                                                     0    = 正常終了
     ' <引　数>
     ' <備　考>
-    Private Function AutoCalcDenpyoZei(PI_TaxProcFl As EnumDefinitions.genmTaxProcFl, PI_TaxHsuFl As EnumDefinitions.genmTaxHsuFl,
+    Private Function AutoCalcDenpyoZei(PI_TaxProcFl As FKDef.genmTaxProcFl, PI_TaxHsuFl As FKDef.genmTaxHsuFl,
                                      ByRef PO_ErrMsg As String, Optional blnHasuuOnly As Boolean = False) As Integer
         AutoCalcDenpyoZei = -255
         Dim ZeigakuIp As Decimal = 0        '消費税額追加分
@@ -1168,10 +1168,10 @@ Module OrderImporter
                     If Not blnHasuuOnly Then
                         ''  伝票単位の消費税計算
                         Select Case PI_TaxProcFl
-                            Case EnumDefinitions.genmTaxProcFl.DenUti
+                            Case FKDef.genmTaxProcFl.DenUti
                                 '内税
                                 ZeigakuIp = CurData.KIN * CurData.ZEIRIT / (100 + CurData.ZEIRIT)
-                            Case EnumDefinitions.genmTaxProcFl.DenMeisaiSoto
+                            Case FKDef.genmTaxProcFl.DenMeisaiSoto
                                 '明細外税処理
                                 ZeigakuIp = CurData.ZEI
                             Case Else
@@ -1274,7 +1274,7 @@ Module OrderImporter
     '                0   = 正常終了
     ' <引　数>
     ' <備　考>
-    Public Function AutoCalc_LineZei(PI_Kin As Decimal, PI_TaxProcFl As EnumDefinitions.genmTaxProcFl, PI_TaxHsuFl As EnumDefinitions.genmTaxHsuFl,
+    Public Function AutoCalc_LineZei(PI_Kin As Decimal, PI_TaxProcFl As FKDef.genmTaxProcFl, PI_TaxHsuFl As FKDef.genmTaxHsuFl,
                                      PI_Zeirit As Integer, ByRef PO_Zeioff As Decimal, ByRef PO_Zei As Decimal, ByRef PO_ErrMsg As String) As Integer
         AutoCalc_LineZei = -255
         Dim blnEx As Boolean = False
@@ -1285,11 +1285,11 @@ Module OrderImporter
         Try
             '消費税計算
             Select Case PI_TaxProcFl
-                Case EnumDefinitions.genmTaxProcFl.DenUti
+                Case FKDef.genmTaxProcFl.DenUti
                     '内税処理
                     RoundingModule.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, RoundingModule.Com07_Zeikbn.Uti,
                                            CType(PI_TaxHsuFl, RoundingModule.Com07_RoundKbn), ZeiOff, Zeigaku)
-                Case EnumDefinitions.genmTaxProcFl.SeiqSoto, EnumDefinitions.genmTaxProcFl.DenSoto, EnumDefinitions.genmTaxProcFl.DenMeisaiSoto
+                Case FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                     '外税処理
                     RoundingModule.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, RoundingModule.Com07_Zeikbn.Soto,
                                            CType(PI_TaxHsuFl, RoundingModule.Com07_RoundKbn), ZeiOff, Zeigaku)
@@ -1352,12 +1352,12 @@ Module OrderImporter
     '                                                     0    = 正常終了
     ' <引　数>
     ' <備　考>
-    Private Function GetLastSirTnk(PI_HinCd As String, PI_TaxProcFl As EnumDefinitions.genmTaxProcFl,
-                                   PI_Zeirit As Integer, PI_TankaFl As EnumDefinitions.genmTankaFl,
+    Private Function GetLastSirTnk(PI_HinCd As String, PI_TaxProcFl As FKDef.genmTaxProcFl,
+                                   PI_Zeirit As Integer, PI_TankaFl As FKDef.genmTankaFl,
                                    PI_GenkaKjnYmd As String,
                                    ByRef PO_LastSirTnk As Decimal, ByRef PO_ErrMsg As String) As Integer
         GetLastSirTnk = -255
-        Dim intRet As DbDefinitions.Com01Err
+        Dim intRet As Com01Def.Com01Err
         Dim sql As String
         Dim ds As DataSet = Nothing
 
@@ -1399,9 +1399,9 @@ Module OrderImporter
 
             ds = New DataSet
             intRet = SystemModule.gcnnMain.ExecuteAdapter(sql, ds, "")
-            If intRet <> DbDefinitions.Com01Err.Success Then
+            If intRet <> Com01Def.Com01Err.Ok Then
                 ' No matching purchase returns status 0 with price 0.
-                If intRet = DbDefinitions.Com01Err.Inv Then
+                If intRet = Com01Def.Com01Err.Inv Then
                     '該当データ無し
                     GetLastSirTnk = 0
                     Exit Try
@@ -1413,7 +1413,7 @@ Module OrderImporter
             End If
 
             Dim lastsirtnk As Decimal = CType(ds.Tables(0).Rows(0)("TANKA_ZEIOFF"), Decimal)
-            If PI_TaxProcFl = EnumDefinitions.genmTaxProcFl.DenUti Then
+            If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                 '内税の場合、単価に消費税を含める
                 lastsirtnk = CType(lastsirtnk * (1 + PI_Zeirit / 100.0), Decimal)
             End If
@@ -1457,10 +1457,10 @@ Module OrderImporter
     ' <引　数>
     ' <備　考>
     Private Function CalcSoukoAvgTnk(PI_SoukoCd As String, PI_HinCd As String,
-                                     PI_TankaFl As EnumDefinitions.genmTankaFl, PI_IriSur As Decimal, PI_TaxProcFl As EnumDefinitions.genmTaxProcFl, PI_Zeirit As Integer, PI_GenkaKjnYmd As String,
+                                     PI_TankaFl As FKDef.genmTankaFl, PI_IriSur As Decimal, PI_TaxProcFl As FKDef.genmTaxProcFl, PI_Zeirit As Integer, PI_GenkaKjnYmd As String,
                                      ByRef PO_SoukoAvgTnk As Decimal, ByRef PO_ErrMsg As String) As Integer
         CalcSoukoAvgTnk = -255
-        Dim ZaikoYouhi As EnumDefinitions.genmZaikoYouhi
+        Dim ZaikoYouhi As FKDef.genmZaikoYouhi
         Dim intRet As Integer
         Dim winRec As New StockModule.gtypFK11ZaikoM
         Dim tmpcalcaccm As New StockModule.gtypFK11RuikeiSum
@@ -1510,14 +1510,14 @@ Module OrderImporter
                               (winRec.ST_KAZN_SUR + tmpcalcaccm.SUR)
             End If
 
-            If PI_TaxProcFl = EnumDefinitions.genmTaxProcFl.DenUti Then
+            If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                 SoukoAvgTnk = CType(SoukoAvgTnk * (1 + PI_Zeirit / 100.0), Decimal)
             End If
             ' The result is rounded to gKetaTANKA_SYOSU_CALC decimals before any case
             ' multiplication.
             SoukoAvgTnk = CDec(RoundingModule.COM07_RoundDecimal(SoukoAvgTnk, SystemModule.gKetaTANKA_SYOSU_CALC, RoundingModule.Com07_RoundKbn.UpDown, False))
             ' The callers in this module pass parSur and 0, so this branch does not apply to them.
-            If PI_TankaFl = EnumDefinitions.genmTankaFl.parCase Then
+            If PI_TankaFl = FKDef.genmTankaFl.parCase Then
                 SoukoAvgTnk *= PI_IriSur
             End If
 
@@ -1546,7 +1546,7 @@ Module OrderImporter
     '                                                    0    = 正常終了
     ' <引　数>
     ' <備　考>
-    Public Function AutoCalc_Genka(PI_Sur As Decimal, PI_GenTanka As Decimal, PI_KngHsuFl As EnumDefinitions.genmKngHsuFl, ByRef PO_Genka As Decimal, ByRef PO_ErrMsg As String) As Integer
+    Public Function AutoCalc_Genka(PI_Sur As Decimal, PI_GenTanka As Decimal, PI_KngHsuFl As FKDef.genmKngHsuFl, ByRef PO_Genka As Decimal, ByRef PO_ErrMsg As String) As Integer
         AutoCalc_Genka = -255
         Dim blnEx As Boolean = False
         Dim Genka As Decimal = 0
@@ -1648,12 +1648,12 @@ Module OrderImporter
                     'カートリストの同一レコードを読込む
                     intWork = SystemModule.gcnnMain.ExecuteAdapter(sbSql.ToString, dsCartList, "")
                     Select Case intWork
-                        Case DbDefinitions.Com01Err.LockErr '障害
+                        Case Com01Def.Com01Err.LockErr '障害
                             PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（レコードNo= " & CStr(.Rows(i)("RECORD_NO")) & "）"
                             Exit Try
-                        Case DbDefinitions.Com01Err.Success
+                        Case Com01Def.Com01Err.Ok
                             '続行
-                        Case DbDefinitions.Com01Err.Inv
+                        Case Com01Def.Com01Err.Inv
                             PO_ErrMsg = "他の端末または他の処理により削除されています（レコードNo= " & CStr(.Rows(i)("RECORD_NO")) & "）"
                             Exit Try
                         Case Else
@@ -1670,7 +1670,7 @@ Module OrderImporter
                             sbSql.Length = 0
                             sbSql.AppendLine("UPDATE App_BB11_CartList SET STATE = 3 WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "'")
                             intWork = SystemModule.gcnnMain.RunSql(sbSql.ToString, 0)
-                            If intWork <> DbDefinitions.Com01Err.Success Then
+                            If intWork <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "カートリストの状況の更新に失敗しました"
                                 Exit Try
                             End If
@@ -1678,7 +1678,7 @@ Module OrderImporter
                             sbSql.Length = 0
                             sbSql.AppendLine("DELETE FROM App_BB11_CartList WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "'")
                             intWork = SystemModule.gcnnMain.RunSql(sbSql.ToString, 0)
-                            If intWork <> DbDefinitions.Com01Err.Success Then
+                            If intWork <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "カートリストの削除に失敗しました"
                                 Exit Try
                             End If
@@ -1690,7 +1690,7 @@ Module OrderImporter
                             sbSql.Length = 0
                             sbSql.AppendLine("UPDATE App_BB11_CartList SET STATE = 9 WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "'")
                             intWork = SystemModule.gcnnMain.RunSql(sbSql.ToString, 0)
-                            If intWork <> DbDefinitions.Com01Err.Success Then
+                            If intWork <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "カートリストの状況の更新に失敗しました"
                                 Exit Try
                             End If

@@ -199,15 +199,15 @@ Exit_Function:
                 strSQL.AppendLine("WHERE ")
                 ' Every optional condition ends in AND, so the company condition must stay last
                 ' and unconditional to close the WHERE clause.
-                strSQL.AppendLine(" H.KEIJO_FL = " & enmKeijyoFlag.Taisyou & " AND ")
-                ' All adds no condition. Mae selects the Tegata flag value.
+                strSQL.AppendLine(" H.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
+                ' All adds no condition. Mae selects the Mae flag value.
                 Select Case m_Joken.Torihiki
                     Case enmJokenTorihiki.Kake
-                        strSQL.AppendLine(" H.GENKAKE_FL = " & enmTorihiki_Genkinkake.Kakekin & " AND ")
+                        strSQL.AppendLine(" H.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
                     Case enmJokenTorihiki.Cash
-                        strSQL.AppendLine(" H.GENKAKE_FL = " & enmTorihiki_Genkinkake.Genkin & " AND ")
+                        strSQL.AppendLine(" H.GENKAKE_FL = " & genmGenKakeFl.Cash & " AND ")
                     Case enmJokenTorihiki.Mae
-                        strSQL.AppendLine(" H.GENKAKE_FL = " & enmTorihiki_Genkinkake.Tegata & " AND ")
+                        strSQL.AppendLine(" H.GENKAKE_FL = " & genmGenKakeFl.Mae & " AND ")
                 End Select
                 ' Date bounds are inclusive. Quotes are doubled so a value cannot end the SQL
                 ' literal early.
@@ -430,7 +430,7 @@ Exit_Function:
             strSQL.AppendLine("FROM ")
             strSQL.AppendLine(" D61_PRD_HD AS H ")
             strSQL.AppendLine("WHERE ")
-            strSQL.AppendLine(" H.PRD_STATE = " & enmSagyouJoutai.ShiagariJizen & " AND ")
+            strSQL.AppendLine(" H.PRD_STATE = " & 2 & " AND ")
             ' Production is filtered on END_YMD rather than a slip date, using the same inclusive
             ' range as the other queries.
             If m_Joken.DenYmdFr <> "" Then

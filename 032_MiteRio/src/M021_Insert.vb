@@ -139,7 +139,7 @@ Public Class M021_Insert
                 Else
                     '登録エラー
                     '重複している場合はワーニングで返す
-                    If intResult.Equals(Com01Def.Com01Err.ErrPK_Dup) Then
+                    If intResult.Equals(Com01Def.Com01Err.PrKeyErr) Then
                         _strMSG = CMSG_DB_INS_WK_PK
                         Return False
                     Else
