@@ -7,11 +7,11 @@ Option Explicit On
 '********************************************************************************
 Public Module Com07
 
-    ''' <summary>端数処理区分。値はマスタの端数処理区分（0:切捨て 1:四捨五入 2:切上げ）と同じ</summary>
+    ''' <summary>端数処理区分。値はマスタの端数区分（0:切捨 1:切上 2:四捨五入）と同じ</summary>
     Public Enum Com07_RoundKbn
         Down = 0      '切捨て
-        UpDown = 1    '四捨五入
-        Up = 2        '切上げ
+        Up = 1        '切上げ
+        UpDown = 2    '四捨五入
     End Enum
 
     ''' <summary>消費税区分</summary>
