@@ -1,0 +1,101 @@
+Imports GrapeCity.Win.Editors
+
+''' <summary>
+''' コンボボックス（GcComboBox）。
+''' フォーカス時・フォーカスロスト時・ロック時の色をCtlDefの色に切り替える。
+''' </summary>
+Public Class Ctl_GcColorCombo
+    Inherits GcComboBox
+
+#Region " GUI変更用 "
+
+    Protected m_fucusForeColor As Color
+    Protected m_fucusBackColor As Color
+    Protected m_unfucusForeColor As Color
+    Protected m_unfucusBackColor As Color
+    Protected m_lockedForeColor As Color
+    Protected m_lockedBackColor As Color
+
+#End Region
+
+#Region " 初期表示 "
+
+    Public Sub New()
+        MyBase.New()
+        Call initializeCollections()
+    End Sub
+
+    Public Sub New(ByVal container As System.ComponentModel.IContainer)
+        MyBase.New(container)
+        Call initializeCollections()
+    End Sub
+
+    ''' <summary>
+    ''' 色をCtlDefから取得する。
+    ''' </summary>
+    Private Sub initializeCollections()
+
+        m_fucusForeColor = CtlDef.fucusForeColor
+        m_fucusBackColor = CtlDef.fucusBackColor
+        m_unfucusForeColor = CtlDef.unfucusForeColor
+        m_unfucusBackColor = CtlDef.unfucusBackColor
+        m_lockedForeColor = CtlDef.lockedForeColor
+        m_lockedBackColor = CtlDef.lockedBackColor
+
+    End Sub
+
+#End Region
+
+#Region " 表示イベント "
+
+    Private Sub Ctl_GcColorCombo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+        If Not (Me.ReadOnly) Then
+            Me.ForeColor = m_fucusForeColor
+            Me.BackColor = m_fucusBackColor
+        End If
+    End Sub
+
+    Private Sub Ctl_GcColorCombo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Leave
+        If Not (Me.ReadOnly) Then
+            Me.ForeColor = m_unfucusForeColor
+            Me.BackColor = m_unfucusBackColor
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' ロック時はサイドボタンを使用不可にし、ロック色にする。解除時はフォーカスの有無で色を戻す。
+    ''' </summary>
+    Private Sub Ctl_GcColorCombo_ReadOnlyChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ReadOnlyChanged
+        For w_cnt As Integer = 0 To Me.SideButtons.Count - 1
+            Me.SideButtons(w_cnt).Enabled = Not Me.ReadOnly
+        Next
+        If Me.ReadOnly Then
+            Me.ForeColor = m_lockedForeColor
+            Me.BackColor = m_lockedBackColor
+        ElseIf Me.Focused Then
+            Me.ForeColor = m_fucusForeColor
+            Me.BackColor = m_fucusBackColor
+        Else
+            Me.ForeColor = m_unfucusForeColor
+            Me.BackColor = m_unfucusBackColor
+        End If
+    End Sub
+
+#End Region
+
+#Region " リスト "
+
+    ''' <summary>
+    ''' リストに1行追加する。
+    ''' </summary>
+    ''' <param name="PI_Text">表示する文字列</param>
+    ''' <param name="PI_Tag">行に持たせる値（コード等。SelectedItem.Tagで取得）</param>
+    Public Sub AddList(ByVal PI_Text As String, ByVal PI_Tag As Object)
+        Dim w_Item As New ListItem(New SubItem(PI_Text))
+        w_Item.Tag = PI_Tag
+        Me.Items.Add(w_Item)
+    End Sub
+
+#End Region
+
+End Class
