@@ -5,7 +5,7 @@ Partial Public Module FK01
     '運用設定（C15_UNYO）のオプション。FK01_GetUnyoInfoComm で読み込む
     Public gunyTEIKI_URI_OPTION As genmTeikiUriOption           '定期売上オプション
     Public gunyWEB_REPORT_OPTION As genmWebReportOption         'Webレポートオプション
-    Public gunyGAIKOKU_RIYO As genmGaikokuRiyo                  '外国取引の利用
+    Public gunyGAIKOKU_RIYO As genmKyokaKbn                     '外国取引の利用
     Public gunyBTOB_OPTION As genmSiyoKbn                       'BtoBオプション
     Public gunyFB_HIKI_NYUKIN_OPTION As genmSiyoKbn             'FB入金オプション
     Public gunySYOUNIN_OPTION As genmSyouninOption              '承認オプション

@@ -108,7 +108,7 @@ Partial Public Module FK01
             gunyPRD_KAISO_COUNT = 1                                             'ADD 2014/05/12
             gunyTEIKI_URI_OPTION = genmTeikiUriOption.Nasi
             gunyWEB_REPORT_OPTION = genmWebReportOption.Nasi
-            gunyGAIKOKU_RIYO = genmGaikokuRiyo.Nasi
+            gunyGAIKOKU_RIYO = genmKyokaKbn.Nasi
             gunyBTOB_OPTION = genmSiyoKbn.SiyoOff
             gunyFB_HIKI_NYUKIN_OPTION = genmSiyoKbn.SiyoOff
             gunySYOUNIN_OPTION = genmSyouninOption.Nasi
