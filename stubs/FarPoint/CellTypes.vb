@@ -114,6 +114,8 @@ Namespace FarPoint.Win.Spread.CellType
         Public Property LeadingZero As LeadingZero = LeadingZero.Yes
         Public Property NegativeRed As Boolean
         Public Property FixedPoint As Boolean = True
+        ''' <summary>False shows a zero value as an empty cell.</summary>
+        Public Property ShowZero As Boolean = True
 
         Protected Overridable ReadOnly Property Prefix As String
             Get
@@ -126,6 +128,7 @@ Namespace FarPoint.Win.Spread.CellType
             Dim d As Double
             If Not TryNumber(value, d) Then Return Convert.ToString(value)
             Dim places As Integer = Math.Max(0, DecimalPlaces)
+            If Not ShowZero AndAlso Math.Round(d, places) = 0 Then Return ""
             Dim nfi As NumberFormatInfo = CType(CultureInfo.InvariantCulture.NumberFormat.Clone(), NumberFormatInfo)
             nfi.NumberGroupSeparator = If(ShowSeparator, Separator, "")
             nfi.NumberDecimalSeparator = DecimalSeparator
@@ -134,8 +137,6 @@ Namespace FarPoint.Win.Spread.CellType
                 s = Math.Abs(d).ToString("N" & places, nfi)
             Else
                 s = Math.Abs(Math.Round(d, places)).ToString("#,0." & New String("#"c, Math.Max(1, places)), nfi)
-                If Not ShowSeparator Then s = s.Replace(",", "")
-                If s.EndsWith(DecimalSeparator) Then s = s.TrimEnd(DecimalSeparator.ToCharArray())
             End If
             If LeadingZero = LeadingZero.No AndAlso s.StartsWith("0" & DecimalSeparator) Then s = s.Substring(1)
             Return If(d < 0 AndAlso Math.Round(d, places) <> 0, "-", "") & Prefix & s

@@ -194,6 +194,17 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
+        ''' <summary>Whether moving with Tab stops at the cell.</summary>
+        Public Property TabStop As Boolean
+            Get
+                Dim d As CellData = First()
+                Return d Is Nothing OrElse d.TabStop
+            End Get
+            Set(v As Boolean)
+                ForEachCell(Sub(r, c) m_area.Data(r, c, True).TabStop = v)
+            End Set
+        End Property
+
         ''' <summary>Format information the designer stores with a typed value (kept).</summary>
         Public ReadOnly Property ParseFormatInfo As IFormatProvider
             Get

@@ -128,6 +128,18 @@ Namespace FarPoint.Win.Spread
         Public Property TabStripPlacement As TabStripPlacement
         Public Property TabStripRatio As Double = 0.5
         Public ReadOnly Property TabStrip As New SpreadTabStrip()
+
+        ''' <summary>How the active cell is framed.</summary>
+        Public Property FocusRenderer As SolidFocusIndicatorRenderer
+            Get
+                Return m_focusRenderer
+            End Get
+            Set(value As SolidFocusIndicatorRenderer)
+                m_focusRenderer = value
+                Invalidate()
+            End Set
+        End Property
+        Private m_focusRenderer As New SolidFocusIndicatorRenderer(Color.Black, 2)
         Public Property SelectionBlockOptions As SelectionBlockOptions = SelectionBlockOptions.Cells Or SelectionBlockOptions.Rows Or SelectionBlockOptions.Columns
         Public Property TextTipPolicy As TextTipPolicy
         Public Property TextTipAppearance As TipAppearance
@@ -545,8 +557,10 @@ Namespace FarPoint.Win.Spread
             Dim r As Rectangle = CellBounds(sheet.DataArea, L.Rows, L.Columns, row, column)
             Dim state As Drawing2D.GraphicsState = g.Save()
             g.SetClip(L.Data)
-            Using p As New Pen(If(Focused OrElse ContainsFocus, Color.Black, Color.Gray), 2)
-                g.DrawRectangle(p, r.Left + 1, r.Top + 1, r.Width - 3, r.Height - 3)
+            Dim t As Integer = m_focusRenderer.Thickness
+            Using p As New Pen(If(Focused OrElse ContainsFocus, m_focusRenderer.Color, Color.Gray), t)
+                p.Alignment = Drawing2D.PenAlignment.Inset
+                g.DrawRectangle(p, r.Left, r.Top, r.Width - 1, r.Height - 1)
             End Using
             g.Restore(state)
         End Sub
@@ -620,6 +634,29 @@ Namespace FarPoint.Win.Spread
             Return i
         End Function
 
+        ''' <summary>
+        ''' The next cell in reading order (d = 1) or back (d = -1) that Tab stops at: shown, the
+        ''' first cell of its span, and with TabStop. (-1, -1) when there is none.
+        ''' </summary>
+        Private Shared Function NextTabCell(sheet As SheetView, row As Integer, column As Integer, d As Integer) As Point
+            Dim r As Integer = row, c As Integer = column
+            Dim total As Long = CLng(sheet.RowCount) * sheet.ColumnCount
+            For n As Long = 1 To total
+                c += d
+                If c >= sheet.ColumnCount Then c = 0 : r += 1
+                If c < 0 Then c = sheet.ColumnCount - 1 : r -= 1
+                If r < 0 OrElse r >= sheet.RowCount Then Exit For
+                If sheet.RowAxis.PixelSize(r) = 0 OrElse sheet.ColumnAxis.PixelSize(c) = 0 Then Continue For
+                Dim ar, ac, rs, cs As Integer
+                sheet.DataArea.SpanAnchor(r, c, ar, ac, rs, cs)
+                If ar <> r OrElse ac <> c Then Continue For
+                Dim data As CellData = sheet.DataArea.Data(r, c)
+                If data IsNot Nothing AndAlso Not data.TabStop Then Continue For
+                Return New Point(c, r)
+            Next
+            Return New Point(-1, -1)
+        End Function
+
         Private Function DoAction(action As SpreadActions) As Boolean
             Dim sheet As SheetView = ActiveSheet
             If sheet Is Nothing Then Return False
@@ -637,22 +674,9 @@ Namespace FarPoint.Win.Spread
                     MoveActiveCell(r, NextVisible(sheet.ColumnAxis, ac + cs - 1, 1))
                 Case SpreadActions.MoveToPreviousColumn
                     MoveActiveCell(r, NextVisible(sheet.ColumnAxis, ac, -1))
-                Case SpreadActions.MoveToNextColumnWrap
-                    Dim nc As Integer = NextVisible(sheet.ColumnAxis, ac + cs - 1, 1)
-                    If nc = ac + cs - 1 OrElse nc = ac Then
-                        Dim nr As Integer = NextVisible(sheet.RowAxis, r, 1)
-                        If nr <> r Then MoveActiveCell(nr, NextVisible(sheet.ColumnAxis, -1, 1))
-                    Else
-                        MoveActiveCell(r, nc)
-                    End If
-                Case SpreadActions.MoveToPreviousColumnWrap
-                    Dim pc As Integer = NextVisible(sheet.ColumnAxis, ac, -1)
-                    If pc = ac Then
-                        Dim pr As Integer = NextVisible(sheet.RowAxis, r, -1)
-                        If pr <> r Then MoveActiveCell(pr, NextVisible(sheet.ColumnAxis, sheet.ColumnCount, -1))
-                    Else
-                        MoveActiveCell(r, pc)
-                    End If
+                Case SpreadActions.MoveToNextColumnWrap, SpreadActions.MoveToPreviousColumnWrap
+                    Dim target As Point = NextTabCell(sheet, r, c, If(action = SpreadActions.MoveToNextColumnWrap, 1, -1))
+                    If target.Y >= 0 Then MoveActiveCell(target.Y, target.X)
                 Case SpreadActions.MoveToFirstColumn
                     MoveActiveCell(r, NextVisible(sheet.ColumnAxis, -1, 1))
                 Case SpreadActions.MoveToLastColumn

@@ -16,6 +16,8 @@ Namespace FarPoint.Win.Spread
         Public Style As NamedStyle
         Public ParseFormatInfo As IFormatProvider
         Public ParseFormatString As String
+        ''' <summary>False: Tab (and Enter moving like Tab) passes over the cell.</summary>
+        Public TabStop As Boolean = True
 
         Public Function GetStyle() As NamedStyle
             If Style Is Nothing Then Style = New NamedStyle()

@@ -278,6 +278,17 @@ Namespace FarPoint.Win.Spread
         End Sub
     End Class
 
+    ''' <summary>Draws the frame round the active cell in one colour.</summary>
+    Public Class SolidFocusIndicatorRenderer
+        Public ReadOnly Property Color As Color
+        Public ReadOnly Property Thickness As Integer
+
+        Public Sub New(color As Color, thickness As Integer)
+            Me.Color = color
+            Me.Thickness = Math.Max(1, thickness)
+        End Sub
+    End Class
+
     ''' <summary>Colours of one sheet tab.</summary>
     Public Class SheetTabAppearance
         Public Property BackColor As Color = Color.Empty
