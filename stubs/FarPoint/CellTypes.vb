@@ -149,7 +149,9 @@ Namespace FarPoint.Win.Spread.CellType
         End Function
 
         Friend Overrides Function TryParse(text As String, ByRef value As Object) As Boolean
-            Dim t As String = text.Trim().Replace(Separator, "").Replace(Prefix, "")
+            Dim t As String = text.Trim()
+            If Separator <> "" Then t = t.Replace(Separator, "")
+            If Prefix <> "" Then t = t.Replace(Prefix, "")
             If t = "" Then value = Nothing : Return True
             If DecimalSeparator <> "." Then t = t.Replace(DecimalSeparator, ".")
             Dim d As Double

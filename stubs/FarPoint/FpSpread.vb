@@ -237,11 +237,13 @@ Namespace FarPoint.Win.Spread
             Dim barW As Integer = SystemInformation.VerticalScrollBarWidth
             Dim barH As Integer = SystemInformation.HorizontalScrollBarHeight
             Dim availW As Integer = inner.Width - L.RowHeaderWidth
-            Dim availH As Integer = inner.Height - L.ColumnHeaderHeight - If(tabs, TabStripHeight, 0)
+            Dim tabsTop As Boolean = tabs AndAlso TabStripPlacement = TabStripPlacement.Top
+            If tabsTop Then inner = Rectangle.FromLTRB(inner.Left, inner.Top + TabStripHeight, inner.Right, inner.Bottom)
+            Dim availH As Integer = inner.Height - L.ColumnHeaderHeight - If(tabs AndAlso Not tabsTop, TabStripHeight, 0)
             Dim showV As Boolean = NeedBar(VerticalScrollBarPolicy, rowsTotal > availH)
-            Dim showH As Boolean = NeedBar(HorizontalScrollBarPolicy, colsTotal > availW - If(showV, barW, 0)) OrElse tabs
+            Dim showH As Boolean = NeedBar(HorizontalScrollBarPolicy, colsTotal > availW - If(showV, barW, 0)) OrElse (tabs AndAlso Not tabsTop)
             If Not showV AndAlso showH Then showV = NeedBar(VerticalScrollBarPolicy, rowsTotal > availH - barH)
-            Dim bottom As Integer = inner.Bottom - If(showH, Math.Max(barH, If(tabs, TabStripHeight, 0)), 0)
+            Dim bottom As Integer = inner.Bottom - If(showH, Math.Max(barH, If(tabs AndAlso Not tabsTop, TabStripHeight, 0)), 0)
             Dim right As Integer = inner.Right - If(showV, barW, 0)
             L.Origin = inner.Location
             L.Data = Rectangle.FromLTRB(inner.Left + L.RowHeaderWidth, inner.Top + L.ColumnHeaderHeight, Math.Max(inner.Left + L.RowHeaderWidth, right), Math.Max(inner.Top + L.ColumnHeaderHeight, bottom))
@@ -251,8 +253,12 @@ Namespace FarPoint.Win.Spread
             L.HeaderColumns = New AxisLayout(sheet.RowHeader.m_area.Columns, 0, 0, 0, inner.Left, L.RowHeaderWidth)
             sheet.ViewTop = L.Rows.First
             sheet.ViewLeft = L.Columns.First
-            Dim tabW As Integer = If(tabs, CInt((right - inner.Left) * Math.Max(0.1, Math.Min(0.9, TabStripRatio))), 0)
-            L.TabStrip = If(tabs, New Rectangle(inner.Left, bottom, tabW, inner.Bottom - bottom), Rectangle.Empty)
+            Dim tabW As Integer = If(tabs AndAlso Not tabsTop, CInt((right - inner.Left) * Math.Max(0.1, Math.Min(0.9, TabStripRatio))), 0)
+            If tabsTop Then
+                L.TabStrip = New Rectangle(inner.Left, inner.Top - TabStripHeight, inner.Width, TabStripHeight)
+            Else
+                L.TabStrip = If(tabs, New Rectangle(inner.Left, bottom, tabW, inner.Bottom - bottom), Rectangle.Empty)
+            End If
             m_updatingBars = True
             Try
                 m_vbar.Visible = showV
@@ -1083,7 +1089,9 @@ Namespace FarPoint.Win.Spread
             Dim ce As New CellClickEventArgs(sheet, row, column, e.X, e.Y, e.Button, hit = HitArea.ColumnHeader, hit = HitArea.RowHeader)
             RaiseEvent CellDoubleClick(Me, ce)
             If ce.Cancel OrElse hit <> HitArea.Data OrElse e.Button <> MouseButtons.Left Then Return
-            If sheet.ActiveRowIndex = row AndAlso sheet.ActiveColumnIndex = column Then StartEdit(Nothing)
+            Dim ar, ac, rs, cs As Integer
+            sheet.DataArea.SpanAnchor(row, column, ar, ac, rs, cs)
+            If sheet.ActiveRowIndex = ar AndAlso sheet.ActiveColumnIndex = ac Then StartEdit(Nothing)
         End Sub
 #End Region
 
