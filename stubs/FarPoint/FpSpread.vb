@@ -608,7 +608,7 @@ Namespace FarPoint.Win.Spread
         ''' <summary>
         ''' Moves the active cell as the user does: LeaveCell (which may cancel), then EnterCell.
         ''' </summary>
-        Friend Function MoveActiveCell(row As Integer, column As Integer) As Boolean
+        Friend Function MoveActiveCell(row As Integer, column As Integer, Optional byKey As Boolean = True) As Boolean
             Dim sheet As SheetView = ActiveSheet
             If sheet Is Nothing OrElse row < 0 OrElse column < 0 OrElse row >= sheet.RowCount OrElse column >= sheet.ColumnCount Then Return False
             Dim ar, ac, rs, cs As Integer
@@ -623,6 +623,16 @@ Namespace FarPoint.Win.Spread
                 sheet.SetActiveCell(row, column)
                 ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest)
                 RaiseEvent EnterCell(Me, New EnterCellEventArgs(sheet, row, column))
+                If byKey AndAlso row <> oldRow Then
+                    ' Moving by key selects the new row in the row-selecting modes.
+                    Select Case sheet.OperationMode
+                        Case OperationMode.ExtendedSelect
+                            sheet.Selection.SetSelection(row, -1, 1, -1)
+                            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(sheet, sheet.GetSelection(0)))
+                        Case OperationMode.RowMode, OperationMode.SingleSelect
+                            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(sheet, sheet.GetSelection(0)))
+                    End Select
+                End If
             Else
                 ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest)
             End If
@@ -997,7 +1007,7 @@ Namespace FarPoint.Win.Spread
             Dim ctrl As Boolean = (ModifierKeys And Keys.Control) = Keys.Control
             Dim shift As Boolean = (ModifierKeys And Keys.Shift) = Keys.Shift
             Dim oldRow As Integer = sheet.ActiveRowIndex
-            If Not MoveActiveCell(row, column) Then Return False
+            If Not MoveActiveCell(row, column, False) Then Return False
             Select Case mode
                 Case OperationMode.MultiSelect
                     sheet.Selection.ToggleRow(row)
@@ -1015,6 +1025,8 @@ Namespace FarPoint.Win.Spread
                     If shift AndAlso sheet.SelectionPolicy <> Model.SelectionPolicy.Single Then
                         sheet.Selection.SetSelection(Math.Min(oldRow, row), sheet.ActiveColumnIndex, Math.Abs(oldRow - row) + 1, 1)
                     End If
+                Case OperationMode.RowMode, OperationMode.SingleSelect
+                    If row = oldRow Then Return True
                 Case Else
                     Return True
             End Select

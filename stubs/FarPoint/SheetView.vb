@@ -648,6 +648,17 @@ Namespace FarPoint.Win.Spread
             root.SetAttribute("frozenColumns", CStr(FrozenColumnCount))
             root.SetAttribute("protect", CStr(Protect))
             root.SetAttribute("mode", CStr(CInt(m_operationMode)))
+            root.SetAttribute("trailingRows", CStr(FrozenTrailingRowCount))
+            root.SetAttribute("reference", CStr(CInt(ReferenceStyle)))
+            root.SetAttribute("columnHeaderVisible", CStr(m_columnHeader.Visible))
+            root.SetAttribute("rowHeaderVisible", CStr(m_rowHeader.Visible))
+            root.SetAttribute("grayArea", CStr(GrayAreaBackColor.ToArgb()))
+            root.SetAttribute("selectionBack", CStr(SelectionBackColor.ToArgb()))
+            root.SetAttribute("selectionFore", CStr(SelectionForeColor.ToArgb()))
+            root.SetAttribute("lockBack", CStr(LockBackColor.ToArgb()))
+            root.SetAttribute("lockFore", CStr(LockForeColor.ToArgb()))
+            XmlStore.WriteGridLine(root, "hLine", HorizontalGridLine)
+            XmlStore.WriteGridLine(root, "vLine", VerticalGridLine)
             XmlStore.WriteArea(root, "data", DataArea)
             XmlStore.WriteArea(root, "columnHeader", m_columnHeader.m_area)
             XmlStore.WriteArea(root, "rowHeader", m_rowHeader.m_area)
@@ -664,11 +675,27 @@ Namespace FarPoint.Win.Spread
             FrozenColumnCount = CInt(root.GetAttribute("frozenColumns"))
             Protect = CBool(root.GetAttribute("protect"))
             m_operationMode = CType(CInt(root.GetAttribute("mode")), OperationMode)
+            FrozenTrailingRowCount = CInt(root.GetAttribute("trailingRows"))
+            ReferenceStyle = CType(CInt(root.GetAttribute("reference")), ReferenceStyle)
+            m_columnHeader.Visible = CBool(root.GetAttribute("columnHeaderVisible"))
+            m_rowHeader.Visible = CBool(root.GetAttribute("rowHeaderVisible"))
+            GrayAreaBackColor = ArgbOrEmpty(root.GetAttribute("grayArea"))
+            SelectionBackColor = ArgbOrEmpty(root.GetAttribute("selectionBack"))
+            SelectionForeColor = ArgbOrEmpty(root.GetAttribute("selectionFore"))
+            LockBackColor = ArgbOrEmpty(root.GetAttribute("lockBack"))
+            LockForeColor = ArgbOrEmpty(root.GetAttribute("lockFore"))
+            HorizontalGridLine = XmlStore.ReadGridLine(root, "hLine", HorizontalGridLine)
+            VerticalGridLine = XmlStore.ReadGridLine(root, "vLine", VerticalGridLine)
             XmlStore.ReadArea(root, "data", DataArea)
             XmlStore.ReadArea(root, "columnHeader", m_columnHeader.m_area)
             XmlStore.ReadArea(root, "rowHeader", m_rowHeader.m_area)
             XmlStore.ReadStyle(root, "defaultStyle", DefaultStyle)
         End Sub
+        ''' <summary>A colour written as ARGB; 0 (transparent black) stands for an unset colour.</summary>
+        Private Shared Function ArgbOrEmpty(text As String) As Color
+            Dim argb As Integer = CInt(text)
+            Return If(argb = 0, Color.Empty, Color.FromArgb(argb))
+        End Function
 #End Region
 
     End Class

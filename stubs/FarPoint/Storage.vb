@@ -36,7 +36,6 @@ Namespace FarPoint.Win.Spread
         Public Size As Single = -1
         Public Visible As Boolean = True
         Public Resizable As Boolean = True
-        Public Label As String
         Public Tag As Object
         Public DataField As String = ""
         Public StyleName As String

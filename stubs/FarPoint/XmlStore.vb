@@ -54,7 +54,6 @@ Namespace FarPoint.Win.Spread
             e.SetAttribute("dataField", l.DataField)
             e.SetAttribute("merge", CStr(CInt(l.MergePolicy)))
             If Not l.LockBackColor.IsEmpty Then e.SetAttribute("lockBackColor", CStr(l.LockBackColor.ToArgb()))
-            If l.Label IsNot Nothing Then e.SetAttribute("label", l.Label)
             If l.StyleName IsNot Nothing Then e.SetAttribute("styleName", l.StyleName)
             WriteStyle(e, "style", l.Style)
         End Sub
@@ -91,6 +90,19 @@ Namespace FarPoint.Win.Spread
                 WriteSide(b, "bottom", s.m_border.Bottom)
             End If
         End Sub
+
+        Public Shared Sub WriteGridLine(parent As XmlElement, name As String, line As GridLine)
+            If line Is Nothing Then Return
+            Dim e As XmlElement = Child(parent, name)
+            e.SetAttribute("type", CStr(CInt(line.Type)))
+            e.SetAttribute("color", CStr(line.Color.ToArgb()))
+        End Sub
+
+        Public Shared Function ReadGridLine(parent As XmlElement, name As String, fallback As GridLine) As GridLine
+            Dim e As XmlElement = TryCast(parent(name), XmlElement)
+            If e Is Nothing Then Return fallback
+            Return New GridLine(CType(CInt(e.GetAttribute("type")), GridLineType), Color.FromArgb(CInt(e.GetAttribute("color"))))
+        End Function
 
         Private Shared Sub WriteSide(parent As XmlElement, name As String, side As FarPoint.Win.ComplexBorderSide)
             If side Is Nothing Then Return
@@ -169,7 +181,6 @@ Namespace FarPoint.Win.Spread
                 l.DataField = le.GetAttribute("dataField")
                 l.MergePolicy = CType(CInt(le.GetAttribute("merge")), Model.MergePolicy)
                 If le.HasAttribute("lockBackColor") Then l.LockBackColor = Color.FromArgb(CInt(le.GetAttribute("lockBackColor")))
-                l.Label = If(le.HasAttribute("label"), le.GetAttribute("label"), Nothing)
                 l.StyleName = If(le.HasAttribute("styleName"), le.GetAttribute("styleName"), Nothing)
                 If le("style") IsNot Nothing Then ReadStyle(le, "style", l.GetStyle())
             Next
