@@ -22,10 +22,9 @@ Namespace FarPoint.Win.Spread.CellType
 
     ''' <summary>Common part of every cell type: text to show, text to edit, value from typed text.</summary>
     Public MustInherit Class BaseCellType
-        Implements ICloneable
 
         ''' <summary>Text shown in the cell for a value.</summary>
-        Public Overridable Function Format(value As Object) As String
+        Friend Overridable Function Format(value As Object) As String
             If value Is Nothing OrElse IsDBNull(value) Then Return ""
             Return Convert.ToString(value, CultureInfo.CurrentCulture)
         End Function
@@ -72,9 +71,6 @@ Namespace FarPoint.Win.Spread.CellType
             TextRenderer.DrawText(g, Format(value), font, Rectangle.Inflate(r, -2, -1), foreColor, flags)
         End Sub
 
-        Public Overridable Function Clone() As Object Implements ICloneable.Clone
-            Return MemberwiseClone()
-        End Function
     End Class
 
     ''' <summary>Plain text.</summary>
@@ -82,22 +78,11 @@ Namespace FarPoint.Win.Spread.CellType
         Inherits BaseCellType
 
         Public Property MaxLength As Integer = 255
-        Public Property Multiline As Boolean
-        Public Property WordWrap As Boolean
-        Public Property [ReadOnly] As Boolean
-        Public Property CharacterCasing As CharacterCasing = CharacterCasing.Normal
-        Public Property PasswordChar As Char
 
         Friend Overrides Function TryParse(text As String, ByRef value As Object) As Boolean
             If MaxLength > 0 AndAlso text.Length > MaxLength Then text = text.Substring(0, MaxLength)
             value = If(text = "", Nothing, CObj(text))
             Return True
-        End Function
-
-        Public Overrides Function Format(value As Object) As String
-            Dim s As String = MyBase.Format(value)
-            If PasswordChar <> Nothing Then Return New String(PasswordChar, s.Length)
-            Return s
         End Function
     End Class
 
@@ -110,7 +95,7 @@ Namespace FarPoint.Win.Spread.CellType
         Public Property MaximumValue As Double = 99999999999999.0
         Public Property ShowSeparator As Boolean
         Public Property Separator As String = ","
-        Public Property DecimalSeparator As String = "."
+        Private Const DecimalSeparator As String = "."
         Public Property LeadingZero As LeadingZero = LeadingZero.Yes
         Public Property NegativeRed As Boolean
         Public Property FixedPoint As Boolean = True
@@ -123,7 +108,7 @@ Namespace FarPoint.Win.Spread.CellType
             End Get
         End Property
 
-        Public Overrides Function Format(value As Object) As String
+        Friend Overrides Function Format(value As Object) As String
             If value Is Nothing OrElse IsDBNull(value) Then Return ""
             Dim d As Double
             If Not TryNumber(value, d) Then Return Convert.ToString(value)
@@ -194,7 +179,7 @@ Namespace FarPoint.Win.Spread.CellType
         Inherits NumberCellType
 
         Public Property ShowCurrencySymbol As Boolean = True
-        Public Property CurrencySymbol As String = CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol
+        Private ReadOnly CurrencySymbol As String = CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol
 
         Public Sub New()
             ShowSeparator = True
@@ -211,10 +196,7 @@ Namespace FarPoint.Win.Spread.CellType
     Public Class CheckBoxCellType
         Inherits BaseCellType
 
-        Public Property Caption As String = ""
-        Public Property ThreeState As Boolean
-
-        Public Overrides Function Format(value As Object) As String
+        Friend Overrides Function Format(value As Object) As String
             Return If(IsChecked(value), "True", "False")
         End Function
 
@@ -256,10 +238,6 @@ Namespace FarPoint.Win.Spread.CellType
             End Select
             Dim box As New Rectangle(x, r.Top + (r.Height - size) \ 2, size, size)
             ControlPaint.DrawCheckBox(g, box, If(IsChecked(value), ButtonState.Checked, ButtonState.Normal) Or ButtonState.Flat)
-            If Caption <> "" Then
-                TextRenderer.DrawText(g, Caption, font, New Rectangle(box.Right + 2, r.Top, Math.Max(0, r.Right - box.Right - 2), r.Height), foreColor,
-                                      TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
-            End If
         End Sub
     End Class
 
@@ -274,9 +252,6 @@ Namespace FarPoint.Win.Spread.CellType
         Public Property DateDefault As Date = Date.Today
         Public Property TimeDefault As Date
         Public Property MaximumTime As TimeSpan = New TimeSpan(0, 23, 59, 59, 999)
-        Public Property MinimumTime As TimeSpan = TimeSpan.Zero
-        Public Property MaximumDate As Date = Date.MaxValue
-        Public Property MinimumDate As Date = Date.MinValue
 
         Friend ReadOnly Property Pattern As String
             Get
@@ -291,7 +266,7 @@ Namespace FarPoint.Win.Spread.CellType
             End Get
         End Property
 
-        Public Overrides Function Format(value As Object) As String
+        Friend Overrides Function Format(value As Object) As String
             If value Is Nothing OrElse IsDBNull(value) Then Return ""
             If TypeOf value Is Date Then Return CDate(value).ToString(Pattern, CultureInfo.CurrentCulture)
             Dim d As Date
@@ -304,7 +279,6 @@ Namespace FarPoint.Win.Spread.CellType
             Dim d As Date
             If Not Date.TryParseExact(text.Trim(), Pattern, CultureInfo.CurrentCulture, DateTimeStyles.AllowWhiteSpaces, d) AndAlso
                Not Date.TryParse(text.Trim(), CultureInfo.CurrentCulture, DateTimeStyles.AllowWhiteSpaces, d) Then Return False
-            If d < MinimumDate OrElse d > MaximumDate Then Return False
             value = d
             Return True
         End Function

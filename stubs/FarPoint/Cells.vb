@@ -17,18 +17,6 @@ Namespace FarPoint.Win.Spread
             m_c1 = Math.Min(c1, c2) : m_c2 = Math.Max(c1, c2)
         End Sub
 
-        Public ReadOnly Property Row As Row
-            Get
-                Return New Row(m_area, m_r1, m_r2)
-            End Get
-        End Property
-
-        Public ReadOnly Property Column As Column
-            Get
-                Return New Column(m_area, m_c1, m_c2)
-            End Get
-        End Property
-
         Private Sub ForEachCell(action As Action(Of Integer, Integer))
             For r As Integer = m_r1 To m_r2
                 For c As Integer = m_c1 To m_c2
@@ -62,26 +50,6 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(v As String)
                 ForEachCell(Sub(r, c) m_area.SetText(r, c, v))
-            End Set
-        End Property
-
-        Public Property Tag As Object
-            Get
-                Dim d As CellData = First()
-                Return If(d Is Nothing, Nothing, d.Tag)
-            End Get
-            Set(v As Object)
-                ForEachCell(Sub(r, c) m_area.Data(r, c, True).Tag = v)
-            End Set
-        End Property
-
-        Public Property Note As String
-            Get
-                Dim d As CellData = First()
-                Return If(d Is Nothing, Nothing, d.Note)
-            End Get
-            Set(v As String)
-                ForEachCell(Sub(r, c) m_area.Data(r, c, True).Note = v)
             End Set
         End Property
 
@@ -331,15 +299,6 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        Public Property Tag As Object
-            Get
-                Return Line(m_i1).Tag
-            End Get
-            Set(v As Object)
-                EachLine(Sub(l) l.Tag = v)
-            End Set
-        End Property
-
         Public Property Locked As Boolean
             Get
                 Dim s As NamedStyle = FirstStyle()
@@ -446,12 +405,6 @@ Namespace FarPoint.Win.Spread
             End Get
         End Property
 
-        Public ReadOnly Property Index As Integer
-            Get
-                Return m_i1
-            End Get
-        End Property
-
         Public Property Width As Single
             Get
                 Return SizeValue()
@@ -527,12 +480,6 @@ Namespace FarPoint.Win.Spread
         Friend Overrides ReadOnly Property IsRow As Boolean
             Get
                 Return True
-            End Get
-        End Property
-
-        Public ReadOnly Property Index As Integer
-            Get
-                Return m_i1
             End Get
         End Property
 

@@ -9,13 +9,12 @@ Namespace FarPoint.Win.Spread
     Public Class CellClickEventArgs
         Inherits EventArgs
 
-        Public Sub New(view As SheetView, row As Integer, column As Integer, x As Integer, y As Integer,
+        Public Sub New(row As Integer, column As Integer, x As Integer, y As Integer,
                        button As MouseButtons, columnHeader As Boolean, rowHeader As Boolean)
-            Me.View = view : Me.Row = row : Me.Column = column : Me.X = x : Me.Y = y
+            Me.Row = row : Me.Column = column : Me.X = x : Me.Y = y
             Me.Button = button : Me.ColumnHeader = columnHeader : Me.RowHeader = rowHeader
         End Sub
 
-        Public ReadOnly Property View As SheetView
         Public ReadOnly Property Row As Integer
         Public ReadOnly Property Column As Integer
         Public ReadOnly Property X As Integer
@@ -31,11 +30,10 @@ Namespace FarPoint.Win.Spread
     Public Class EnterCellEventArgs
         Inherits EventArgs
 
-        Public Sub New(view As SheetView, row As Integer, column As Integer)
-            Me.View = view : Me.Row = row : Me.Column = column
+        Public Sub New(row As Integer, column As Integer)
+            Me.Row = row : Me.Column = column
         End Sub
 
-        Public ReadOnly Property View As SheetView
         Public ReadOnly Property Row As Integer
         Public ReadOnly Property Column As Integer
     End Class
@@ -44,11 +42,10 @@ Namespace FarPoint.Win.Spread
     Public Class LeaveCellEventArgs
         Inherits EventArgs
 
-        Public Sub New(view As SheetView, row As Integer, column As Integer, newRow As Integer, newColumn As Integer)
-            Me.View = view : Me.Row = row : Me.Column = column : Me.NewRow = newRow : Me.NewColumn = newColumn
+        Public Sub New(row As Integer, column As Integer, newRow As Integer, newColumn As Integer)
+            Me.Row = row : Me.Column = column : Me.NewRow = newRow : Me.NewColumn = newColumn
         End Sub
 
-        Public ReadOnly Property View As SheetView
         Public ReadOnly Property Row As Integer
         Public ReadOnly Property Column As Integer
         Public ReadOnly Property NewRow As Integer
@@ -56,29 +53,14 @@ Namespace FarPoint.Win.Spread
         Public Property Cancel As Boolean
     End Class
 
-    ''' <summary>Something happened in the editor of a cell (text changed, check box clicked).</summary>
+    ''' <summary>A check box cell was clicked.</summary>
     Public Class EditorNotifyEventArgs
         Inherits EventArgs
 
-        Public Sub New(view As SheetView, editingControl As Control, row As Integer, column As Integer)
-            Me.View = view : Me.EditingControl = editingControl : Me.Row = row : Me.Column = column
+        Public Sub New(row As Integer, column As Integer)
+            Me.Row = row : Me.Column = column
         End Sub
 
-        Public ReadOnly Property View As SheetView
-        Public ReadOnly Property EditingControl As Control
-        Public ReadOnly Property Row As Integer
-        Public ReadOnly Property Column As Integer
-    End Class
-
-    ''' <summary>The value of a cell was changed by the user.</summary>
-    Public Class ChangeEventArgs
-        Inherits EventArgs
-
-        Public Sub New(view As SheetView, row As Integer, column As Integer)
-            Me.View = view : Me.Row = row : Me.Column = column
-        End Sub
-
-        Public ReadOnly Property View As SheetView
         Public ReadOnly Property Row As Integer
         Public ReadOnly Property Column As Integer
     End Class
@@ -103,35 +85,19 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property ColumnList As ColumnWidthChangeExtents()
     End Class
 
-    ''' <summary>A block of rows whose height changed.</summary>
-    Public Class RowHeightChangeExtents
-        Public Sub New(firstRow As Integer, lastRow As Integer)
-            Me.FirstRow = firstRow : Me.LastRow = lastRow
-        End Sub
-
-        Public ReadOnly Property FirstRow As Integer
-        Public ReadOnly Property LastRow As Integer
-    End Class
-
+    ''' <summary>The user changed the height of a row.</summary>
     Public Class RowHeightChangedEventArgs
         Inherits EventArgs
-
-        Public Sub New(rowList As RowHeightChangeExtents())
-            Me.RowList = rowList
-        End Sub
-
-        Public ReadOnly Property RowList As RowHeightChangeExtents()
     End Class
 
     ''' <summary>The first scrolled row shown has changed.</summary>
     Public Class TopChangeEventArgs
         Inherits EventArgs
 
-        Public Sub New(oldTop As Integer, newTop As Integer)
-            Me.OldTop = oldTop : Me.NewTop = newTop
+        Public Sub New(newTop As Integer)
+            Me.NewTop = newTop
         End Sub
 
-        Public ReadOnly Property OldTop As Integer
         Public ReadOnly Property NewTop As Integer
     End Class
 
@@ -139,24 +105,16 @@ Namespace FarPoint.Win.Spread
     Public Class LeftChangeEventArgs
         Inherits EventArgs
 
-        Public Sub New(oldLeft As Integer, newLeft As Integer)
-            Me.OldLeft = oldLeft : Me.NewLeft = newLeft
+        Public Sub New(newLeft As Integer)
+            Me.NewLeft = newLeft
         End Sub
 
-        Public ReadOnly Property OldLeft As Integer
         Public ReadOnly Property NewLeft As Integer
     End Class
 
     ''' <summary>The user changed the selection.</summary>
     Public Class SelectionChangedEventArgs
         Inherits EventArgs
-
-        Public Sub New(view As SheetView, range As Model.CellRange)
-            Me.View = view : Me.Range = range
-        End Sub
-
-        Public ReadOnly Property View As SheetView
-        Public ReadOnly Property Range As Model.CellRange
     End Class
 
 End Namespace

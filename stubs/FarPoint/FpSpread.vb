@@ -58,10 +58,6 @@ Namespace FarPoint.Win.Spread
         Public Event CellDoubleClick As EventHandler(Of CellClickEventArgs)
         Public Event EnterCell As EventHandler(Of EnterCellEventArgs)
         Public Event LeaveCell As EventHandler(Of LeaveCellEventArgs)
-        Public Event Change As EventHandler(Of ChangeEventArgs)
-        Public Event EditChange As EventHandler(Of EditorNotifyEventArgs)
-        Public Event EditModeOn As EventHandler
-        Public Event EditModeOff As EventHandler
         Public Event ButtonClicked As EventHandler(Of EditorNotifyEventArgs)
         Public Event ColumnWidthChanged As EventHandler(Of ColumnWidthChangedEventArgs)
         Public Event RowHeightChanged As EventHandler(Of RowHeightChangedEventArgs)
@@ -314,7 +310,7 @@ Namespace FarPoint.Win.Spread
             sheet.ViewTop = top
             Relayout()
             PlaceEditor()
-            RaiseEvent TopChange(Me, New TopChangeEventArgs(old, top))
+            RaiseEvent TopChange(Me, New TopChangeEventArgs(top))
         End Sub
 
         Private Sub SetLeft(left As Integer)
@@ -325,7 +321,7 @@ Namespace FarPoint.Win.Spread
             sheet.ViewLeft = left
             Relayout()
             PlaceEditor()
-            RaiseEvent LeftChange(Me, New LeftChangeEventArgs(old, left))
+            RaiseEvent LeftChange(Me, New LeftChangeEventArgs(left))
         End Sub
 
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
@@ -475,7 +471,6 @@ Namespace FarPoint.Win.Spread
                     Dim lockBack As Color = area.Columns.Line(column).LockBackColor
                     If lockBack.IsEmpty Then lockBack = sheet.LockBackColor
                     If Not lockBack.IsEmpty Then back = lockBack
-                    If Not sheet.LockForeColor.IsEmpty Then fore = sheet.LockForeColor
                 End If
                 Dim isActive As Boolean = row = sheet.ActiveRowIndex AndAlso column = sheet.ActiveColumnIndex AndAlso sheet.OperationMode = OperationMode.Normal
                 If Not isActive AndAlso sheet.IsSelected(row, column) Then
@@ -521,12 +516,6 @@ Namespace FarPoint.Win.Spread
             End If
             Dim border As FarPoint.Win.ComplexBorder = area.BorderAt(row, column)
             If border IsNot Nothing Then border.Paint(g, r)
-            Dim d As CellData = area.Data(row, column)
-            If d IsNot Nothing AndAlso Not String.IsNullOrEmpty(d.Note) Then
-                Using br As New SolidBrush(Color.Red)
-                    g.FillPolygon(br, {New Point(r.Right - 6, r.Top), New Point(r.Right - 1, r.Top), New Point(r.Right - 1, r.Top + 5)})
-                End Using
-            End If
         End Sub
 
         Private Shared ReadOnly s_general As New CellType.TextCellType()
@@ -617,20 +606,20 @@ Namespace FarPoint.Win.Spread
             If Not EndEdit(True) Then Return False
             Dim oldRow As Integer = sheet.ActiveRowIndex, oldColumn As Integer = sheet.ActiveColumnIndex
             If row <> oldRow OrElse column <> oldColumn Then
-                Dim le As New LeaveCellEventArgs(sheet, oldRow, oldColumn, row, column)
+                Dim le As New LeaveCellEventArgs(oldRow, oldColumn, row, column)
                 RaiseEvent LeaveCell(Me, le)
                 If le.Cancel Then Return False
                 sheet.SetActiveCell(row, column)
                 ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest)
-                RaiseEvent EnterCell(Me, New EnterCellEventArgs(sheet, row, column))
+                RaiseEvent EnterCell(Me, New EnterCellEventArgs(row, column))
                 If byKey AndAlso row <> oldRow Then
                     ' Moving by key selects the new row in the row-selecting modes.
                     Select Case sheet.OperationMode
                         Case OperationMode.ExtendedSelect
                             sheet.Selection.SetSelection(row, -1, 1, -1)
-                            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(sheet, sheet.GetSelection(0)))
+                            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs())
                         Case OperationMode.RowMode, OperationMode.SingleSelect
-                            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(sheet, sheet.GetSelection(0)))
+                            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs())
                     End Select
                 End If
             Else
@@ -728,13 +717,6 @@ Namespace FarPoint.Win.Spread
 #End Region
 
 #Region "Editing"
-        ''' <summary>True while a cell editor is open.</summary>
-        Public ReadOnly Property EditMode As Boolean
-            Get
-                Return m_editor IsNot Nothing
-            End Get
-        End Property
-
         ''' <summary>Opens the text editor on the active cell (initial = typed character, or Nothing to keep the text).</summary>
         Friend Sub StartEdit(initial As String)
             Dim sheet As SheetView = ActiveSheet
@@ -754,9 +736,6 @@ Namespace FarPoint.Win.Spread
             Dim tc As CellType.TextCellType = TryCast(ct, CellType.TextCellType)
             If tc IsNot Nothing Then
                 m_editor.MaxLength = If(tc.MaxLength > 0, tc.MaxLength, 32767)
-                m_editor.CharacterCasing = tc.CharacterCasing
-                m_editor.Multiline = tc.Multiline
-                If tc.PasswordChar <> Nothing Then m_editor.PasswordChar = tc.PasswordChar
             End If
             Select Case sheet.DataArea.HAlignAt(r, c)
                 Case CellHorizontalAlignment.Right : m_editor.TextAlign = HorizontalAlignment.Right
@@ -765,12 +744,10 @@ Namespace FarPoint.Win.Spread
                     If ct IsNot Nothing AndAlso ct.GeneralAlignment = CellHorizontalAlignment.Right Then m_editor.TextAlign = HorizontalAlignment.Right
             End Select
             m_editor.Text = If(initial, m_editOriginal)
-            AddHandler m_editor.TextChanged, AddressOf Editor_TextChanged
             Controls.Add(m_editor)
             PlaceEditor()
             m_editor.Focus()
             m_editor.SelectionStart = m_editor.TextLength
-            RaiseEvent EditModeOn(Me, EventArgs.Empty)
         End Sub
 
         Private Sub PlaceEditor()
@@ -782,10 +759,6 @@ Namespace FarPoint.Win.Spread
                 Dim h As Integer = Math.Min(r.Height - 4, m_editor.PreferredHeight)
                 m_editor.Bounds = New Rectangle(r.Left + 2, r.Top + Math.Max(2, (r.Height - h) \ 2), Math.Max(1, r.Width - 5), Math.Max(1, h))
             End If
-        End Sub
-
-        Private Sub Editor_TextChanged(sender As Object, e As EventArgs)
-            RaiseEvent EditChange(Me, New EditorNotifyEventArgs(m_editSheet, m_editor, m_editRow, m_editColumn))
         End Sub
 
         ''' <summary>Closes the editor, keeping (commit) or dropping the typed text. False when the text is not valid.</summary>
@@ -813,13 +786,10 @@ Namespace FarPoint.Win.Spread
             Dim row As Integer = m_editRow, column As Integer = m_editColumn
             m_editor = Nothing
             m_editSheet = Nothing
-            RemoveHandler ed.TextChanged, AddressOf Editor_TextChanged
             Dim hadFocus As Boolean = ed.Focused
             Controls.Remove(ed)
             ed.Dispose()
             If hadFocus Then Focus()
-            RaiseEvent EditModeOff(Me, EventArgs.Empty)
-            If commit Then RaiseEvent Change(Me, New ChangeEventArgs(sheet, row, column))
             Relayout()
             Return True
         End Function
@@ -829,8 +799,7 @@ Namespace FarPoint.Win.Spread
             Dim v As Object = sheet.DataArea.GetValue(row, column)
             sheet.DataArea.SetValue(row, column, Not CellType.CheckBoxCellType.IsChecked(v))
             Relayout()
-            RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(sheet, Nothing, row, column))
-            RaiseEvent Change(Me, New ChangeEventArgs(sheet, row, column))
+            RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(row, column))
         End Sub
 
         ''' <summary>Keys typed in the editor: the spread's KeyDown first, then the editing input map.</summary>
@@ -980,13 +949,13 @@ Namespace FarPoint.Win.Spread
             End If
             Select Case hit
                 Case HitArea.ColumnHeader, HitArea.RowHeader
-                    Dim ce As New CellClickEventArgs(sheet, row, column, e.X, e.Y, e.Button, hit = HitArea.ColumnHeader, hit = HitArea.RowHeader)
+                    Dim ce As New CellClickEventArgs(row, column, e.X, e.Y, e.Button, hit = HitArea.ColumnHeader, hit = HitArea.RowHeader)
                     RaiseEvent CellClick(Me, ce)
                     If hit = HitArea.RowHeader AndAlso Not ce.Cancel AndAlso e.Button = MouseButtons.Left Then
                         ClickRow(sheet, row, NextVisible(sheet.ColumnAxis, -1, 1))
                     End If
                 Case HitArea.Data
-                    Dim ce As New CellClickEventArgs(sheet, row, column, e.X, e.Y, e.Button, False, False)
+                    Dim ce As New CellClickEventArgs(row, column, e.X, e.Y, e.Button, False, False)
                     RaiseEvent CellClick(Me, ce)
                     If ce.Cancel OrElse sheet.OperationMode = OperationMode.ReadOnly Then Return
                     Dim wasActive As Boolean = row = sheet.ActiveRowIndex AndAlso column = sheet.ActiveColumnIndex
@@ -1030,7 +999,7 @@ Namespace FarPoint.Win.Spread
                 Case Else
                     Return True
             End Select
-            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(sheet, sheet.GetSelection(Math.Max(0, sheet.SelectionCount - 1))))
+            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs())
             Relayout()
             Return True
         End Function
@@ -1081,11 +1050,11 @@ Namespace FarPoint.Win.Spread
             ElseIf m_resizeRow >= 0 Then
                 Dim r As Integer = m_resizeRow
                 m_resizeRow = -1
-                RaiseEvent RowHeightChanged(Me, New RowHeightChangedEventArgs({New RowHeightChangeExtents(r, r)}))
+                RaiseEvent RowHeightChanged(Me, New RowHeightChangedEventArgs())
             ElseIf m_dragAnchor.X >= 0 Then
                 m_dragAnchor = New Point(-1, -1)
                 If ActiveSheet IsNot Nothing AndAlso ActiveSheet.SelectionCount > 0 Then
-                    RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(ActiveSheet, ActiveSheet.GetSelection(0)))
+                    RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs())
                 End If
             End If
         End Sub
@@ -1098,7 +1067,7 @@ Namespace FarPoint.Win.Spread
             Dim hit As HitArea = HitTest(e.Location, row, column)
             If hit = HitArea.None OrElse hit = HitArea.Corner Then Return
             If hit = HitArea.ColumnHeader AndAlso GetLayout().Columns.EdgeAt(e.X) >= 0 Then Return
-            Dim ce As New CellClickEventArgs(sheet, row, column, e.X, e.Y, e.Button, hit = HitArea.ColumnHeader, hit = HitArea.RowHeader)
+            Dim ce As New CellClickEventArgs(row, column, e.X, e.Y, e.Button, hit = HitArea.ColumnHeader, hit = HitArea.RowHeader)
             RaiseEvent CellDoubleClick(Me, ce)
             If ce.Cancel OrElse hit <> HitArea.Data OrElse e.Button <> MouseButtons.Left Then Return
             Dim ar, ac, rs, cs As Integer

@@ -30,8 +30,8 @@ Namespace FarPoint.Win.Spread
 
     ''' <summary>A key with its modifier keys.</summary>
     Public Class Keystroke
-        Public ReadOnly Property KeyCode As Keys
-        Public ReadOnly Property Modifiers As Keys
+        Friend ReadOnly KeyCode As Keys
+        Friend ReadOnly Modifiers As Keys
 
         Public Sub New(keyCode As Keys, modifiers As Keys)
             Me.KeyCode = keyCode And Keys.KeyCode
@@ -56,7 +56,7 @@ Namespace FarPoint.Win.Spread
             m_map(keystroke) = action
         End Sub
 
-        Public Function [Get](keystroke As Keystroke) As SpreadActions
+        Friend Function [Get](keystroke As Keystroke) As SpreadActions
             Dim a As SpreadActions
             If m_map.TryGetValue(keystroke, a) Then Return a
             Return SpreadActions.None

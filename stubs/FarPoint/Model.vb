@@ -40,14 +40,11 @@ Namespace FarPoint.Win.Spread.Model
             Me.Row = row : Me.Column = column : Me.RowCount = rowCount : Me.ColumnCount = columnCount
         End Sub
 
-        Public Function Contains(r As Integer, c As Integer) As Boolean
+        Friend Function Contains(r As Integer, c As Integer) As Boolean
             Return (Row < 0 OrElse (r >= Row AndAlso r < Row + RowCount)) AndAlso
                    (Column < 0 OrElse (c >= Column AndAlso c < Column + ColumnCount))
         End Function
 
-        Public Overrides Function ToString() As String
-            Return String.Format("{0},{1} {2}x{3}", Row, Column, RowCount, ColumnCount)
-        End Function
     End Class
 
     ''' <summary>The selected blocks of a sheet.</summary>
@@ -56,10 +53,6 @@ Namespace FarPoint.Win.Spread.Model
         Property SelectionUnit As SelectionUnit
         Sub AddSelection(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer)
         Sub ClearSelection()
-        Sub SetSelection(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer)
-        Function IsSelected(row As Integer, column As Integer) As Boolean
-        ReadOnly Property Count As Integer
-        Function GetSelections() As CellRange()
     End Interface
 
     ''' <summary>Plain selection model: a list of ranges.</summary>
@@ -78,7 +71,7 @@ Namespace FarPoint.Win.Spread.Model
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
-        Public Sub SetSelection(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer) Implements ISheetSelectionModel.SetSelection
+        Friend Sub SetSelection(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer)
             m_ranges.Clear()
             AddSelection(row, column, rowCount, columnCount)
         End Sub
@@ -89,20 +82,20 @@ Namespace FarPoint.Win.Spread.Model
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
-        Public Function IsSelected(row As Integer, column As Integer) As Boolean Implements ISheetSelectionModel.IsSelected
+        Friend Function IsSelected(row As Integer, column As Integer) As Boolean
             For Each r As CellRange In m_ranges
                 If r.Contains(row, column) Then Return True
             Next
             Return False
         End Function
 
-        Public ReadOnly Property Count As Integer Implements ISheetSelectionModel.Count
+        Friend ReadOnly Property Count As Integer
             Get
                 Return m_ranges.Count
             End Get
         End Property
 
-        Public Function GetSelections() As CellRange() Implements ISheetSelectionModel.GetSelections
+        Friend Function GetSelections() As CellRange()
             Return m_ranges.ToArray()
         End Function
 

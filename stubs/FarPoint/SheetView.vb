@@ -24,7 +24,6 @@ Namespace FarPoint.Win.Spread
         Private m_columnFooter As ColumnFooter
         Private m_selection As DefaultSheetSelectionModel
         Private m_models As SheetModels
-        Private m_localStyles As NamedStyleCollection
         Private m_activeRow, m_activeColumn As Integer
         Private m_dataSource As Object
         Private m_view As DataView
@@ -71,11 +70,11 @@ Namespace FarPoint.Win.Spread
             Visible = True
             Protect = True
             FrozenRowCount = 0 : FrozenColumnCount = 0 : FrozenTrailingRowCount = 0
-            AutoGenerateColumns = True : DataAutoCellTypes = True : DataAutoSizeColumns = True : DataAutoHeadings = True
+            AutoGenerateColumns = True : DataAutoCellTypes = True : DataAutoSizeColumns = True
             GrayAreaBackColor = SystemColors.AppWorkspace
             SelectionBackColor = Color.FromArgb(120, SystemColors.Highlight)
             SelectionForeColor = Color.Empty
-            LockBackColor = Color.Empty : LockForeColor = Color.Empty
+            LockBackColor = Color.Empty
             HorizontalGridLine = New GridLine(GridLineType.Flat, Color.FromArgb(208, 215, 229))
             VerticalGridLine = New GridLine(GridLineType.Flat, Color.FromArgb(208, 215, 229))
             SheetCornerStyle = New NamedStyle(Nothing, "CornerDefault")
@@ -88,13 +87,11 @@ Namespace FarPoint.Win.Spread
 #Region "Designer and appearance settings"
         Public Property SheetName As String
         Public Property Visible As Boolean
-        Public Property Tag As Object
         Public Property ReferenceStyle As ReferenceStyle
         Public Property GrayAreaBackColor As Color
         Public Property SelectionBackColor As Color
         Public Property SelectionForeColor As Color
         Public Property LockBackColor As Color
-        Public Property LockForeColor As Color
         Public Property HorizontalGridLine As GridLine
         Public Property VerticalGridLine As GridLine
         Public Property SheetCornerStyle As NamedStyle
@@ -129,19 +126,9 @@ Namespace FarPoint.Win.Spread
             End Get
         End Property
 
-        ''' <summary>Named styles kept by the sheet itself (used when it is in no spread).</summary>
-        Public ReadOnly Property NamedStyles As NamedStyleCollection
-            Get
-                If Owner IsNot Nothing Then Return Owner.NamedStyles
-                If m_localStyles Is Nothing Then m_localStyles = New NamedStyleCollection()
-                Return m_localStyles
-            End Get
-        End Property
-
         Friend Function FindNamedStyle(name As String) As NamedStyle
             Dim s As NamedStyle = Nothing
             If Owner IsNot Nothing Then s = Owner.NamedStyles.Find(name)
-            If s Is Nothing AndAlso m_localStyles IsNot Nothing Then s = m_localStyles.Find(name)
             If s Is Nothing Then s = NamedStyle.BuiltIn(name)
             Return s
         End Function
@@ -271,38 +258,8 @@ Namespace FarPoint.Win.Spread
             RemoveRows(row, 1)
         End Sub
 
-        ''' <summary>Empties the values (and with dataOnly False also the settings) of a block of cells.</summary>
-        Public Sub ClearRange(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer, dataOnly As Boolean)
-            Dim r2 As Integer = If(rowCount < 0, Me.RowCount, row + rowCount) - 1
-            Dim c2 As Integer = If(columnCount < 0, Me.ColumnCount, column + columnCount) - 1
-            For r As Integer = Math.Max(0, row) To r2
-                For c As Integer = Math.Max(0, column) To c2
-                    If dataOnly Then
-                        DataArea.SetValue(r, c, Nothing)
-                    Else
-                        DataArea.Store.SetData(r, c, Nothing)
-                    End If
-                Next
-            Next
-            DataArea.SpansChanged()
-            NotifyChanged()
-        End Sub
-
-        Public Function GetValue(row As Integer, column As Integer) As Object
-            Return DataArea.GetValue(row, column)
-        End Function
-
         Public Sub SetValue(row As Integer, column As Integer, value As Object)
             DataArea.SetValue(row, column, value)
-            NotifyChanged()
-        End Sub
-
-        Public Function GetText(row As Integer, column As Integer) As String
-            Return DataArea.GetText(row, column)
-        End Function
-
-        Public Sub SetText(row As Integer, column As Integer, value As String)
-            DataArea.SetText(row, column, value)
             NotifyChanged()
         End Sub
 
@@ -310,9 +267,7 @@ Namespace FarPoint.Win.Spread
         Friend Function CanEdit(row As Integer, column As Integer) As Boolean
             If row < 0 OrElse column < 0 OrElse row >= RowCount OrElse column >= ColumnCount Then Return False
             If m_operationMode <> OperationMode.Normal AndAlso m_operationMode <> OperationMode.RowMode Then Return False
-            If Protect AndAlso DataArea.LockedAt(row, column) Then Return False
-            Dim tc As CellType.TextCellType = TryCast(DataArea.CellTypeAt(row, column), CellType.TextCellType)
-            Return tc Is Nothing OrElse Not tc.ReadOnly
+            Return Not (Protect AndAlso DataArea.LockedAt(row, column))
         End Function
 #End Region
 
@@ -370,24 +325,6 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        Public ReadOnly Property ActiveCell As Cell
-            Get
-                Return New Cell(DataArea, m_activeRow, m_activeColumn, m_activeRow, m_activeColumn)
-            End Get
-        End Property
-
-        Public ReadOnly Property ActiveRow As Row
-            Get
-                Return New Row(DataArea, m_activeRow, m_activeRow)
-            End Get
-        End Property
-
-        Public ReadOnly Property ActiveColumn As Column
-            Get
-                Return New Column(DataArea, m_activeColumn, m_activeColumn)
-            End Get
-        End Property
-
         Public Sub SetActiveCell(row As Integer, column As Integer)
             SetActiveCell(row, column, True)
         End Sub
@@ -438,7 +375,7 @@ Namespace FarPoint.Win.Spread
             Return m_selection.GetSelections()
         End Function
 
-        Public Function IsSelected(row As Integer, column As Integer) As Boolean
+        Friend Function IsSelected(row As Integer, column As Integer) As Boolean
             Return m_selection.IsSelected(row, column)
         End Function
 
@@ -491,8 +428,6 @@ Namespace FarPoint.Win.Spread
         Public Property AutoGenerateColumns As Boolean
         Public Property DataAutoCellTypes As Boolean
         Public Property DataAutoSizeColumns As Boolean
-        Public Property DataAutoHeadings As Boolean
-        Public Property DataMember As String
 
         ''' <summary>A DataSet (first table or DataMember), DataTable or DataView whose rows fill the sheet.</summary>
         Public Property DataSource As Object
@@ -518,7 +453,6 @@ Namespace FarPoint.Win.Spread
             If TypeOf source Is DataTable Then Return DirectCast(source, DataTable).DefaultView
             Dim ds As DataSet = TryCast(source, DataSet)
             If ds IsNot Nothing Then
-                If Not String.IsNullOrEmpty(DataMember) AndAlso ds.Tables.Contains(DataMember) Then Return ds.Tables(DataMember).DefaultView
                 If ds.Tables.Count > 0 Then Return ds.Tables(0).DefaultView
             End If
             Return Nothing
@@ -539,7 +473,7 @@ Namespace FarPoint.Win.Spread
             ColumnCount = cols.Count
             For c As Integer = 0 To cols.Count - 1
                 ColumnAxis.Lines(c).DataField = cols(c).ColumnName
-                If DataAutoHeadings Then Columns(c).Label = cols(c).ColumnName
+                Columns(c).Label = cols(c).ColumnName
                 If DataAutoCellTypes Then
                     Dim t As Type = cols(c).DataType
                     Dim ct As CellType.BaseCellType
@@ -656,7 +590,6 @@ Namespace FarPoint.Win.Spread
             root.SetAttribute("selectionBack", CStr(SelectionBackColor.ToArgb()))
             root.SetAttribute("selectionFore", CStr(SelectionForeColor.ToArgb()))
             root.SetAttribute("lockBack", CStr(LockBackColor.ToArgb()))
-            root.SetAttribute("lockFore", CStr(LockForeColor.ToArgb()))
             XmlStore.WriteGridLine(root, "hLine", HorizontalGridLine)
             XmlStore.WriteGridLine(root, "vLine", VerticalGridLine)
             XmlStore.WriteArea(root, "data", DataArea)
@@ -683,7 +616,6 @@ Namespace FarPoint.Win.Spread
             SelectionBackColor = ArgbOrEmpty(root.GetAttribute("selectionBack"))
             SelectionForeColor = ArgbOrEmpty(root.GetAttribute("selectionFore"))
             LockBackColor = ArgbOrEmpty(root.GetAttribute("lockBack"))
-            LockForeColor = ArgbOrEmpty(root.GetAttribute("lockFore"))
             HorizontalGridLine = XmlStore.ReadGridLine(root, "hLine", HorizontalGridLine)
             VerticalGridLine = XmlStore.ReadGridLine(root, "vLine", VerticalGridLine)
             XmlStore.ReadArea(root, "data", DataArea)

@@ -8,8 +8,6 @@ Namespace FarPoint.Win.Spread
     ''' <summary>What one cell holds besides the row/column settings.</summary>
     Friend Class CellData
         Public Value As Object
-        Public Tag As Object
-        Public Note As String
         Public RowSpan As Integer = 1
         Public ColumnSpan As Integer = 1
         Public StyleName As String
@@ -36,7 +34,6 @@ Namespace FarPoint.Win.Spread
         Public Size As Single = -1
         Public Visible As Boolean = True
         Public Resizable As Boolean = True
-        Public Tag As Object
         Public DataField As String = ""
         Public StyleName As String
         Public Style As NamedStyle
@@ -355,9 +352,7 @@ Namespace FarPoint.Win.Spread
 
         Public Function WordWrapAt(r As Integer, c As Integer) As Boolean
             Dim v As Object = Resolve(r, c, Function(s) If(s.m_wordWrap.HasValue, CObj(s.m_wordWrap.Value), Nothing))
-            If v IsNot Nothing Then Return CBool(v)
-            Dim tc As CellType.TextCellType = TryCast(CellTypeAt(r, c), CellType.TextCellType)
-            Return tc IsNot Nothing AndAlso (tc.WordWrap OrElse tc.Multiline)
+            Return v IsNot Nothing AndAlso CBool(v)
         End Function
 
         Public Function GetValue(r As Integer, c As Integer) As Object

@@ -30,7 +30,7 @@ Namespace FarPoint.Win.Spread
             Me.Name = name
         End Sub
 
-        Public Sub New(name As String, parent As String)
+        Friend Sub New(name As String, parent As String)
             Me.Name = name
             Me.Parent = parent
         End Sub
@@ -105,7 +105,7 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        Public Property Border As FarPoint.Win.ComplexBorder
+        Friend Property Border As FarPoint.Win.ComplexBorder
             Get
                 Return m_border
             End Get
@@ -174,19 +174,14 @@ Namespace FarPoint.Win.Spread
             Next
         End Sub
 
-        Public Overloads Function IndexOf(name As String) As Integer
+        Private Overloads Function IndexOf(name As String) As Integer
             For i As Integer = 0 To Count - 1
                 If String.Equals(Me(i).Name, name, StringComparison.Ordinal) Then Return i
             Next
             Return -1
         End Function
 
-        Public Overloads Sub Remove(name As String)
-            Dim i As Integer = IndexOf(name)
-            If i >= 0 Then RemoveAt(i)
-        End Sub
-
-        Public Function Find(name As String) As NamedStyle
+        Friend Function Find(name As String) As NamedStyle
             Dim i As Integer = IndexOf(name)
             Return If(i >= 0, Me(i), Nothing)
         End Function
@@ -240,14 +235,15 @@ Namespace FarPoint.Win.Spread
 
     ''' <summary>A set of sheet colours applied together (gray area, cells, grid lines, selection).</summary>
     Public Class SheetSkin
-        Public ReadOnly Property Name As String
-        Public ReadOnly Property GrayAreaBackColor As Color
-        Public ReadOnly Property CellBackColor As Color
-        Public ReadOnly Property CellForeColor As Color
-        Public ReadOnly Property GridLineColor As Color
-        Public ReadOnly Property GridLines As GridLines
-        Public ReadOnly Property SelectionBackColor As Color
-        Public ReadOnly Property SelectionForeColor As Color
+        Private ReadOnly Name As String
+        Private ReadOnly GrayAreaBackColor As Color
+        Private ReadOnly CellBackColor As Color
+        Private ReadOnly CellForeColor As Color
+        Private ReadOnly GridLineColor As Color
+        Private ReadOnly GridLines As GridLines
+        Private ReadOnly SelectionBackColor As Color
+        Private ReadOnly SelectionForeColor As Color
+        ''' <summary>The further colours, flags and style names of the skin (kept).</summary>
         Private ReadOnly m_rest As Object()
 
         Public Sub New(name As String, grayAreaBackColor As Color, cellBackColor As Color, cellForeColor As Color,
@@ -265,7 +261,7 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>Puts the skin's colours on a sheet.</summary>
-        Public Sub Apply(sheet As SheetView)
+        Friend Sub Apply(sheet As SheetView)
             sheet.GrayAreaBackColor = GrayAreaBackColor
             If Not CellBackColor.IsEmpty Then sheet.DefaultStyle.BackColor = CellBackColor
             If Not CellForeColor.IsEmpty Then sheet.DefaultStyle.ForeColor = CellForeColor
@@ -280,8 +276,8 @@ Namespace FarPoint.Win.Spread
 
     ''' <summary>Draws the frame round the active cell in one colour.</summary>
     Public Class SolidFocusIndicatorRenderer
-        Public ReadOnly Property Color As Color
-        Public ReadOnly Property Thickness As Integer
+        Friend ReadOnly Color As Color
+        Friend ReadOnly Thickness As Integer
 
         Public Sub New(color As Color, thickness As Integer)
             Me.Color = color
@@ -320,7 +316,7 @@ Namespace FarPoint.Win.Spread
 
     ''' <summary>The list of buttons a scroll bar shows, as the designer writes it.</summary>
     Public Class FpScrollBarButtonCollection
-        Public ReadOnly Property Names As String()
+        Friend ReadOnly Names As String()
         Public Sub New(buttons As String)
             Names = If(buttons, "").Split(","c)
         End Sub

@@ -27,9 +27,7 @@ Namespace FarPoint.Win.Spread
                 If d.RowSpan > 1 Then ce.SetAttribute("rowSpan", CStr(d.RowSpan))
                 If d.ColumnSpan > 1 Then ce.SetAttribute("columnSpan", CStr(d.ColumnSpan))
                 If d.StyleName IsNot Nothing Then ce.SetAttribute("styleName", d.StyleName)
-                If d.Note IsNot Nothing Then ce.SetAttribute("note", d.Note)
                 WriteValue(ce, "value", d.Value)
-                WriteValue(ce, "tag", d.Tag)
                 WriteStyle(ce, "style", d.Style)
             Next
         End Sub
@@ -160,9 +158,7 @@ Namespace FarPoint.Win.Spread
                 If ce.HasAttribute("rowSpan") Then d.RowSpan = CInt(ce.GetAttribute("rowSpan"))
                 If ce.HasAttribute("columnSpan") Then d.ColumnSpan = CInt(ce.GetAttribute("columnSpan"))
                 If ce.HasAttribute("styleName") Then d.StyleName = ce.GetAttribute("styleName")
-                If ce.HasAttribute("note") Then d.Note = ce.GetAttribute("note")
                 d.Value = ReadValue(ce, "value")
-                d.Tag = ReadValue(ce, "tag")
                 If ce("style") IsNot Nothing Then ReadStyle(ce, "style", d.GetStyle())
             Next
             area.SpansChanged()
