@@ -1,8 +1,3 @@
-Imports System.Data
-Imports System.Data.Common
-Imports System.IO
-Imports System.Text
-
 ''' <summary>
 ''' データベースアクセス共通クラス（gcnnMain）。
 ''' SetConnectionString で Reg\MainDB.udl（OLE DB の接続設定ファイル）を読み、その Provider= が示す

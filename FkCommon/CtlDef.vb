@@ -1,6 +1,3 @@
-Imports System.Windows.Forms
-Imports GrapeCity.Win.Editors
-
 ''' <summary>
 ''' 入力コントロール共通定義：フォーカス時・フォーカスロスト時・ロック時の色、メモボタンの色、
 ''' ショートカットキーの一括設定、ドロップダウン状態の取得。

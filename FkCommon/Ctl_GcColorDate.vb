@@ -1,5 +1,3 @@
-Imports GrapeCity.Win.Editors
-
 ''' <summary>
 ''' 日付入力コントロール（GcDateTime）。
 ''' フォーカス時・フォーカスロスト時・ロック時の色をCtlDefの色に切り替える。

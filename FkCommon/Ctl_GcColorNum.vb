@@ -1,5 +1,3 @@
-Imports GrapeCity.Win.Editors
-
 ''' <summary>
 ''' 数値入力コントロール（GcNumber）。
 ''' フォーカス時・フォーカスロスト時・ロック時の色をCtlDefの色に切り替える。

@@ -1,5 +1,3 @@
-Imports GrapeCity.Win.Editors
-
 ''' <summary>
 ''' 文字入力コントロール（GcTextBox）。
 ''' フォーカス時・フォーカスロスト時・ロック時の色をCtlDefの色に切り替える。

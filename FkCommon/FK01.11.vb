@@ -31,6 +31,10 @@ Partial Public Module FK01
     Public gstrFAQ_UserId As String = ""
     Public gstrFAQ_Url As String = ""
 
+    'ShowWindow のコマンド（WINDOWPLACEMENT.showCmd）
+    Public Const SW_SHOWMAXIMIZED As Integer = 3
+    Public Const SW_RESTORE As Integer = 9
+
     ''' <summary>FK01_GetSaiban の結果を受け取る</summary>
     Public Structure typSaiban
         Public DATA_NO As Integer           'データNo.

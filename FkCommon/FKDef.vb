@@ -311,6 +311,7 @@ Public Module FKDef
 
     ''' <summary>定期売上オプション (C15 TEIKI_URI_OPTION: 0 しない / 1 する)</summary>
     Public Enum genmTeikiUriOption
+        Nasi = 0
         Ari = 1
     End Enum
 
@@ -341,6 +342,7 @@ Public Module FKDef
 
     ''' <summary>Webレポートオプション (C15 WEB_REPORT_OPTION: 0 しない / 1 する)</summary>
     Public Enum genmWebReportOption
+        Nasi = 0
         Ari = 1
     End Enum
 

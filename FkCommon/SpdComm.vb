@@ -2,7 +2,6 @@ Option Strict On
 Option Explicit On
 Option Infer Off
 
-Imports FarPoint.Win.Spread
 
 ''' <summary>　スプレッド共通処理</summary>
 ''' <remarks>

@@ -2,7 +2,6 @@
 '   Stand-in for the FarPoint Spread grid, written for this project from the way its callers use it.
 '   FarPoint.Win.Spread.CellType: how a cell shows its value and turns typed text back into a value.
 ' =====================================================================================================
-Imports System.Globalization
 
 Namespace FarPoint.Win.Spread.CellType
 

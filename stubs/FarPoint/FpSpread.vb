@@ -3,7 +3,6 @@
 '   FarPoint.Win.Spread.FpSpread: the grid control. It shows the active sheet (headers, cells,
 '   frozen rows/columns, spans, selection), scrolls, edits cells and raises the cell events.
 ' =====================================================================================================
-Imports System.ComponentModel
 
 Namespace FarPoint.Win.Spread
 

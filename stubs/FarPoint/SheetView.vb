@@ -3,8 +3,6 @@
 '   FarPoint.Win.Spread.SheetView: one sheet of a spread - its cells, rows, columns, headers,
 '   selection, active cell and data binding.
 ' =====================================================================================================
-Imports System.ComponentModel
-Imports FarPoint.Win.Spread.Model
 
 Namespace FarPoint.Win.Spread
 

@@ -2,8 +2,6 @@
 '   Stand-in for the FarPoint Spread grid, written for this project from the way its callers use it.
 '   FarPoint.Win.Spread (internal): XML form of a sheet's areas, used by FarPoint.Win.Serializer.
 ' =====================================================================================================
-Imports System.Globalization
-Imports System.Xml
 
 Namespace FarPoint.Win.Spread
 

@@ -1,8 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' The fields of the date editor. A list of fields makes a date pattern such as "yyyy/MM/dd".
 
-Imports System.Collections.ObjectModel
-Imports System.Text
 
 Namespace GrapeCity.Win.Editors.Fields
 

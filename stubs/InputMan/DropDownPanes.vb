@@ -2,9 +2,6 @@
 ' The drop-down parts: a calendar for the date editor and a list for the combo box. They are
 ' painted controls that never take the focus; the editor hands them its keys while they are open.
 
-Imports System.Drawing
-Imports System.Globalization
-Imports System.Windows.Forms
 
 Namespace GrapeCity.Win.Editors
 

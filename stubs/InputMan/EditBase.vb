@@ -3,11 +3,6 @@
 ' MaxLength in Shift-JIS bytes, TextChanging before a change), its own Modified flag, side buttons,
 ' spinning and a drop-down part.
 
-Imports System.ComponentModel
-Imports System.Drawing
-Imports System.Runtime.InteropServices
-Imports System.Text
-Imports System.Windows.Forms
 
 Namespace GrapeCity.Win.Editors
 

@@ -2,8 +2,6 @@
 ' The combo box: an editor with a list of ListItems (rows with SubItems as columns) that drops
 ' down below it. With DropDownStyle DropDownList the text can only be chosen from the list.
 
-Imports System.ComponentModel
-Imports System.Windows.Forms
 
 Namespace GrapeCity.Win.Editors
 

@@ -3,11 +3,6 @@
 ' input pattern (Fields) with PromptChar in the places not yet typed, and digits fill the places
 ' one after another; without the focus it shows the value by DisplayFields.
 
-Imports System.ComponentModel
-Imports System.Globalization
-Imports System.Text
-Imports System.Windows.Forms
-Imports GrapeCity.Win.Editors.Fields
 
 Namespace GrapeCity.Win.Editors
 

@@ -1,7 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' The IME component. The screens only place it on the form; the editors' ImeMode does the work.
 
-Imports System.ComponentModel
 
 Namespace GrapeCity.Win.Editors
 

@@ -2,10 +2,6 @@
 ' The number editor: a Decimal value (Nothing when empty), typed as plain digits while it has
 ' the focus and shown by its display fields while it has none.
 
-Imports System.ComponentModel
-Imports System.Globalization
-Imports System.Windows.Forms
-Imports GrapeCity.Win.Editors.Fields
 
 Namespace GrapeCity.Win.Editors
 

@@ -3,8 +3,6 @@
 ' key calls ("NextControl"/"PreviousControl" on the component itself, "SwitchDropDown",
 ' "ShortcutClear", "SetNow", "SetZero", "SwitchSign", "ApplyRecommendedValue" on an editor).
 
-Imports System.ComponentModel
-Imports System.Windows.Forms
 
 Namespace GrapeCity.Win.Editors
 

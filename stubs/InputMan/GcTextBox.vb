@@ -1,7 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' The text editor: EditBase with Format, the kinds of characters that may be typed.
 
-Imports System.ComponentModel
 
 Namespace GrapeCity.Win.Editors
 

@@ -1,7 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' A line style and colour (the grid line of a multi-line text box).
 
-Imports System.Drawing
 
 Namespace GrapeCity.Win.Editors
 

@@ -1,9 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' The items of a combo box list: a ListItem is a row, its SubItems are the columns.
 
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
-Imports System.Drawing
 
 Namespace GrapeCity.Win.Editors
 

@@ -2,9 +2,6 @@
 ' The fields of the number editor: the input fields (integer and decimal part) and the display
 ' fields that make up the text shown while the editor has no focus.
 
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
-Imports System.Text
 
 Namespace GrapeCity.Win.Editors.Fields
 

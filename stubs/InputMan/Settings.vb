@@ -1,8 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' Small setting objects that the editors expose as properties (DropDown, Spin, ListHeaderPane, ...).
 
-Imports System.ComponentModel
-Imports System.Drawing
 
 Namespace GrapeCity.Win.Editors
 

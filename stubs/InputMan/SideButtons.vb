@@ -1,10 +1,6 @@
 ' Stand-in for the GrapeCity InputMan editors, written for this project from the way its screens use them.
 ' Buttons at the right edge of an editor: a drop-down button and a spin button.
 
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace GrapeCity.Win.Editors
 

@@ -10,8 +10,6 @@
 '   a column that only "*" brings is given in upper case like the schema, an expression
 '   without a name gets no name (the adapter calls it Column1 ...).
 '==========================================================================================
-Imports System.Text.RegularExpressions
-Imports Npgsql
 
 Namespace SqlServer
 

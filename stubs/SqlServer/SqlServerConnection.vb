@@ -4,8 +4,6 @@
 '   Takes a SQL Server connection string (Data Source=host[,port];Initial Catalog=db;
 '   User ID=..;Password=..) and opens the PostgreSQL database of that name through Npgsql.
 '==========================================================================================
-Imports System.Collections.Concurrent
-Imports Npgsql
 
 Namespace SqlServer
 

@@ -5,7 +5,6 @@
 '   written for SQL Server tells them apart by Number (2627/2601 duplicate key, 1222 lock
 '   request time out, ...).
 '==========================================================================================
-Imports Npgsql
 
 Namespace SqlServer
 

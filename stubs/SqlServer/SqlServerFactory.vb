@@ -5,7 +5,6 @@
 '   The database behind it is PostgreSQL (Npgsql). Com01 loads this class by the name that
 '   Reg\MainDB.udl gives in Provider= and takes its static Instance.
 '==========================================================================================
-Imports Npgsql
 
 Namespace SqlServer
 
