@@ -141,9 +141,14 @@ Public Class Com01
     '=================================================================================
     '機能      :SELECT 文を実行して結果を PO_Ds に読み込む
     '引数      :PI_TableNm  読み込むテーブル名（"" のとき既定の名前。既にあれば行を追加する）
+    '           PI_Params   SQL の @p0, @p1 … に渡す値
     '返り値    :Ok / Inv（該当データ無し） / LockErr / Err
     '=================================================================================
     Public Function ExecuteAdapter(ByVal PI_Sql As String, ByRef PO_Ds As DataSet, Optional ByVal PI_TableNm As String = "") As Com01Def.Com01Err
+        Return ExecuteAdapter(PI_Sql, PO_Ds, PI_TableNm, New Object() {})
+    End Function
+
+    Public Function ExecuteAdapter(ByVal PI_Sql As String, ByRef PO_Ds As DataSet, ByVal PI_TableNm As String, ByVal ParamArray PI_Params() As Object) As Com01Def.Com01Err
 
         Dim cnn As DbConnection = Nothing
         Dim intCnt As Integer
@@ -153,7 +158,7 @@ Public Class Com01
 
         Try
             cnn = OpenCnn()
-            Using cmd As DbCommand = NewCommand(cnn, PI_Sql)
+            Using cmd As DbCommand = NewCommand(cnn, PI_Sql, PI_Params)
                 Dim adp As DbDataAdapter = m_Factory.CreateDataAdapter()
                 adp.SelectCommand = cmd
                 If PI_TableNm = "" Then
@@ -176,9 +181,14 @@ Public Class Com01
     '=================================================================================
     '機能      :更新系の SQL を実行する
     '引数      :PO_Count  処理件数
+    '           PI_Params SQL の @p0, @p1 … に渡す値
     '返り値    :Ok / PrKeyErr（キー重複） / LockErr（ロックタイムアウト） / Err
     '=================================================================================
     Public Function RunSql(ByVal PI_Sql As String, Optional ByRef PO_Count As Integer = 0) As Com01Def.Com01Err
+        Return RunSql(PI_Sql, PO_Count, New Object() {})
+    End Function
+
+    Public Function RunSql(ByVal PI_Sql As String, ByRef PO_Count As Integer, ByVal ParamArray PI_Params() As Object) As Com01Def.Com01Err
 
         Dim cnn As DbConnection = Nothing
 
@@ -187,7 +197,7 @@ Public Class Com01
 
         Try
             cnn = OpenCnn()
-            Using cmd As DbCommand = NewCommand(cnn, PI_Sql)
+            Using cmd As DbCommand = NewCommand(cnn, PI_Sql, PI_Params)
                 PO_Count = cmd.ExecuteNonQuery()
             End Using
             Return Com01Def.Com01Err.Ok
@@ -335,11 +345,17 @@ Public Class Com01
         m_Cnn = Nothing
     End Sub
 
-    Private Function NewCommand(ByVal PI_Cnn As DbConnection, ByVal PI_Sql As String) As DbCommand
+    Private Function NewCommand(ByVal PI_Cnn As DbConnection, ByVal PI_Sql As String, ByVal ParamArray PI_Params() As Object) As DbCommand
         Dim cmd As DbCommand = PI_Cnn.CreateCommand()
         cmd.CommandText = PI_Sql
         cmd.CommandTimeout = Com01Def.C_sqlTimeout
         If PI_Cnn Is m_Cnn Then cmd.Transaction = m_Trn
+        For ii As Integer = 0 To PI_Params.Length - 1
+            Dim prm As DbParameter = cmd.CreateParameter()
+            prm.ParameterName = "@p" & ii.ToString
+            prm.Value = If(PI_Params(ii), DBNull.Value)
+            cmd.Parameters.Add(prm)
+        Next
         Return cmd
     End Function
 

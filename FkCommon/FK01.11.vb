@@ -44,4 +44,20 @@ Partial Public Module FK01
         Public MAX_NO As Integer            '取得した最大番号
     End Structure
 
+    '''=========================================================================
+    '''<summary>操作ログを書き込む（C16_OPE_LOG。操作ログ照会 C16 が表示する）</summary>
+    '''<param name="PI_OpeKbn">(INPUT)操作（起動、終了、追加、修正…）</param>
+    '''<param name="PI_Naiyou">(INPUT)操作の内容</param>
+    '''<remarks>書込みに失敗しても処理は続ける</remarks>
+    '''=========================================================================
+    Public Sub FK01_WriteOpeLog(ByVal PI_OpeKbn As String, ByVal PI_Naiyou As String)
+        Try
+            If gcnnMain Is Nothing Then Exit Sub
+            gcnnMain.RunSql("INSERT INTO C16_OPE_LOG (KAISYA_CD, TANMATU, INPMAN, PG_ID, OPE_KBN, OPE_NAIYOU) " &
+                            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5)", 0,
+                            If(gstrKaiCd, ""), If(gstrTanmatu, ""), If(gstrInpMan, ""), If(gstrPgID, ""), If(PI_OpeKbn, ""), If(PI_Naiyou, ""))
+        Catch ex As Exception
+        End Try
+    End Sub
+
 End Module
