@@ -1,11 +1,24 @@
+<Collection("db")>
 Public Class Fk01Tests
+
+    Public Sub New(ByVal fx As DbFixture)
+    End Sub
 
     'The runner is started with fewer than four arguments, as a program started outside the menu
     <Fact>
     Public Sub Initialize_RefusesFewerThanFourArguments()
         Dim strMsg As String = ""
-        Assert.Equal(-255, FK01.FK01_Initialize(True, strMsg))
-        Assert.Equal("メインメニューから起動して下さい。", strMsg)
+        Dim cnn As Com01 = FK01.gcnnMain
+        Try
+            Assert.Equal(-255, FK01.FK01_Initialize(True, strMsg))
+            Assert.Equal("メインメニューから起動して下さい。", strMsg)
+        Finally
+            FK01.gcnnMain = cnn
+            FK01.gstrKaiCd = "0001"
+            FK01.gstrInpMan = "9999"
+            FK01.gstrTanmatu = "PC01"
+            FK01.gstrTanmatuName = "PC01"
+        End Try
     End Sub
 
     Private Shared Function SimeYmd(ByVal PI_DenYmd As String, ByVal PI_Type As FKDef.genmSimeType, ByVal PI_Days() As String, Optional ByVal PI_Ket As String = "") As String
