@@ -29,6 +29,7 @@ Public Class FRM_FK02_002
         Me.MinimizeBox = False
         Dim lbl As New Label With {.Text = "コード／名称", .AutoSize = True, .Location = New Point(10, 13)}
         txtAimai.SetBounds(100, 10, 200, 22)
+        spdMain.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {New FarPoint.Win.Spread.SheetView})
         spdMain.SetBounds(10, 40, 500, 330)
         spdMain.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         btnOk.Text = "選択"
@@ -128,7 +129,7 @@ Public Class FRM_FK02_002
         Dim intRow As Integer = spdMain.ActiveSheet.ActiveRowIndex
         If m_dv Is Nothing OrElse intRow < 0 OrElse intRow >= m_dv.Count Then Exit Sub
         Dim fldRec As Reflection.FieldInfo = GetType(FK02).GetField(m_RecNm)
-        Dim objRec As Object = fldRec.GetValue(Nothing)
+        Dim objRec As ValueType = CType(fldRec.GetValue(Nothing), ValueType)     '構造体の箱をそのまま書き換える
         For Each col As DataColumn In m_dv.Table.Columns
             Dim fld As Reflection.FieldInfo = objRec.GetType.GetField(col.ColumnName)
             Dim objVal As Object = m_dv(intRow)(col.ColumnName)
