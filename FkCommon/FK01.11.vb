@@ -31,6 +31,18 @@ Partial Public Module FK01
     Public gstrFAQ_UserId As String = ""
     Public gstrFAQ_Url As String = ""
 
+    '''=========================================================================
+    '''<summary>FAQ のURL（運用設定 FAQ_Url のアドレスに バージョン番号・ユーザID を付けたもの）</summary>
+    '''<returns>URL。FAQ_Url が無い時は ""</returns>
+    '''=========================================================================
+    Public Function GetFAQ_Url(ByVal PI_VerNo As String, ByVal PI_UserId As String) As String
+        Dim strUrl As String = ""
+        Dim strMsg As String = ""
+        If FK01_GetUnyoInfoOne("", "", "FAQ_Url", strUrl, strMsg) <> 0 OrElse strUrl.Trim = "" Then Return ""
+        Return strUrl.Trim & If(strUrl.Contains("?"), "&", "?") &
+               "VerNo=" & Uri.EscapeDataString(If(PI_VerNo, "")) & "&UserId=" & Uri.EscapeDataString(If(PI_UserId, ""))
+    End Function
+
     'ShowWindow のコマンド（WINDOWPLACEMENT.showCmd）
     Public Const SW_SHOWMAXIMIZED As Integer = 3
     Public Const SW_RESTORE As Integer = 9

@@ -86,8 +86,6 @@ Partial Public Class frmSysMenu
             Call SetTitleColor_FromIni(lblTitleDoc)
             Call SetTitleColor_FromIni(lblTitleOsirase)
 
-            Me.Height = Me.Height - (tabMenu.Size.Height - tabMenu.TabPages(0).Size.Height)
-
             If (gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud) Then
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : SQL Azure"
             ElseIf (gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self) Then
@@ -498,7 +496,7 @@ Partial Public Class frmSysMenu
                             If CInt(drPg("KYOKA_KBN_Login")) = -1 Then
                                 ctCurrent.Enabled = FK01_Kengen_CanUse(CInt(drPg("KYOKA_KBN")))
                             Else
-                                ctCurrent.Visible = FK01_Kengen_CanUse(CInt(drPg("KYOKA_KBN_Login")))
+                                ctCurrent.Enabled = FK01_Kengen_CanUse(CInt(drPg("KYOKA_KBN_Login")))
                             End If
                         End If
                     Else
@@ -854,10 +852,10 @@ Partial Public Class frmSysMenu
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint,
              True)
 
-        ' A pnlDoc width of 0 marks the collapsed state. The form width changes by the same
+        ' A hidden pnlDoc (width 0) marks the collapsed state. The form width changes by the same
         ' C_npnlDocWidth, so the panel and the form must always be changed together. The three
         ' button texts are kept the same because one handler serves all three.
-        If pnlDoc.Width = 0 Then
+        If Not pnlDoc.Visible Then
             btnUriDoc.Text = "管理帳票　《"
             btnSirDoc.Text = "管理帳票　《"
             btnZaiDoc.Text = "管理帳票　《"

@@ -123,6 +123,7 @@ Partial Public Class frmSysMenu
                 Me.Width = Me.Width + C_npnlInfoWidth
                 pnlInfo.Visible = True
             End If
+            ret = 0
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -133,7 +134,6 @@ Partial Public Class frmSysMenu
                 MessageBox.Show(ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
-        ' ret is never changed, so this always returns "-255".
         Return CStr(ret)
 
     End Function
@@ -487,7 +487,7 @@ Partial Public Class frmSysMenu
             supFrm.Dispose()
 
             '会社選択画面の結果をもとに再描画
-            Me.Text = "メインメニュー    " & gstrFormCaption
+            Me.Text = C_MSGBOX_PK_TITLE & " メインメニュー    " & gstrFormCaption
 
             'タイトル、印刷区分等を再描画
             ret = Login_InitButton(ErrMsg)

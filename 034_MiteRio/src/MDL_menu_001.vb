@@ -394,7 +394,7 @@ PROC_EXIT:
                     Case Com01Def.Com01Err.LockErr
                         intRetryCount += 1
                         If intRetryCount >= 3 Then
-                            lngCnt = -20
+                            intRtn = -20
                             PO_ErrMsg = "他の端末で処理中のため、" _
                                       & "端末マスタを更新できません。"
                             GoTo PROC_EXIT
@@ -426,7 +426,7 @@ PROC_EXIT:
                     Case Com01Def.Com01Err.LockErr
                         intRetryCount += 1
                         If intRetryCount >= 3 Then
-                            lngCnt = -20
+                            intRtn = -20
                             PO_ErrMsg = "他の端末で処理中のため、" _
                                       & "起動PGﾃｰﾌﾞﾙを削除できません。"
                             GoTo PROC_EXIT
