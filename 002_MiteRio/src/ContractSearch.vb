@@ -26,9 +26,11 @@ Public Module ContractSearch
             ' earlier call is not emptied.
             m_SansyoInfo.Initialize()
 
-            ' The form is created once and reused. The initial log-data choice is passed only when
-            ' the form is created; later calls do not pass it.
+            ' The form is created once and reused. The initial choices are passed only when
+            ' the form is created; later calls do not pass them.
             If m_SansyoForm Is Nothing Then
+                FrmIni.Default_KykUriTypeFl = PI_InitialCond_KykUriTypeFl
+                FrmIni.Default_KykSumi = PI_InitialCond_KykSumi
                 FrmIni.Default_LogData = PI_InitialCond_LogData
                 m_SansyoForm = New FRM_FK03_KYK(FrmIni)
 
@@ -312,7 +314,7 @@ PROC_EXIT:
                 strSelectSql.AppendLine(" LEFT JOIN D02_MIT_BD AS MB ON")
                 strSelectSql.AppendLine("   KH.MDATA_NO = MB.MDATA_NO AND ")
                 strSelectSql.AppendLine("   KH.MMEI_SEQ = MB.MMEI_SEQ AND ")
-                strSelectSql.AppendLine("   KH.KAISYA_CD = '" & gstrKaiCd & "'")
+                strSelectSql.AppendLine("   MB.KAISYA_CD = '" & gstrKaiCd & "'")
 
                 strSelectSql.AppendLine(" LEFT JOIN M29_TANTO AS TN1 ON ")
                 strSelectSql.AppendLine("   TN1.TAN_CD = KH.TAN_CD AND ")
@@ -693,6 +695,7 @@ PROC_EXIT:
 
     Public Structure gtypFK03KykInitialCond
         Dim Default_KykUriTypeFl As genmFK03KykInitialCond_KykUriTypeFl
+        Dim Default_KykSumi As genmFK03KykInitialCond_KykSumi
         Dim Default_LogData As genmFK03KykInitialCond_LogData
     End Structure
 

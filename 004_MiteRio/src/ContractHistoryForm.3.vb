@@ -213,7 +213,7 @@ Partial Public Class ContractHistoryForm
             '-------------------------------------------------------------------------------
             AppSession.FK01_WriteOpeLog("終了", "")
 
-            ContractData.EndSansyo()
+            ContractSearch.EndSansyo()
 
             ' Saved as the FormWindowState number that Load reads back.
             Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState",
@@ -306,7 +306,7 @@ Partial Public Class ContractHistoryForm
     ''' <remarks>対象コントロールがキーが押下された際に発生します</remarks>
     Private Sub txtDenNo_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles ContractNoBox.KeyDown
 
-        Dim lSelDtLst As New List(Of ContractData.ContractRecord)
+        Dim lSelDtLst As New List(Of ContractSearch.ContractRecord)
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -321,7 +321,7 @@ Partial Public Class ContractHistoryForm
                 If Trim(ContractNoBox.Text) = "" Then
                     Dim lRtn As Integer
 
-                    lRtn = ContractData.ShowSansyo(Me, lSelDtLst, ContractData.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse, ContractData.genmFK03KykInitialCond_KykSumi.OutOfUse, ContractData.genmFK03KykInitialCond_LogData.Include)
+                    lRtn = ContractSearch.ShowSansyo(Me, lSelDtLst, ContractSearch.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse, ContractSearch.genmFK03KykInitialCond_KykSumi.OutOfUse, ContractSearch.genmFK03KykInitialCond_LogData.Include)
 
                     '-------------------------------------------------------------------------------
                     '  戻ってきたらメイン画面をTOPへ
@@ -355,7 +355,7 @@ Partial Public Class ContractHistoryForm
                     '-------------------------------------------------------------------------------
                     '  照会画面を呼び出し
                     '-------------------------------------------------------------------------------
-                    lRtn = ContractData.ShowSansyo(Me, lSelDtLst, ContractData.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse, ContractData.genmFK03KykInitialCond_KykSumi.OutOfUse, ContractData.genmFK03KykInitialCond_LogData.Include)
+                    lRtn = ContractSearch.ShowSansyo(Me, lSelDtLst, ContractSearch.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse, ContractSearch.genmFK03KykInitialCond_KykSumi.OutOfUse, ContractSearch.genmFK03KykInitialCond_LogData.Include)
 
                     '-------------------------------------------------------------------------------
                     '  戻ってきたらメイン画面をTOPへ
@@ -387,7 +387,7 @@ Partial Public Class ContractHistoryForm
     Private Sub txtDenNo_Validating(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles ContractNoBox.Validating
         Dim strErrMsg As String = ""
         Dim nKensu As Integer
-        Dim lSelDtLst As New List(Of ContractData.ContractRecord)
+        Dim lSelDtLst As New List(Of ContractSearch.ContractRecord)
 
         ' Only a user edit triggers a lookup. SetKeyKoumoku_bySelLst and SetKeyKoumoku_Clear both
         ' reset Modified, so text they set is not queried again when focus leaves the box.
@@ -397,7 +397,7 @@ Partial Public Class ContractHistoryForm
                 ' A return of 0 means at least one record was found. 15 means none were found, and
                 ' the box is cleared without a message. Any other code clears the box and shows
                 ' strErrMsg.
-                nKensu = ContractData.GetDenpyoLstWithLog(ContractNoBox.Text, lSelDtLst, strErrMsg)
+                nKensu = ContractSearch.GetDenpyoLstWithLog(ContractNoBox.Text, lSelDtLst, strErrMsg)
                 If nKensu = 0 Then  '1件でも取得できていればよい
                     Dim lInt As Integer = 0
                     ' lInt stays 0 unless ShowSansyoForDenNo changes it, so with exactly one match
@@ -428,7 +428,7 @@ Partial Public Class ContractHistoryForm
 
     ''' <summary>伝票処理キーイベント処理（キー項目設定）</summary>
     ''' <remarks></remarks>
-    Private Sub SetKeyKoumoku_bySelLst(ByRef PI_selLst As ContractData.ContractRecord)
+    Private Sub SetKeyKoumoku_bySelLst(ByRef PI_selLst As ContractSearch.ContractRecord)
         '-------------------------------------------------------------------------------
         '''  ☆値のセット
         '-------------------------------------------------------------------------------

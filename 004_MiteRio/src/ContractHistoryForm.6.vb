@@ -237,16 +237,16 @@ Partial Public Class ContractHistoryForm
     '********************************************************************************
     '機能      :テーブルデータを照会・参照表示する
     '********************************************************************************
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of ContractData.ContractRecord), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of ContractSearch.ContractRecord), ByRef PO_SelIdx As Integer) As Integer
 
         ' Both cancel and error return -255. Only an error also shows a message, so callers cannot
         ' otherwise tell the two apart.
         ShowSansyoForDenNo = -255
 
         Dim sErrMsg As String = ""
-        Dim objColStyles As New SansyoDialog.gtypFK05ColStyles
-        Dim objDataLst As New List(Of SansyoDialog.gtypFK05Data)
-        Dim objData As New SansyoDialog.gtypFK05Data
+        Dim objColStyles As New FK05.gtypFK05ColStyles
+        Dim objDataLst As New List(Of FK05.gtypFK05Data)
+        Dim objData As New FK05.gtypFK05Data
         Try
 
             ' The selection index is reset before the dialog opens, so it is never left holding a
@@ -347,7 +347,7 @@ Partial Public Class ContractHistoryForm
             End With
 
             '更新履歴照会
-            If SansyoDialog.ShowSansyo(Me, "契約No", objColStyles, objDataLst, PO_SelIdx) <> 0 Then
+            If FK05.ShowSansyo(Me, "契約No", objColStyles, objDataLst, PO_SelIdx) <> 0 Then
                 'キャンセル時(エラーではないが)
                 Exit Try
             End If

@@ -173,6 +173,12 @@ Public Module FK03Htu
     End Enum
 
     ''' <summary>
+    '''     承認状態。呼出し元が渡すのはすべて（Any）だけで、検索はすべての発注が対象</summary>
+    Public Enum genmFK03HtuApprovalStateBit
+        Any = -1
+    End Enum
+
+    ''' <summary>
     '''     発注用SansyoFormを呼ぶ時のユーザー操作可能制限アクションコード</summary>
     ''' <remarks></remarks>
     Public Enum genmFK03HtuInitialCond_LogData
@@ -228,7 +234,8 @@ Public Module FK03Htu
                                Optional ByVal PI_InitialCond_HtuState As Integer = genmFK03HtuStateBit.Any,
                                Optional ByVal PI_CanMultiSelect As Boolean = False,
                                Optional ByVal PI_CanUseDenpyoHyouji As Boolean = False,
-                              Optional ByVal PI_InitialCond_LogData As genmFK03HtuInitialCond_LogData = genmFK03HtuInitialCond_LogData.OutOfUse) As Integer
+                              Optional ByVal PI_InitialCond_LogData As genmFK03HtuInitialCond_LogData = genmFK03HtuInitialCond_LogData.OutOfUse,
+                              Optional ByVal PI_ApprovalState As genmFK03HtuApprovalStateBit = genmFK03HtuApprovalStateBit.Any) As Integer
         '
         'l'l----------------------------------------------------------------------------
         '     l   機能:       発注用FKSansyoFormを開く関数
@@ -240,6 +247,7 @@ Public Module FK03Htu
         'l            Optional ByVal PI_InitialCond_HtuState As Integer = genmFK03HtuStateBit.Any - (INPUT)検索条件[発注状態]
         'l            Optional ByVal PI_CanMultiSelect As Boolean = False         - (INPUT)複数選択可能ならTrue
         'l            Optional ByVal PI_InitialCond_LogData As genmFK03HtuInitialCond_LogData = genmFK03HtuInitialCond_LogData.OutOfUse - (INPUT)検索条件[ログを含む]'20150930 ADD
+        'l            Optional ByVal PI_ApprovalState As genmFK03HtuApprovalStateBit = genmFK03HtuApprovalStateBit.Any - (INPUT)承認状態（すべて。画面に承認状態の条件はない）
         '     l   戻り値:     0:正常      100:中止    -255:エラ－
         '     l   機能説明:  　検索キー
         '     l               ①会社コード

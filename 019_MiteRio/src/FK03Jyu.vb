@@ -116,6 +116,26 @@ Public Module FK03Jyu
     End Function
 
 '-------------------------------------------------------------------------------
+'　処理概要：一覧参照フォームを起動する（承認状態を渡す呼出し。受注状態はすべて）
+'　引数　 ：PI_ApprovalState: (I)  承認状態（すべて。画面に承認状態の条件はない）
+'　　　 ：ほかは上の ShowSansyo と同じ
+'-------------------------------------------------------------------------------
+    Public Function ShowSansyo( _
+                ByRef PI_OwnerForm As Form, _
+                ByRef PO_SelLst As List(Of gtypFK03Jyu), _
+                ByVal PI_InitialCond_SyukkaFl As genmFK03InitialCond_SyukkaFl, _
+                ByVal PI_CanMultiSelect As Boolean, _
+                ByVal PI_CanUseDenpyoHyouji As Boolean, _
+                ByVal PI_InitialCond_LogData As genmFK03JyuInitialCond_LogData, _
+                ByVal PI_ApprovalState As genmFK03JyuApprovalStateBit _
+            ) As Integer
+
+        Return ShowSansyo(PI_OwnerForm, PO_SelLst, PI_InitialCond_SyukkaFl, genmFK03JyuStateBit.Any, _
+                          PI_CanMultiSelect, PI_CanUseDenpyoHyouji, PI_InitialCond_LogData)
+
+    End Function
+
+'-------------------------------------------------------------------------------
 '　処理概要：一覧参照フォームを閉じる
 '-------------------------------------------------------------------------------
     Public Sub EndSansyo()
@@ -723,6 +743,13 @@ Public Module FK03Jyu
         Sit = 8
         Any = 15
         Lock = 128
+    End Enum
+
+    ''' <summary>
+    ''' 承認状態。呼出し元が渡すのはすべて（Any）だけで、検索はすべての受注が対象
+    ''' </summary>
+    Public Enum genmFK03JyuApprovalStateBit As Integer
+        Any = -1
     End Enum
 
     '一覧参照フォームの初期条件

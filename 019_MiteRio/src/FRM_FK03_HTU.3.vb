@@ -428,7 +428,7 @@ Partial Public Class FRM_FK03_HTU
                     .Enabled = False
                     .Visible = False
                 End With
-                spd1_Main.Columns(colIdx.JYUNO).Visible = False
+                spd1_Main.Columns(colIdx.JYU_NO).Visible = False
             End If
 
             If gkinoHTU_USE_CHOKUSOSAKI = False Then
@@ -438,7 +438,7 @@ Partial Public Class FRM_FK03_HTU
                     .Visible = False
                 End With
                 lblChokusoRm.Visible = False
-                spd1_Main.Columns(colIdx.CHOKUSO).Visible = False
+                spd1_Main.Columns(colIdx.CHOKUSO_NM1).Visible = False
             End If
 
             If gkinoHTU_USE_TEKIYOU = False Then

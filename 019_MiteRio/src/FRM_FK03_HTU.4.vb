@@ -120,7 +120,7 @@ Partial Public Class FRM_FK03_HTU
             ''-- 得意先受注NO
             If Me.txtPrdNo.Text <> "" Then
                 '** 得意先受注NO **
-                vl_sbSql.AppendLine(" PH.DEN_NO = " & CInt(Me.txtPrdNo.Text) & " AND ")
+                vl_sbSql.AppendLine(" HH.PDEN_NO = " & CInt(Me.txtPrdNo.Text) & " AND ")
             End If
 
             '@@@20140407 CHANGE START ----------------------------------------------------------
@@ -707,7 +707,7 @@ Partial Public Class FRM_FK03_HTU
                 ''-- 得意先受注NO
                 If Me.txtPrdNo.Text <> "" Then
                     '** 得意先受注NO **
-                    vl_sbSql.AppendLine(" PH.DEN_NO = " & CInt(Me.txtPrdNo.Text) & " AND ")
+                    vl_sbSql.AppendLine(" HHL.PDEN_NO = " & CInt(Me.txtPrdNo.Text) & " AND ")
                 End If
 
                 '@@@20140407 CHANGE START ----------------------------------------------------------

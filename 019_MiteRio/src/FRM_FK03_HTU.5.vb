@@ -184,7 +184,7 @@ Partial Public Class FRM_FK03_HTU
                 ' leave the message from the call in sErrMsg.
                 If nRet > 0 Then
                     '他の端末で起動されているためエラー
-                    m_sBgErrMsg = "他の端末で 『" & sNxtPgNm & "』 が起動されているため、" & vbCrLf _
+                    sErrMsg = "他の端末で 『" & sNxtPgNm & "』 が起動されているため、" & vbCrLf _
                                     & "この端末で 『発注参照』 を起動することはできません。"
                 End If
                 Exit Sub

@@ -137,10 +137,10 @@ Partial Public Class FRM_FK03_JYU
                 .AutoGenerateColumns = False
                 .DataAutoCellTypes = False
                 .DataAutoSizeColumns = False
-                ' One column per colIdx member below EOC. Each column binds by the member's name,
+                ' One column per colIdx member below ColCnt. Each column binds by the member's name,
                 ' so the DataSet column names must match the enum names.
-                .ColumnCount = colIdx.EOC
-                For ii As Integer = 0 To colIdx.EOC - 1
+                .ColumnCount = colIdx.ColCnt
+                For ii As Integer = 0 To colIdx.ColCnt - 1
                     .Columns(ii).DataField = CType(ii, colIdx).ToString
                 Next
 
@@ -431,7 +431,7 @@ Partial Public Class FRM_FK03_JYU
             Case Else
                 ' The close only goes through when LetFormClose is True; otherwise the current row
                 ' is remembered and the form is hidden.
-                If m_SansyoInfo.LetFormClose = False Then
+                If FK03Jyu.m_SansyoInfo.LetFormClose = False Then
                     With spd1_Main
                         ' Multi-select mode keeps its rows in the selection list, while row mode
                         ' uses the active row, so each mode reads the row differently.

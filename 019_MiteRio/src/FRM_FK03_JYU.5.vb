@@ -32,16 +32,6 @@ Partial Public Class FRM_FK03_JYU
         ColCnt     '//18
     End Enum
 
-    Private Const C_JYUDSP_EXENAME As String = "SeldaFen_D06S.exe"
-
-
-    ''' <summary>
-    ''' Blocks the calling thread; it is only called from bgwKick_DoWork, so the UI thread keeps
-    ''' running.
-    ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" _
-                                Alias "Sleep" (ByVal dwMilliseconds As Int32)
-
 
     '/*****************************************************************************
     '機能      :選択処理
@@ -190,7 +180,7 @@ Partial Public Class FRM_FK03_JYU
             ' names the program holding it.
             If (nRet <> 0) Then
                 If nRet > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & sTstJid & "』 が起動されているため、" & vbCrLf & _
+                    sErrmsg = "他の端末で 『" & sTstJid & "』 が起動されているため、" & vbCrLf & _
                                   "この端末で 『受注参照』 を起動することはできません。"
                 End If
                 Exit Sub

@@ -347,7 +347,7 @@ Partial Public Class FRM_FK03_SIR
                 End With
                 Me.lblHtuNo_Between.Visible = False
                 ' A column hidden here is also skipped by RestoreColWidth.
-                Me.spd1_Main.Columns(colIdx.HtuNo).Visible = False
+                Me.spd1_Main.Columns(colIdx.HTU_NO).Visible = False
             End If
             '// 受注№
             If FK01.gkinoSIR_USE_JYUNO = False Then
@@ -361,7 +361,7 @@ Partial Public Class FRM_FK03_SIR
                     .Visible = False
                 End With
                 Me.lblJyuNo_Between.Visible = False
-                Me.spd1_Main.Columns(colIdx.JyuNo).Visible = False
+                Me.spd1_Main.Columns(colIdx.JYU_NO).Visible = False
             End If
             '// 件名
             If FK01.gunyUSE_KENMEI <> FKDef.genmKyokaKbn.Ari Then
@@ -382,7 +382,7 @@ Partial Public Class FRM_FK03_SIR
                     .Visible = False
                 End With
                 Me.lblChokusoRm.Visible = False
-                Me.spd1_Main.Columns(colIdx.Chokuso).Visible = False
+                Me.spd1_Main.Columns(colIdx.CHOKUSO_NM1).Visible = False
             End If
 
             '// 摘要
@@ -393,7 +393,7 @@ Partial Public Class FRM_FK03_SIR
                     .Visible = False
                 End With
                 Me.lblTekiNm_Fukumu.Visible = False
-                Me.spd1_Main.Columns(colIdx.Tekiyou).Visible = False
+                Me.spd1_Main.Columns(colIdx.TEKI_NM1).Visible = False
             End If
 
             Return 0

@@ -7,8 +7,6 @@ Imports GrapeCity.Win.Editors.Design
 Partial Public Class FRM_FK03_SIR
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
-
 #Region "構造体、定数、列挙体定義"
 
     Private Enum colIdx
@@ -67,7 +65,7 @@ Partial Public Class FRM_FK03_SIR
                 For i As Integer = 0 To aryCellRange.Length - 1
                     Dim CellRange As CellRange = aryCellRange(i)
                     For row As Integer = CellRange.Row To CellRange.Row + CellRange.RowCount - 1
-                        SetToStruct(m_ds.Tables(0).Rows(row), TmpFk03Sir)
+                        FK03Sir.SetToStruct(m_ds.Tables(0).Rows(row), TmpFk03Sir)
                         FK03Sir.m_SansyoInfo.SelLst.Add(TmpFk03Sir)
 
                     Next
@@ -87,7 +85,7 @@ Partial Public Class FRM_FK03_SIR
                         Exit Sub
                     End If
                 End If
-                SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), TmpFk03Sir)
+                FK03Sir.SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), TmpFk03Sir)
                 FK03Sir.m_SansyoInfo.SelLst.Add(TmpFk03Sir)
 
             End If

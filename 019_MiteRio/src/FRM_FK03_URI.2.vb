@@ -202,7 +202,7 @@ Partial Public Class FRM_FK03_URI
                     .Enabled = False
                     .Visible = False
                 End With
-                spd1_Main.Columns(colIdx.log_data).Visible = False
+                spd1_Main.Columns(colIdx.LOG_FL_Dsp).Visible = False
             Else
                 'ログデータリストを使用可にする
                 Me.lblLogData_Title.Visible = True
@@ -210,7 +210,7 @@ Partial Public Class FRM_FK03_URI
                     .Enabled = True
                     .Visible = True
                 End With
-                spd1_Main.Columns(colIdx.log_data).Visible = True
+                spd1_Main.Columns(colIdx.LOG_FL_Dsp).Visible = True
             End If
 
             '複数選択ができる場合全選択・全解除ボタンを表示する
@@ -385,7 +385,7 @@ Partial Public Class FRM_FK03_URI
                 ' Shutdown, MDI parent, Task Manager and owner closing pass through and really
                 ' close. Any other close is cancelled and the form is only hidden, unless
                 ' m_SansyoInfo.LetFormClose is set.
-                If Not m_SansyoInfo.LetFormClose Then
+                If Not FK03Uri.m_SansyoInfo.LetFormClose Then
                     'ウィンドウを閉じようとしている時の選択行位置の記録
                     With Me.spd1_Main
                         If m_InitialCond.CanMultiSelect Then

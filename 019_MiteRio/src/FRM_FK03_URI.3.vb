@@ -93,7 +93,7 @@ Partial Public Class FRM_FK03_URI
         Dim sWidth As String = ""
 
         Try
-            For nIdx As Integer = 0 To colIdx.EndIdx
+            For nIdx As Integer = 0 To colIdx.ColCnt - 1
                 With Me.spd1_Main.Columns(nIdx)
                     ' Only visible columns are restored, while SaveColWidth writes every column,
                     ' hidden ones included.
@@ -129,7 +129,7 @@ Partial Public Class FRM_FK03_URI
 #Region "spdのカラムの幅を隠しiniに保存"
     Private Sub SaveColWidth()
 
-        For nIdx As Integer = 0 To colIdx.EndIdx
+        For nIdx As Integer = 0 To colIdx.ColCnt - 1
             Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(nIdx, colIdx).ToString, CStr(Me.spd1_Main.Columns(nIdx).Width))
         Next
     End Sub
@@ -294,7 +294,7 @@ Partial Public Class FRM_FK03_URI
                 Me.lblJyuNo_Between.Visible = False
                 ' The matching grid column is hidden together with the input, so hidden conditions
                 ' never show as results.
-                Me.spd1_Main.Columns(colIdx.iJYUNO_NO).Visible = False
+                Me.spd1_Main.Columns(colIdx.JYU_NO).Visible = False
             End If
 
             '件名
@@ -307,7 +307,7 @@ Partial Public Class FRM_FK03_URI
                 End With
 
                 Me.lblKenmei_Fukumu.Visible = False
-                Me.spd1_Main.Columns(colIdx.iKENMEI).Visible = False
+                Me.spd1_Main.Columns(colIdx.KENMEI).Visible = False
             End If
 
             If Not gkinoURI_USE_NOUNYUSAKI Then
@@ -319,7 +319,7 @@ Partial Public Class FRM_FK03_URI
                 End With
 
                 Me.lblNounyuRm.Visible = False
-                Me.spd1_Main.Columns(colIdx.iNOUNYU_RM).Visible = False
+                Me.spd1_Main.Columns(colIdx.NOUNYU_NM1).Visible = False
             End If
 
             If Not gkinoURI_USE_TOKSKTNO Then
@@ -341,7 +341,7 @@ Partial Public Class FRM_FK03_URI
                 End With
 
                 Me.lblTekiNm_Fukumu.Visible = False
-                Me.spd1_Main.Columns(colIdx.iTKSK_TEKIYOU_NM).Visible = False
+                Me.spd1_Main.Columns(colIdx.TEKI_NM1).Visible = False
             End If
 
             RtnVal = 0

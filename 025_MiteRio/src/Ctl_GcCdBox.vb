@@ -168,6 +168,21 @@ Public Class Ctl_GcCdBox
     End Enum
 
     ''' <summary>
+    ''' m_GaikokuCheckOn に入れる外国区分の絞込み（FK02GaikokuParam のビット）。契約・定期売上は
+    ''' 海外の得意先を扱わないので、国内の得意先だけを出す
+    ''' </summary>
+    Public Enum GaikokuCheckOnOff As Integer
+        GaikokuCheckOn = FK02GaikokuParam.Uti
+    End Enum
+
+    ''' <summary>
+    ''' m_GaikokuLockOn に入れる外国区分チェックのロック（FK02GaikokuParam のビット）。国内・外国とも変更不可
+    ''' </summary>
+    Public Enum GaikokuLockOn_Status As Integer
+        GaikokuLockOn = FK02GaikokuParam.Uti Or FK02GaikokuParam.Soto
+    End Enum
+
+    ''' <summary>
     ''' This decides MaxLength, Format, ImeMode and which search CdCheck and ShowSansyo run. Change
     ''' it through orgTargetMaster so those settings and m_PreVal are reset together.
     ''' </summary>
