@@ -108,14 +108,19 @@ Public Class FRM_FK03_KYK
         AddRow(pnlJoken1, 5, "契約No", Fit(txtKykNo_Fr, 80), Tilde(), Fit(txtKykNo_To, 80), Caption("契約日", 50), Fit(txtKykYmd_Fr, 95), Tilde(), Fit(txtKykYmd_To, 95))
         AddRow(pnlJoken1, 30, "得意先", Fit(txtTokskCd, 100), Fit(lblTokskRm, 160), Caption("得意先名", 60), Fit(txtTokskNm_Like, 200), Caption("を含む", 50))
         AddRow(pnlJoken1, 55, "商品", Fit(txtHinCd, 120), Fit(lblHinRm, 140), Caption("品名", 60), Fit(txtHinNm_Like, 200), Caption("を含む", 50))
-        Radios(pnlKykUriType, chkKykUriType_TeikiUri, "定期売上", chkKykUriType_MaeSeiq, "前請求")
-        Radios(pnlKykSumi, radKykSumi_Sumi, "契約済", radKykSumi_Mi, "未契約", radKykSumi_Any, "すべて")
-        AddRow(pnlJoken1, 80, "計上形式", pnlKykUriType, Caption("契約状態", 60), pnlKykSumi)
-        Radios(pnlLogData, radLogData_Include, "含む", radLogData_Declude, "含まない")
-        Radios(pnlSortField, radSortField_KykYmd, "契約日", radSortField_ChgYmd, "更新日", radSortField_KykNo, "契約No")
-        Radios(pnlSortOrder, radSortOrder_Asc, "昇順", radSortOrder_Desc, "降順")
+        Radios(pnlKykUriType, "計上形式", chkKykUriType_TeikiUri, "定期売上", chkKykUriType_MaeSeiq, "前請求")
+        Radios(pnlKykSumi, "契約状態", radKykSumi_Sumi, "契約済", radKykSumi_Mi, "未契約", radKykSumi_Any, "すべて")
+        Radios(pnlLogData, "ログデータ", radLogData_Include, "含む", radLogData_Declude, "含まない")
+        '初期条件が使用しない条件（OutOfUse）は出さない
+        Dim lstRow As New List(Of Control)
+        If UseKykUriType() Then lstRow.Add(pnlKykUriType)
+        If UseKykSumi() Then lstRow.Add(pnlKykSumi)
+        If UseLogData() Then lstRow.Add(pnlLogData)
+        AddRow(pnlJoken1, 80, "", lstRow.ToArray)
+        Radios(pnlSortField, "表示順", radSortField_KykYmd, "契約日", radSortField_ChgYmd, "更新日", radSortField_KykNo, "契約No")
+        Radios(pnlSortOrder, "", radSortOrder_Asc, "昇順", radSortOrder_Desc, "降順")
         chkTop.Text = "上位" & FK01.gunyDEN_SEARCH_TOP & "件"
-        AddRow(pnlJoken1, 105, "表示順", pnlSortField, pnlSortOrder, Fit(chkTop, 100), Caption("ログデータ", 70), pnlLogData)
+        AddRow(pnlJoken1, 105, "", pnlSortField, pnlSortOrder, Fit(chkTop, 100))
 
         '条件２（詳細）
         pnlJoken2.SetBounds(0, 150, 900, 80)
@@ -138,8 +143,8 @@ Public Class FRM_FK03_KYK
 
         'ボタン
         Dim pnlBtn As New Panel
+        pnlBtn.SetBounds(0, 560, 900, 40)
         pnlBtn.Dock = DockStyle.Bottom
-        pnlBtn.Height = 40
         SetButton(pnlBtn, btnSearch, "検索(F1)", 10)
         SetButton(pnlBtn, btnSyousai, "＋(F8)", 115)
         SetButton(pnlBtn, btnJokenInit, "条件初期化", 220)
@@ -151,30 +156,27 @@ Public Class FRM_FK03_KYK
 
         '一覧（列は ContractSearch.colIdx_FK03Kyk の ColCnt より前の名前。D45_ を除いた名前が検索結果の列名）
         spd1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {spd1_Main})
+        spd1_Main.SheetName = "Main"
         Dim aryTitle() As String = {"ログ", "契約No", "契約日", "得意先ｺｰﾄﾞ", "得意先名", "商品ｺｰﾄﾞ", "品名", "期間From", "期間To",
                                     "見積No", "締日", "金額", "担当者", "行数", "入力者", "更新日時"}
         Dim aryWidth() As Integer = {35, 75, 75, 90, 150, 110, 150, 70, 70, 75, 75, 90, 80, 40, 80, 130}
         With spd1_Main
             .OperationMode = FarPoint.Win.Spread.OperationMode.RowMode
-            .AutoGenerateColumns = False
             .ColumnCount = ContractSearch.colIdx_FK03Kyk.ColCnt
             For i As Integer = 0 To ContractSearch.colIdx_FK03Kyk.ColCnt - 1
-                .Columns(i).DataField = CType(i, ContractSearch.colIdx_FK03Kyk).ToString.Replace("D45_", "")
                 .ColumnHeader.Cells(0, i).Text = aryTitle(i)
                 .Columns(i).Width = aryWidth(i)
                 .Columns(i).Locked = True
             Next
             .Columns(ContractSearch.colIdx_FK03Kyk.D45_KIN).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
             .Columns(ContractSearch.colIdx_FK03Kyk.D45_LINE_CNT).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
-            .Columns(ContractSearch.colIdx_FK03Kyk.LOG_FL).Visible = (m_InitialCond.Default_LogData <> ContractSearch.genmFK03KykInitialCond_LogData.OutOfUse)
+            .Columns(ContractSearch.colIdx_FK03Kyk.LOG_FL).Visible = UseLogData()
+            .Columns(ContractSearch.colIdx_FK03Kyk.LOG_FL).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+            .Columns(ContractSearch.colIdx_FK03Kyk.D45_KYK_NO).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+            .Columns(ContractSearch.colIdx_FK03Kyk.D45_MIT_NO).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
             .RowCount = 0
         End With
         spd1.Dock = DockStyle.Fill
-
-        '初期条件が使用しない条件は出さない
-        pnlKykUriType.Visible = (m_InitialCond.Default_KykUriTypeFl <> ContractSearch.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse)
-        pnlKykSumi.Visible = (m_InitialCond.Default_KykSumi <> ContractSearch.genmFK03KykInitialCond_KykSumi.OutOfUse)
-        pnlLogData.Visible = (m_InitialCond.Default_LogData <> ContractSearch.genmFK03KykInitialCond_LogData.OutOfUse)
 
         Dim pnlTop As New Panel
         pnlTop.Dock = DockStyle.Top
@@ -183,13 +185,27 @@ Public Class FRM_FK03_KYK
         DispJoken2(False)
     End Sub
 
-    '左端に見出しを置き、続けてコントロールを横に並べる
+    Private Function UseKykUriType() As Boolean
+        Return m_InitialCond.Default_KykUriTypeFl <> ContractSearch.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse
+    End Function
+
+    Private Function UseKykSumi() As Boolean
+        Return m_InitialCond.Default_KykSumi <> ContractSearch.genmFK03KykInitialCond_KykSumi.OutOfUse
+    End Function
+
+    Private Function UseLogData() As Boolean
+        Return m_InitialCond.Default_LogData <> ContractSearch.genmFK03KykInitialCond_LogData.OutOfUse
+    End Function
+
+    '左端に見出しを置き（"" なら置かない）、続けてコントロールを横に並べる
     Private Sub AddRow(ByVal PI_Parent As Panel, ByVal PI_Top As Integer, ByVal PI_Title As String, ByVal ParamArray PI_Ctls() As Control)
         Dim intX As Integer = 10
-        Dim lbl As Label = Caption(PI_Title, 70)
-        lbl.Location = New Point(intX, PI_Top + 3)
-        PI_Parent.Controls.Add(lbl)
-        intX += lbl.Width
+        If PI_Title <> "" Then
+            Dim lbl As Label = Caption(PI_Title, 70)
+            lbl.Location = New Point(intX, PI_Top + 3)
+            PI_Parent.Controls.Add(lbl)
+            intX += lbl.Width
+        End If
         For Each ctl As Control In PI_Ctls
             ctl.Location = New Point(intX, If(TypeOf ctl Is Label, PI_Top + 3, PI_Top))
             PI_Parent.Controls.Add(ctl)
@@ -211,18 +227,23 @@ Public Class FRM_FK03_KYK
         Return PI_Ctl
     End Function
 
-    'ラジオボタン・チェックボックスをパネルに横に並べる（文言と交互に渡す）
-    Private Shared Sub Radios(ByVal PI_Pnl As Panel, ByVal ParamArray PI_Items() As Object)
+    '見出しとラジオボタン・チェックボックスをパネルに横に並べる（ボタンは文言と交互に渡す）
+    Private Shared Sub Radios(ByVal PI_Pnl As Panel, ByVal PI_Title As String, ByVal ParamArray PI_Items() As Object)
         Dim intX As Integer = 0
+        If PI_Title <> "" Then
+            Dim lbl As Label = Caption(PI_Title, 70)
+            lbl.Location = New Point(0, 3)
+            PI_Pnl.Controls.Add(lbl)
+            intX = lbl.Width
+        End If
         For i As Integer = 0 To PI_Items.Length - 1 Step 2
             Dim btn As ButtonBase = CType(PI_Items(i), ButtonBase)
             btn.Text = CStr(PI_Items(i + 1))
-            btn.AutoSize = True
-            btn.Location = New Point(intX, 0)
+            btn.SetBounds(intX, 0, TextRenderer.MeasureText(btn.Text, btn.Font).Width + 24, 22)
             PI_Pnl.Controls.Add(btn)
-            intX += btn.PreferredSize.Width + 6
+            intX += btn.Width + 4
         Next
-        PI_Pnl.Size = New Size(intX, 22)
+        PI_Pnl.Size = New Size(intX + 10, 22)
     End Sub
 
     Private Shared Sub SetCdBox(ByVal PI_Box As Ctl_GcCdBox, ByVal PI_Mst As Ctl_GcCdBox.CdBoxMstType, ByVal PI_Lbl As Label, ByVal PI_MaxLen As Integer)
@@ -397,15 +418,15 @@ Public Class FRM_FK03_KYK
             .TOKSK_NM_like = txtTokskNm_Like.Text.Trim
             .HIN_CD = txtHinCd.Text.Trim
             .HIN_NM1_like = txtHinNm_Like.Text.Trim
-            If pnlKykUriType.Visible Then
+            If UseKykUriType() Then
                 .KYK_URI_TYPE_teikiUri = chkKykUriType_TeikiUri.Checked
                 .KYK_URI_TYPE_maeSeiq = chkKykUriType_MaeSeiq.Checked
             End If
-            If pnlKykSumi.Visible Then
+            If UseKykSumi() Then
                 .KYK_YMD_Sumi = radKykSumi_Sumi.Checked OrElse radKykSumi_Any.Checked
                 .KYK_YMD_Mi = radKykSumi_Mi.Checked OrElse radKykSumi_Any.Checked
             End If
-            .LogData_Include = pnlLogData.Visible AndAlso radLogData_Include.Checked
+            .LogData_Include = UseLogData() AndAlso radLogData_Include.Checked
             .MIT_NO_from = txtMitNo_Fr.Text.Trim
             .MIT_NO_to = txtMitNo_To.Text.Trim
             If cboJigyou.SelectedIndex > 0 Then .JIGYOU_CD = CStr(cboJigyou.SelectedItem.Tag).Trim
@@ -455,7 +476,6 @@ Public Class FRM_FK03_KYK
         Dim rc As Com01Def.Com01Err
         Try
             Me.Cursor = Cursors.WaitCursor
-            spd1_Main.DataSource = Nothing
             spd1_Main.RowCount = 0
             btnSelect.Enabled = False
             If Not PI_RefreshOnly Then
@@ -472,7 +492,7 @@ Public Class FRM_FK03_KYK
                 m_sSql = ""
                 Exit Try
             End If
-            spd1_Main.DataSource = m_ds.Tables(0)
+            ShowData(m_ds.Tables(0))
             If spd1_Main.RowCount > 0 Then
                 If m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= spd1_Main.RowCount Then m_nSelectRowIdx = 0
                 spd1_Main.SetActiveCell(m_nSelectRowIdx, 0)
@@ -493,6 +513,36 @@ Public Class FRM_FK03_KYK
                 MessageBox.Show(sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
+    End Sub
+
+    '検索結果を一覧に出す（行は検索結果と同じ順。ログは ■、日付は yyyy/MM/dd）
+    Private Sub ShowData(ByVal PI_dt As DataTable)
+        With spd1_Main
+            .RowCount = PI_dt.Rows.Count
+            For intRow As Integer = 0 To PI_dt.Rows.Count - 1
+                Dim dr As DataRow = PI_dt.Rows(intRow)
+                For i As Integer = 0 To ContractSearch.colIdx_FK03Kyk.ColCnt - 1
+                    Dim strCol As String = CType(i, ContractSearch.colIdx_FK03Kyk).ToString.Replace("D45_", "")
+                    Dim objVal As Object = dr(strCol)
+                    Dim strText As String
+                    Select Case strCol
+                        Case "LOG_FL"
+                            strText = If(CInt(objVal) = FKDef.genmLogKbn.Delete, "■", "□")
+                        Case "KYK_YMD", "SIME_YMD"
+                            strText = Com06.Com06_DayFmt(CStr(objVal))
+                        Case "KIKAN_YM_FROM", "KIKAN_YM_TO"
+                            strText = Com06.Com06_DayFmt2(CStr(objVal))
+                        Case "KIN"
+                            strText = CDec(objVal).ToString("#,0")
+                        Case "CHG_YMD"
+                            strText = CDate(objVal).ToString("yyyy/MM/dd HH:mm", Globalization.DateTimeFormatInfo.InvariantInfo)
+                        Case Else
+                            strText = CStr(objVal).Trim
+                    End Select
+                    .Cells(intRow, i).Text = strText
+                Next
+            Next
+        End With
     End Sub
 
     '一覧で選んだ行を ContractSearch.m_SansyoInfo に渡して閉じる

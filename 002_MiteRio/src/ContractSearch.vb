@@ -42,6 +42,8 @@ Public Module ContractSearch
             End If
 
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            '閉じずに隠した参照画面から戻ったら呼出し元を使えるようにする（mono は隠しただけのモーダル画面の呼出し元を使用不可のまま残す）
+            If PI_OwnerForm IsNot Nothing Then PI_OwnerForm.Enabled = True
 
             If m_SansyoInfo.IsSelected Then
                 ' The caller's variable is replaced by the selection list, not filled.

@@ -65,6 +65,8 @@ Public Module FK03Jyu
             End If
                 'フォーム表示
                 m_SansyoForm.ShowDialog(PI_OwnerForm)
+                '閉じずに隠した参照画面から戻ったら呼出し元を使えるようにする（mono は隠しただけのモーダル画面の呼出し元を使用不可のまま残す）
+                If PI_OwnerForm IsNot Nothing Then PI_OwnerForm.Enabled = True
 
                 ' Only IsSelected decides the result. The dialog is expected to have filled
                 ' m_SansyoInfo before ShowDialog returns.

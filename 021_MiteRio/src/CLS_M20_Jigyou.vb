@@ -823,6 +823,7 @@ Public Class CLS_M20_Jigyou
                 ' Ok means at least one row uses this code, so deletion is refused.
                 If w_Com01Err = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この事業所は" & ChkList(i).tblJpnNm & "で使用されているため削除できません(事業所コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = 15
                     ' Inv means no rows were found, so the loop moves on to the next table.
                     Exit Function
                 ElseIf w_Com01Err = Com01Def.Com01Err.Inv Then

@@ -51,7 +51,7 @@ Partial Public Class FRM_FK02_001
     Private m_iniFK02Mode As FK02.FK02Mode
     Private m_iniSql As String
 
-    Private m_kensakuKana() As String
+    Private m_kensakuKana() As String = {}
 
     ''' <summary>
     ''' These are Integer, not Boolean, so any test on them must compare against the exact stored
@@ -61,7 +61,7 @@ Partial Public Class FRM_FK02_001
     Private m_init_SYOKEIHI_FL_CheckOn As Integer
     Private m_init_GAIKOKU_FL_CheckOn As Integer
 
-    Private m_ds As DataSet
+    Private m_ds As New DataSet
 
 #End Region
 

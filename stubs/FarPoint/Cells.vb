@@ -230,11 +230,14 @@ Namespace FarPoint.Win.Spread
         Friend ReadOnly m_area As Area
         Friend ReadOnly m_i1, m_i2 As Integer
         Friend ReadOnly m_isDefault As Boolean
+        ''' <summary>Index -1 stands for every line: the default line and all lines there are.</summary>
+        Friend ReadOnly m_isAll As Boolean
 
         Friend Sub New(area As Area, i1 As Integer, i2 As Integer, isDefault As Boolean)
             m_area = area
             m_i1 = Math.Min(i1, i2) : m_i2 = Math.Max(i1, i2)
             m_isDefault = isDefault
+            m_isAll = (i1 = -1 AndAlso i2 = -1)
         End Sub
 
         Friend MustOverride ReadOnly Property IsRow As Boolean
@@ -246,13 +249,18 @@ Namespace FarPoint.Win.Spread
         End Property
 
         Friend Function Line(i As Integer) As LineData
-            If m_isDefault Then Return Axis.DefaultLine
+            If m_isDefault OrElse m_isAll Then Return Axis.DefaultLine
             Return Axis.Line(i)
         End Function
 
         Friend Sub EachLine(action As Action(Of LineData))
             If m_isDefault Then
                 action(Axis.DefaultLine)
+            ElseIf m_isAll Then
+                action(Axis.DefaultLine)
+                For i As Integer = 0 To Axis.Count - 1
+                    action(Axis.Lines(i))
+                Next
             Else
                 For i As Integer = m_i1 To Math.Min(m_i2, Axis.Count - 1)
                     action(Axis.Lines(i))

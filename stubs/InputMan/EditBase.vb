@@ -418,6 +418,11 @@ Namespace GrapeCity.Win.Editors
         ''' <summary>The handling of a key after the KeyDown event (Delete, spinning).</summary>
         Protected Overridable Sub ProcessKeyInput(ByVal e As KeyEventArgs)
             Select Case e.KeyData
+                Case Keys.F4, Keys.Alt Or Keys.Down
+                    ' An editor with a drop-down button opens and closes its drop-down by key too.
+                    If Not m_SideButtons.OfType(Of DropDownButton)().Any() Then Return
+                    e.Handled = True
+                    If Not [ReadOnly] Then SwitchDropDown()
                 Case Keys.Delete
                     If [ReadOnly] Then Return
                     Dim dummy As Integer

@@ -1,0 +1,791 @@
+-- ==========================================================================================
+--   伝票検索・契約検索・事業所／回収方法マスタ（issue 4: FkCommon の FK03Htu/Jyu/Sir/Uri と
+--   FRM_FK03_*、ContractSearch と FRM_FK03_KYK、CLS_M20_Jigyou、CLS_M23_Kaisyu）。
+--   The slip headers, bodies and their DRnn logs with the columns the lookups' SQL reads; the
+--   logs hold one row per change (LOG_FL 4 = deleted slip). D01/D06/D11/D21/D31 come from
+--   menu.sql and the masters from master.sql: only columns are added to them here.
+--   Loaded by db/setup.sh; safe to load again.
+-- ==========================================================================================
+
+-- 見積伝票ヘッダ（事業所マスタの使用チェックが読む）
+ALTER TABLE D01_MIT_HD
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '';
+
+-- 見積伝票明細（契約検索が見積の行Noを読む）
+CREATE TABLE IF NOT EXISTS D02_MIT_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    MDATA_NO        integer     NOT NULL,
+    MMEI_SEQ        integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, MDATA_NO, MMEI_SEQ)
+);
+ALTER TABLE D02_MIT_BD
+    ADD COLUMN IF NOT EXISTS LINE_NO           integer     NOT NULL DEFAULT 0;
+
+-- 受注伝票ヘッダ（受注検索 FRM_FK03_JYU・FK03Jyu）
+ALTER TABLE D06_JYU_HD
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM1        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM2        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_GOTANTOU   varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JYU_STATE         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME_TITLE varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DENHA_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS QUOTATION_FL      integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS ORD_CONF_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PROF_INV_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 受注伝票明細
+CREATE TABLE IF NOT EXISTS D07_JYU_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    JDATA_NO        integer     NOT NULL,
+    JMEI_SEQ        integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, JDATA_NO, JMEI_SEQ)
+);
+ALTER TABLE D07_JYU_BD
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DENKU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SYUKKA_FL         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 受注伝票ヘッダ履歴（LOG_FL=4 が削除伝票）
+CREATE TABLE IF NOT EXISTS DR06_JYU_HD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    JDATA_NO        integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, JDATA_NO, MNT_YMD, LOG_FL)
+);
+ALTER TABLE DR06_JYU_HD_LOG
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM1        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM2        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_GOTANTOU   varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JYU_STATE         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME_TITLE varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DENHA_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS QUOTATION_FL      integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS ORD_CONF_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PROF_INV_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 受注伝票明細履歴
+CREATE TABLE IF NOT EXISTS DR07_JYU_BD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    JDATA_NO        integer     NOT NULL,
+    JMEI_SEQ        integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, JDATA_NO, JMEI_SEQ, MNT_YMD)
+);
+ALTER TABLE DR07_JYU_BD_LOG
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DENKU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SYUKKA_FL         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 売上伝票ヘッダ（売上検索 FRM_FK03_URI）
+ALTER TABLE D11_URI_HD
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MON_SIMYMD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HAIT_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_NO            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS UNSOU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SOUFU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KOSUU             numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MAISUU            numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM1        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM2        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_GOTANTOU   varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KEIJO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME_TITLE varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DEN_FL            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS OKURI_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS RABEL_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PACKLIST_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS INVOICE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TENSO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SEIQ_FL           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 売上伝票明細
+CREATE TABLE IF NOT EXISTS D12_URI_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
+);
+ALTER TABLE D12_URI_BD
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 売上伝票ヘッダ履歴
+CREATE TABLE IF NOT EXISTS DR11_URI_HD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MNT_YMD, LOG_FL)
+);
+ALTER TABLE DR11_URI_HD_LOG
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MON_SIMYMD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HAIT_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_NO            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS UNSOU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SOUFU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KOSUU             numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MAISUU            numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM1        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM2        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_GOTANTOU   varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KEIJO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME_TITLE varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS VESSEL_NAME       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DEN_FL            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS OKURI_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS RABEL_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PACKLIST_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS INVOICE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TENSO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SEIQ_FL           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 売上伝票明細履歴
+CREATE TABLE IF NOT EXISTS DR12_URI_BD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ, MNT_YMD)
+);
+ALTER TABLE DR12_URI_BD_LOG
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 発注伝票ヘッダ（発注検索 FRM_FK03_HTU・FK03Htu）
+ALTER TABLE D21_HTU_HD
+    ADD COLUMN IF NOT EXISTS HDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HTU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PDEN_NO           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIHSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM1       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM2       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HTU_STATE         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DENHA_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PURCHASE_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 発注伝票明細
+CREATE TABLE IF NOT EXISTS D22_HTU_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    HDATA_NO        integer     NOT NULL,
+    HMEI_SEQ        integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, HDATA_NO, HMEI_SEQ)
+);
+ALTER TABLE D22_HTU_BD
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DENKU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NYUUKA_FL         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 発注伝票ヘッダ履歴
+CREATE TABLE IF NOT EXISTS DR21_HTU_HD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    HDATA_NO        integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, HDATA_NO, MNT_YMD, LOG_FL)
+);
+ALTER TABLE DR21_HTU_HD_LOG
+    ADD COLUMN IF NOT EXISTS HTU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PDEN_NO           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIHSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM1       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM2       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HTU_STATE         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DENHA_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS PURCHASE_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 発注伝票明細履歴
+CREATE TABLE IF NOT EXISTS DR22_HTU_BD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    HDATA_NO        integer     NOT NULL,
+    HMEI_SEQ        integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, HDATA_NO, HMEI_SEQ, MNT_YMD)
+);
+ALTER TABLE DR22_HTU_BD_LOG
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DENKU_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUKI_YMD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NYUUKA_FL         integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 仕入伝票ヘッダ（仕入検索 FRM_FK03_SIR）
+ALTER TABLE D31_SIR_HD
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MON_SIMYMD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HAIT_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_NO            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SIHSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HTU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM1       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM2       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KEIJO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DEN_FL            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TENSO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SIH_FL            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 仕入伝票明細
+CREATE TABLE IF NOT EXISTS D32_SIR_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
+);
+ALTER TABLE D32_SIR_BD
+    ADD COLUMN IF NOT EXISTS HTU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 仕入伝票ヘッダ履歴
+CREATE TABLE IF NOT EXISTS DR31_SIR_HD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MNT_YMD, LOG_FL)
+);
+ALTER TABLE DR31_SIR_HD_LOG
+    ADD COLUMN IF NOT EXISTS SETL_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MON_SIMYMD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HAIT_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_NO            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SIHSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIRSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GENKAKE_FL        integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS JYU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HTU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PROJ_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM1       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHOKUSO_NM2       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR3              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR4              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KEIJO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS RATE              numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SHIP_VIA          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS DEN_FL            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TENSO_FL          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SIH_FL            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOTAL_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 仕入伝票明細履歴
+CREATE TABLE IF NOT EXISTS DR32_SIR_BD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ, MNT_YMD)
+);
+ALTER TABLE DR32_SIR_BD_LOG
+    ADD COLUMN IF NOT EXISTS HTU_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_SYU_CD        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CHECK_MK          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 契約伝票ヘッダ（契約検索 ContractSearch・FRM_FK03_KYK）
+CREATE TABLE IF NOT EXISTS D45_KYK_HD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO)
+);
+ALTER TABLE D45_KYK_HD
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MIT_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MMEI_SEQ          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL   integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_FROM     varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_TO       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIN               numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 契約伝票明細
+CREATE TABLE IF NOT EXISTS D46_KYK_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
+);
+ALTER TABLE D46_KYK_BD
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 契約伝票ヘッダ履歴
+CREATE TABLE IF NOT EXISTS DR45_KYK_HD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MNT_YMD, LOG_FL)
+);
+ALTER TABLE DR45_KYK_HD_LOG
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MIT_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MMEI_SEQ          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL   integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_FROM     varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_TO       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIN               numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS LINE_CNT          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUKA_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS CHG_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0;
+
+-- 契約伝票明細履歴
+CREATE TABLE IF NOT EXISTS DR46_KYK_BD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ, MNT_YMD)
+);
+ALTER TABLE DR46_KYK_BD_LOG
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '';
+
+-- 事業所（CLS_M20_Jigyou）
+ALTER TABLE M20_JIGYOUSYO
+    ADD COLUMN IF NOT EXISTS PRINT_MOJI1       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PRINT_MOJI2       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PRINT_MOJI3       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PRINT_MOJI4       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS PRINT_MOJI5       varchar     NOT NULL DEFAULT '';
+
+-- 回収方法（CLS_M23_Kaisyu）
+ALTER TABLE M23_KAISYU
+    ADD COLUMN IF NOT EXISTS MIN_KIN           numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MAX_KIN           numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISYU_MON_1      integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISYU_DAY_1      integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISYU_SYU_FL_1   integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HAIBUN_HOU_FL     integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KIJUN_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS HAIBUN_RITU       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISYU_MON_2      integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISYU_DAY_2      integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISYU_SYU_FL_2   integer     NOT NULL DEFAULT 0;
+
+ALTER TABLE M28_BUKA ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+ALTER TABLE M32_TOKSK ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+ALTER TABLE M33_NOUNYUSAKI ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+ALTER TABLE M34_CHOKUSOSAKI ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+ALTER TABLE M42_SIRSK ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+ALTER TABLE M50_SOUKO ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+ALTER TABLE M52_HIN ADD COLUMN IF NOT EXISTS JIGYOU_CD varchar NOT NULL DEFAULT '';
+
