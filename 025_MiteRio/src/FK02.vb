@@ -2658,6 +2658,7 @@ Public Module FK02
             strWork &= " TN.MAIL_ACCOUNT, "
             strWork &= " TN.MAIL_PASS, "
             'add end
+            strWork &= " TN.JYU_NOT_APPROVAL_FL, TN.JYU_NOT_APPROVAL_KIN, TN.JYU_END_APPROVER_MAIN, "
             strWork &= " IsNull(BK.BUKA_RM, '') AS BUKA_RM, "
             ' The office comes from the staff member's department, not from the staff table. It is
             ' '' when the department row is missing, and then the office name columns are '' too.
@@ -2753,6 +2754,9 @@ Public Module FK02
             gusrFK02_Tanto.MAIL_ACCOUNT = CType(dtstTanto.Tables(0).Rows(0)("MAIL_ACCOUNT"), String).Trim
             gusrFK02_Tanto.MAIL_PASS = CType(dtstTanto.Tables(0).Rows(0)("MAIL_PASS"), String).Trim
             'add end
+            gusrFK02_Tanto.JYU_NOT_APPROVAL_FL = CInt(dtstTanto.Tables(0).Rows(0)("JYU_NOT_APPROVAL_FL"))
+            gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN = CDec(dtstTanto.Tables(0).Rows(0)("JYU_NOT_APPROVAL_KIN"))
+            gusrFK02_Tanto.JYU_END_APPROVER_MAIN = CType(dtstTanto.Tables(0).Rows(0)("JYU_END_APPROVER_MAIN"), String).Trim
             'データセットをクローズする。
             dtstTanto.Dispose()
             dtstTanto = Nothing
@@ -5256,6 +5260,9 @@ Public Module FK02
         Public MAIL_ACCOUNT As String
         Public MAIL_PASS As String
         'add end
+        Public JYU_NOT_APPROVAL_FL As Integer       '受注 承認不要
+        Public JYU_NOT_APPROVAL_KIN As Decimal      '受注 承認不要金額
+        Public JYU_END_APPROVER_MAIN As String      '受注 最終承認者
         Sub Initialize()
             Me.TAN_CD = ""
             Me.TAN_NM = ""
@@ -5271,6 +5278,9 @@ Public Module FK02
             Me.MAIL_ACCOUNT = ""
             Me.MAIL_PASS = ""
             'add end
+            Me.JYU_NOT_APPROVAL_FL = 0
+            Me.JYU_NOT_APPROVAL_KIN = 0
+            Me.JYU_END_APPROVER_MAIN = ""
         End Sub
     End Structure
 

@@ -602,7 +602,7 @@ Partial Class BtoBOrderImportForm
         Me.txtTokskCdTo.orgNeedKeyDownSansyo = True
         Me.txtTokskCdTo.orgNeedValidCheck = True
         Me.txtTokskCdTo.orgNeedZaikoYou = False
-        Me.txtTokskCdTo.orgSiyoFlg = ProductSearchModule.FK02Siyokbn.SiyoAll
+        Me.txtTokskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         GcShortcut1.SetShortcuts(Me.txtTokskCdTo, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.LButton Or System.Windows.Forms.Keys.MButton Or System.Windows.Forms.Keys.Back Or System.Windows.Forms.Keys.Shift}, New Object() {Me.GcShortcut1, Me.GcShortcut1}, New String() {"NextControl", "PreviousControl"}))
         Me.txtTokskCdTo.Size = New System.Drawing.Size(129, 19)
@@ -629,7 +629,7 @@ Partial Class BtoBOrderImportForm
         Me.txtTokskCdFrom.orgNeedKeyDownSansyo = True
         Me.txtTokskCdFrom.orgNeedValidCheck = True
         Me.txtTokskCdFrom.orgNeedZaikoYou = False
-        Me.txtTokskCdFrom.orgSiyoFlg = ProductSearchModule.FK02Siyokbn.SiyoAll
+        Me.txtTokskCdFrom.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdFrom.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         GcShortcut1.SetShortcuts(Me.txtTokskCdFrom, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.LButton Or System.Windows.Forms.Keys.MButton Or System.Windows.Forms.Keys.Back Or System.Windows.Forms.Keys.Shift}, New Object() {Me.GcShortcut1, Me.GcShortcut1}, New String() {"NextControl", "PreviousControl"}))
         Me.txtTokskCdFrom.Size = New System.Drawing.Size(129, 19)

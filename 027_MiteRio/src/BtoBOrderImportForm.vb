@@ -137,7 +137,7 @@ Public Class BtoBOrderImportForm
             txtHtuNoAimai.Text = ""
 
             'クラスインスタンス
-            MDL_F90_Main.OrderClass = New OrderClass(SystemModule.gcnnMain)
+            MDL_F90_Main.OrderClass = New CLS_D06_Jyu(FK01.gcnnMain)
 
         Catch ex As Exception
             Dim stFrame As StackFrame = New StackTrace().GetFrame(0)
@@ -155,7 +155,7 @@ Public Class BtoBOrderImportForm
         Dim sWinStat As String = ""
         Try
             'コントロールに操作ログ設定
-            If SystemModule.FK01_UpdateActivePG(SystemModule.gstrPgID, Me.Handle, stErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, stErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -163,23 +163,23 @@ Public Class BtoBOrderImportForm
             CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranNum", "txtItiranDate", "cboItiranCombo"}, True)
 
             'ウィンドウステータス読み込み
-            If (Com05.Com05_IniGet(SystemModule.gstrMyPgIniFullPath, Me.Name, "WindowState", sWinStat) = 0 And sWinStat <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", sWinStat) = 0 And sWinStat <> "") Then
                 If (sWinStat = CStr(FormWindowState.Maximized)) Then
                     'ウィンドウ状態：最大化
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf (sWinStat <> CStr(FormWindowState.Minimized)) Then
                     'ウィンドウ状態：通常
                     'ウィンドウサイズ・表示位置の変更
-                    If (Com05.Com05_IniGet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sWinStat) = 0 And sWinStat <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sWinStat) = 0 And sWinStat <> "") Then
                         Me.Width = CInt(sWinStat)
                     End If
-                    If (Com05.Com05_IniGet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sWinStat) = 0 And sWinStat <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sWinStat) = 0 And sWinStat <> "") Then
                         Me.Height = CInt(sWinStat)
                     End If
-                    If (Com05.Com05_IniGet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenTop", sWinStat) = 0 And sWinStat <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", sWinStat) = 0 And sWinStat <> "") Then
                         Me.Top = CInt(sWinStat)
                     End If
-                    If (Com05.Com05_IniGet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sWinStat) = 0 And sWinStat <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sWinStat) = 0 And sWinStat <> "") Then
                         Me.Left = CInt(sWinStat)
                     End If
                 End If
@@ -219,14 +219,14 @@ Public Class BtoBOrderImportForm
         End If
 
         '操作ロク　画面が閉じられた時
-        SystemModule.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         'ウィンドウステータス書き込み
-        Com05.Com05_IniSet(SystemModule.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Com05.Com05_IniSet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05.Com05_IniSet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Com05.Com05_IniSet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Com05.Com05_IniSet(SystemModule.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
     End Sub
 
@@ -286,10 +286,10 @@ Public Class BtoBOrderImportForm
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, 0, -9999999, 9999999, True, PracticeStr, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, SystemModule.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PracticeStr, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PracticeStr, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, SystemModule.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PracticeStr, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PracticeStr, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then
                 Exit Try
             End If
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_KIN, 0, -99999999999, 99999999999, True, PracticeStr, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then
@@ -320,7 +320,7 @@ Public Class BtoBOrderImportForm
 
                 'データを参照する
                 dsRet = New DataSet
-                Dim wf_ret As Com01Def.Com01Err = SystemModule.gcnnMain.ExecuteAdapter(stSQL, dsRet, "")
+                Dim wf_ret As Com01Def.Com01Err = FK01.gcnnMain.ExecuteAdapter(stSQL, dsRet, "")
                 If wf_ret <> Com01Def.Com01Err.Ok Then
                     If wf_ret = Com01Def.Com01Err.Inv Then
                         RtnVal = 0
@@ -359,7 +359,7 @@ Public Class BtoBOrderImportForm
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByVal PO_ErrMsg As String) As Integer
+    Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim PI_FirstCol As Integer
         Dim PI_LastCol As Integer
         Dim RtnVal As Integer = -255
@@ -677,7 +677,7 @@ Public Class BtoBOrderImportForm
                     End If
                 ElseIf TypeOf Me.m_curEditor Is GrapeCity.Win.Editors.GcDateTime Then
                     If Replace(Trim(.Cells(Me.m_curRow, Me.m_curCol).Text), "/", "") <> Trim(Me.m_curEditor.Text) Then
-                        .Cells(Me.m_curRow, Me.m_curCol).Text = DateFormatModule.Com06_DayFmt(Trim(Me.m_curEditor.Text))
+                        .Cells(Me.m_curRow, Me.m_curCol).Text = Com06.Com06_DayFmt(Trim(Me.m_curEditor.Text))
                     End If
                 Else
                     If Trim(.Cells(Me.m_curRow, Me.m_curCol).Text) <> Trim(Me.m_curEditor.Text) Then
@@ -1038,14 +1038,14 @@ Public Class BtoBOrderImportForm
             spdMain.ActiveSheet.RowCount = 0
 
             ''プログレスバー表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
-            SystemModule.FK01_WriteOpeLog("検索", "得意先コード: " & txtTokskCdFrom.Text & " ～ " & txtTokskCdTo.Text & ", 発注日: " & txtHtuYmdFrom.Text & " ～ " & txtHtuYmdTo.Text)
+            FK01.FK01_WriteOpeLog("検索", "得意先コード: " & txtTokskCdFrom.Text & " ～ " & txtTokskCdTo.Text & ", 発注日: " & txtHtuYmdFrom.Text & " ～ " & txtHtuYmdTo.Text)
 
             'データ取得
             If GetItiranData() < 0 Then
-                SystemModule.FK01_FncToTopGamen(Me.Handle, PracticeStr)
+                FK01.FK01_FncToTopGamen(Me.Handle, PracticeStr)
                 'プログレスバーを閉じる
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
@@ -1059,6 +1059,8 @@ Public Class BtoBOrderImportForm
 
             'データ表示
             If ShowData() < 0 Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
                 Exit Try
             End If
 
@@ -1077,7 +1079,7 @@ Public Class BtoBOrderImportForm
                 spdMain.ActiveSheetIndex = 0
             End If
 
-            SystemModule.FK01_FncToTopGamen(Me.Handle, PracticeStr)
+            FK01.FK01_FncToTopGamen(Me.Handle, PracticeStr)
 
             'プログレスバーを閉じる
             m_frmSyori.Close()
@@ -1341,7 +1343,7 @@ Public Class BtoBOrderImportForm
             ImportDataSet = m_ds.Clone()
 
             ''プログレスバーフォーム設定
-            m_frmSyori = New ProgressForm(Me, True, New String() {"一覧データ読込中", "読込データ加工中", "受注データ登録中", "カートリスト更新中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"一覧データ読込中", "読込データ加工中", "受注データ登録中", "カートリスト更新中"})
 
             'ループ中の変数・オブジェクト
             Dim dr As DataRow
@@ -1427,11 +1429,11 @@ Public Class BtoBOrderImportForm
             End If
 
             '操作ログ書き込み
-            SystemModule.FK01_WriteOpeLog("インポート", "1行目の得意先コード: " & CStr(ImportDataSet.Tables(0).Rows(0)("TOKSK_CD")))
+            FK01.FK01_WriteOpeLog("インポート", "1行目の得意先コード: " & CStr(ImportDataSet.Tables(0).Rows(0)("TOKSK_CD")))
 
             'エラーログのファイルのフルパス設定
             Try
-                Com05.Com05_PathBuild(SystemModule.gstrMyLogDirNm, "BtoB受注インポートエラー_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
+                Com05.Com05_PathBuild(FK01.gstrMyLogDirNm, "BtoB受注インポートエラー_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
             Catch ex As Exception
                 Dim stFrame As StackFrame = New StackTrace().GetFrame(0)
                 m_TorikomiResult.ErrMsg = "エラーログのファイルのフルパスの作成に失敗しました。" & vbCrLf & vbCrLf _
@@ -1556,7 +1558,7 @@ Public Class BtoBOrderImportForm
         Try
 
         Finally
-            SystemModule.FK01_FncToTopGamen(Me.Handle, "")
+            FK01.FK01_FncToTopGamen(Me.Handle, "")
 
             MyBase.Show()
             Me.Enabled = True

@@ -119,7 +119,6 @@ Module CartListModule
             strSQL = strSQL & "ISNULL(CL.POST_NO,'') AS POST_NO, "
             ' Prefecture and first address line are joined with no separator.
             strSQL = strSQL & "ISNULL(CL.KEN_NM,'') + ISNULL(CL.ADR1,'') AS ADR1, "
-            strSQL = strSQL & "ISNULL(CL.ADR1,'') AS ADR1, "
             strSQL = strSQL & "ISNULL(CL.ADR2,'') AS ADR2, "
             strSQL = strSQL & "ISNULL(CL.TELNO,'') AS TELNO, "
 

@@ -12,7 +12,7 @@ Module MDL_F90_Main
     Public m_SyoriCnt As gtypSyoriCnt
 
     '処理中画面
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     'Spread非表示フィールドList
     Public m_SpdHideFldLst As New List(Of typSpdHideFld)
@@ -232,7 +232,7 @@ Module MDL_F90_Main
     Public ImportDataSet As DataSet = Nothing
 
     '受注Read_Start
-    Public OrderClass As OrderClass
+    Public OrderClass As CLS_D06_Jyu
     Public g_Errmsg As New List(Of gtypErrMsg)
 
 End Module

@@ -118,14 +118,14 @@ Module OrderImporter
     ''' These lists are module-level state, kept between runs and cleared at the start of
     ''' DataImportJyu.
     ''' </summary>
-    Private m_JyuHdLst As New List(Of OrderClass.OrderHeader)
+    Private m_JyuHdLst As New List(Of CLS_D06_Jyu.gtypJyuHd)
     Private m_TotalByZeirit As New List(Of typTotalByZeirit)
     Private m_ImpErrLst As New List(Of typImpErr)
     Private m_ImpWrnLst As New List(Of typImpErr)
     Private m_sHinSyuCd_Zei As String = ""     '消費税の品種コード
     Private m_OneErrMsg As gtypErrMsg
-    Private m_KazeiAll() As TaxCategoryModule.TaxCategory
-    Private m_DenkuAll() As DenkuModule.gtypFK07Denku
+    Private m_KazeiAll() As MDL_FK14.gtypFK14Kazei
+    Private m_DenkuAll() As FK07.gtypFK07Denku
     Private m_Saiban As typSaiban
 
     ''================================】プロパティ【===========================================
@@ -175,7 +175,7 @@ Module OrderImporter
             '-----------------
             '採番
             '-----------------
-            intRet = SystemModule.FK01_GetSaiban(False, "4", SystemModule.gcnnMain.GetSvrTime(True),
+            intRet = FK01.FK01_GetSaiban(False, "4", FK01.gcnnMain.GetSvrTime(True),
                 m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, PO_ErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             ' Numbering fails before any transaction, so there is nothing to roll back. PO_ErrMsg
             ' holds the text set by FK01_GetSaiban.
@@ -184,11 +184,11 @@ Module OrderImporter
             '------------------------------------------------
             '消費税品種コードの取得
             '------------------------------------------------
-            intRet = ProductSearchModule.FK02_Search_Hin(SystemModule.gunyZEI_CD, False, ProductSearchModule.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+            intRet = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
             ' A positive non-zero result is tolerated and leaves m_sHinSyuCd_Zei empty, so tax
             ' lines get an empty HIN_SYU_CD. Only a negative result aborts.
             If intRet = 0 Then
-                m_sHinSyuCd_Zei = ProductSearchModule.gusrFK02_Hin.HIN_SYU_CD_JYU
+                m_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_JYU
             ElseIf intRet < 0 Then
                 Exit Function
             End If
@@ -196,7 +196,7 @@ Module OrderImporter
             '-----------------
             '伝区マスタの取得
             '-----------------
-            intRet = DenkuModule.FK07_SetDenkuLst("4", m_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
+            intRet = FK07.FK07_SetDenkuLst("4", m_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
             If intRet <> 0 Then
                 ' Return 15 means the master had too few rows. The loader's message is replaced;
                 ' other non-zero codes keep the loader's own text.
@@ -209,7 +209,7 @@ Module OrderImporter
             '-----------------
             '課税区分マスタの取得
             '-----------------
-            intRet = TaxCategoryModule.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
+            intRet = MDL_FK14.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
             If Not intRet = 0 Then
                 If intRet = 15 Then
                     PO_ErrMsg = "システムエラーです。" & vbNewLine & "（課税区分マスタのデータが空です。）"
@@ -253,7 +253,7 @@ Module OrderImporter
             '-----------------
             'トランザクション開始
             '-----------------
-            If SystemModule.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -282,7 +282,7 @@ Module OrderImporter
             If intRet <> 0 Then Exit Try
 
             'コミット
-            SystemModule.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' This is cleared straight after Commit so Finally does not roll back. If Commit
             ' throws, the flag is still True and Finally calls RollBack.
             blnInTrans = False
@@ -311,7 +311,7 @@ Module OrderImporter
                         sf.GetMethod.Name
         Finally
             If blnInTrans Then
-                SystemModule.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnInTrans = False
             End If
             Try
@@ -338,7 +338,7 @@ Module OrderImporter
     ' <概　要>    受注リストの生成
     '
     ' <関　数>    MakeJyuLst(
-    '               PI_frmSyori As ProgressForm,    （入力）処理画面
+    '               PI_frmSyori As FRM_COM09_001,    （入力）処理画面
     '               PO_ErrMsg As String             （出力）エラーメッセージ
     '             As Integer                        （戻値）終了ステータス
     '                                                     -255 = 例外エラー
@@ -346,11 +346,11 @@ Module OrderImporter
     '                                                     100  = ユーザーキャンセル
     ' <引　数>
     ' <備　考>
-    Private Function MakeJyuLst(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeJyuLst(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         MakeJyuLst = -255
         Dim intRet As Integer
-        Dim HdStruct As New OrderClass.OrderHeader
-        Dim BdStruct As New OrderClass.OrderBody
+        Dim HdStruct As New CLS_D06_Jyu.gtypJyuHd
+        Dim BdStruct As New CLS_D06_Jyu.gtypJyuBd
         Dim strHtuNo As String = ""
         Dim intBodySeq As Integer = 1
         Dim dtSorted As New DataTable
@@ -414,9 +414,11 @@ Module OrderImporter
                                                                   dtSorted.Rows(i)("SORYO_ZEIRIT").ToString,
                                                                   HdStruct.TAX_PROC_FL.ToString,
                                                                   CDec(dtSorted.Rows(i)("SORYO_KIN")), PO_ErrMsg)
-                                    If intRet <> -50 AndAlso intRet <> 0 Then Exit Try
-                                    HdStruct.Bd.Add(BdStruct)
-                                    intBodySeq += 1
+                                    If intRet <> -50 AndAlso intRet <> 0 AndAlso intRet <> 15 Then Exit Try
+                                    If intRet <> 15 Then
+                                        HdStruct.Bd.Add(BdStruct)
+                                        intBodySeq += 1
+                                    End If
                                 End If
                                 ' The flag is reset after each order so a shipping fee never
                                 ' carries over to the next order.
@@ -469,14 +471,14 @@ Module OrderImporter
     '                                                     0    = 正常終了
     ' <引　数>
     ' <備　考>
-    Private Function SetJyuStructForAdd(PI_ImpData As DataRow, ByRef PO_HdStruct As OrderClass.OrderHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetJyuStructForAdd(PI_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_ErrMsg As String) As Integer
         SetJyuStructForAdd = -255
 
         Try
             PO_ErrMsg = ""
             PO_HdStruct.Initialize()
 
-            PO_HdStruct.KAISYA_CD = SystemModule.gstrKaiCd
+            PO_HdStruct.KAISYA_CD = FK01.gstrKaiCd
             ' With input numbering, JYU_NO is 9 characters from index 13 of HTU_NO. An HTU_NO
             ' shorter than 22 characters throws and aborts the list.
             If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
@@ -486,10 +488,10 @@ Module OrderImporter
             End If
             ' DEN_YMD comes from server time and is later compared as a string with each line's
             ' KAITOU_NOUKI.
-            PO_HdStruct.DEN_YMD = SystemModule.gcnnMain.GetSvrTime(True)
+            PO_HdStruct.DEN_YMD = FK01.gcnnMain.GetSvrTime(True)
 
             '決算日の算出
-            Dim intRet As Integer = SystemModule.FK01_CalcKessanYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.SETL_YMD)
+            Dim intRet As Integer = FK01.FK01_CalcKessanYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.SETL_YMD)
             ' A fiscal-date failure is logged against this row and the header is still returned
             ' with 0. For codes other than -100, PO_ErrMsg keeps the text from FK01_CalcKessanYmd.
             If intRet <> 0 Then
@@ -525,16 +527,18 @@ Module OrderImporter
             PO_HdStruct.TOKSK_NM2 = PI_ImpData("Tok_TOKSK_NM2").ToString
             PO_HdStruct.GENKAKE_FL = CType(PI_ImpData("Tok_GENKAKE_FL"), FKDef.genmGenKakeFl)
             PO_HdStruct.TAX_PROC_FL = CType(PI_ImpData("TAX_PROC_FL"), FKDef.genmTaxProcFl)
+            PO_HdStruct.TAX_HSU_FL = CType(PI_ImpData("TAX_HSU_FL"), FKDef.genmTaxHsuFl)
+            PO_HdStruct.KNG_HSU_FL = CType(PI_ImpData("Tok_KNG_HSU_FL"), FKDef.genmKngHsuFl)
 
             '担当者
-            If SystemModule.gunyINP_TAN_KBN = 0 Then
+            If FK01.gunyINP_TAN_KBN = 0 Then
                 PO_HdStruct.TAN_CD = PI_ImpData("Tok_EIG_TNT_CD").ToString
                 PO_HdStruct.BUKA_CD = PI_ImpData("Tok_BUKA_CD").ToString
                 PO_HdStruct.JIGYOU_CD = PI_ImpData("Tok_JIGYOU_CD").ToString
             Else
-                PO_HdStruct.TAN_CD = SystemModule.gstrInpMan
-                PO_HdStruct.BUKA_CD = SystemModule.gstrInpBuka
-                PO_HdStruct.JIGYOU_CD = SystemModule.gstrInpJigyou
+                PO_HdStruct.TAN_CD = FK01.gstrInpMan
+                PO_HdStruct.BUKA_CD = FK01.gstrInpBuka
+                PO_HdStruct.JIGYOU_CD = FK01.gstrInpJigyou
             End If
 
             PO_HdStruct.VESSEL_NAME_TITLE = ""
@@ -543,9 +547,9 @@ Module OrderImporter
             ' These 12 characters from index 10 overlap the characters used for JYU_NO. This also
             ' needs HTU_NO to be at least 22 characters long.
             PO_HdStruct.TOKSK_TNO = PI_ImpData("HTU_NO").ToString.Substring(10, 12)
-            PO_HdStruct.INPMAN = SystemModule.gstrInpMan
+            PO_HdStruct.INPMAN = FK01.gstrInpMan
             PO_HdStruct.CNTER_Tok = -1
-            PO_HdStruct.KousinSiji = OrderClass.enmKouSiji.Add
+            PO_HdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
             SetJyuStructForAdd = 0
         Catch ex As Exception
@@ -574,10 +578,11 @@ Module OrderImporter
     '                                                     -255 = 例外エラー
     '                                                     0    = 正常終了
     '                                                     -50  = エラーあり
+    '                                                     15   = 送料商品なし（明細を作らない）
     ' <引　数>
     ' <備　考>
-    Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As OrderClass.OrderHeader,
-                                          ByRef PO_BdStruct As OrderClass.OrderBody, PI_BodySeq As Integer,
+    Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd,
+                                          ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, PI_BodySeq As Integer,
                                           PI_SoryoFl As Integer, PI_SoryoKazeiUrlCd As String, PI_SoryoZeiritu As String,
                                           PI_TaxProcFl As String, PI_SoryoKin As Decimal, ByRef PO_ErrMsg As String) As Integer
         SetJyuBdStructForAdd = -255
@@ -598,15 +603,15 @@ Module OrderImporter
                 sql += " App_BB01_UNYO AS BB01 "
                 sql += " INNER JOIN M52_HIN AS M52 ON "
                 sql += " BB01.SORYO_HIN_CD = M52.HIN_CD AND "
-                sql += " M52.KAISYA_CD = '" & Replace(SystemModule.gstrKaiCd, "'", "''") & "' "
+                sql += " M52.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 ds = New DataSet
-                intRet = SystemModule.gcnnMain.ExecuteAdapter(sql, ds, "")
+                intRet = FK01.gcnnMain.ExecuteAdapter(sql, ds, "")
                 If intRet <> Com01Def.Com01Err.Ok Then
-                    ' When no shipping product row is found, the function returns 0 before
-                    ' PO_BdStruct is initialised, so PO_BdStruct keeps its earlier contents.
+                    ' When no shipping product row is found, the function returns 15 and no
+                    ' shipping line is made.
                     If intRet = Com01Def.Com01Err.Inv Then
-                        SetJyuBdStructForAdd = 0
+                        SetJyuBdStructForAdd = 15
                         Exit Try
                     End If
                     PO_ErrMsg = "BtoB運用設定マスタの送料商品コード取得に失敗しました。"
@@ -694,7 +699,7 @@ Module OrderImporter
                 End If
                 ' The warehouse moving average is used only when warehouse use is enabled.
                 ' Otherwise the price stays 0.
-                If CInt(PO_ImpData("Hin_GENKA_HOU")) = 12 AndAlso SystemModule.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                If CInt(PO_ImpData("Hin_GENKA_HOU")) = 12 AndAlso FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, FKDef.genmTankaFl.parSur, 0D,
                                     PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, PO_BdStruct.NOUKI_YMD, SoukoAvgTnk, PO_ErrMsg)
                 Else
@@ -725,9 +730,7 @@ Module OrderImporter
                 PO_BdStruct.B_MIT_NO = ""
                 PO_BdStruct.B_HTU_NO = PO_ImpData("HTU_NO").ToString
                 PO_BdStruct.B_RECORD_NO = PO_ImpData("RECORD_NO").ToString
-                ' After the slashes are removed, KIBOU_NOUKI_YMD must have at least 8 characters
-                ' or Substring throws.
-                PO_BdStruct.B_KIBOU_NOUKI_YMD = PO_ImpData("KIBOU_NOUKI_YMD").ToString.Replace("/", "").Substring(0, 8)
+                PO_BdStruct.B_KIBOU_NOUKI_YMD = Left(PO_ImpData("KIBOU_NOUKI_YMD").ToString.Replace("/", ""), 8)
                 PO_BdStruct.B_MIT_YMD = ""
                 PO_BdStruct.B_HTU_YMD = PO_ImpData("HTU_YMD").ToString.Replace("/", "")
                 PO_BdStruct.B_USER_NAME = PO_ImpData("USER_NAME").ToString
@@ -781,7 +784,7 @@ Module OrderImporter
                 Else
                     LastSirTnk = 0
                 End If
-                If CInt(ds.Tables(0).Rows(0)("GENKA_HOU")) = 12 AndAlso SystemModule.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                If CInt(ds.Tables(0).Rows(0)("GENKA_HOU")) = 12 AndAlso FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, FKDef.genmTankaFl.parSur, 0D,
                                     PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, PO_BdStruct.NOUKI_YMD, SoukoAvgTnk, PO_ErrMsg)
                 Else
@@ -812,15 +815,15 @@ Module OrderImporter
                 PO_BdStruct.B_HTU_NO = PO_ImpData("HTU_NO").ToString
                 ' A shipping line has no cart record number.
                 PO_BdStruct.B_RECORD_NO = ""
-                PO_BdStruct.B_KIBOU_NOUKI_YMD = PO_ImpData("KIBOU_NOUKI_YMD").ToString.Replace("/", "").Substring(0, 8)
+                PO_BdStruct.B_KIBOU_NOUKI_YMD = Left(PO_ImpData("KIBOU_NOUKI_YMD").ToString.Replace("/", ""), 8)
                 PO_BdStruct.B_MIT_YMD = ""
                 PO_BdStruct.B_HTU_YMD = PO_ImpData("HTU_YMD").ToString.Replace("/", "")
                 PO_BdStruct.B_USER_NAME = PO_ImpData("USER_NAME").ToString
                 PO_BdStruct.B_USER_MAIL = PO_ImpData("USER_MAIL").ToString
             End If
 
-            PO_BdStruct.INPMAN = SystemModule.gstrInpMan
-            PO_BdStruct.KousinSiji = OrderClass.enmKouSiji.Add
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
+            PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
             ' A line that returns -50 is still fully filled, so the caller can add it and keep
             ' collecting errors.
@@ -857,13 +860,13 @@ Module OrderImporter
     '                                                     0    = 正常終了
     ' <引　数>
     ' <備　考>
-    Private Function UpdateJyuStruct(ByRef PO_HdStruct As OrderClass.OrderHeader, PI_MaxBodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateJyuStruct(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, PI_MaxBodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
         UpdateJyuStruct = -255
-        Dim BdStruct As New OrderClass.OrderBody
+        Dim BdStruct As New CLS_D06_Jyu.gtypJyuBd
         Dim blnUti As Boolean = False
         Dim strDenkuCd As String = ""
         ' Tax lines are numbered from gunyTAX_LAST_LINE_NO upward, separately from JMEI_SEQ.
-        Dim intLineNo As Integer = SystemModule.gunyTAX_LAST_LINE_NO
+        Dim intLineNo As Integer = FK01.gunyTAX_LAST_LINE_NO
 
         Try
             PO_ErrMsg = ""
@@ -952,14 +955,14 @@ Module OrderImporter
                             BdStruct.JMEI_SEQ = PI_MaxBodySeq
                             BdStruct.LINE_NO = intLineNo
                             BdStruct.DENKU_CD = strDenkuCd
-                            BdStruct.HIN_CD = SystemModule.gunyZEI_CD
+                            BdStruct.HIN_CD = FK01.gunyZEI_CD
                             BdStruct.HIN_NM1 = "消費税"
                             BdStruct.HIN_SYU_CD = m_sHinSyuCd_Zei
                             BdStruct.KAZEI_CD = SortedTotal(i).KAZEI_CD
                             BdStruct.ZEIRIT = CInt(SortedTotal(i).ZEIRIT)
                             BdStruct.IKKATUZEI = SortedTotal(i).IKKATUZEI
-                            BdStruct.INPMAN = SystemModule.gstrInpMan
-                            BdStruct.KousinSiji = OrderClass.enmKouSiji.Add
+                            BdStruct.INPMAN = FK01.gstrInpMan
+                            BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
                             PO_HdStruct.Bd.Add(BdStruct)
                             ' PI_MaxBodySeq is passed ByVal, so this counter does not change the
                             ' caller's value.
@@ -990,24 +993,24 @@ Module OrderImporter
     '                                                     0    = 正常終了
     ' <引　数>
     ' <備　考>
-    Private Function UpdateJyuStruct_Approval(ByRef PO_HdStruct As OrderClass.OrderHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateJyuStruct_Approval(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_ErrMsg As String) As Integer
         UpdateJyuStruct_Approval = -255
 
         Try
             PO_ErrMsg = ""
             ' The approval test below reads the rep's limits and final approver from
-            ' ProductSearchModule.gusrFK02_Tanto, which this search fills.
-            ProductSearchModule.FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, ProductSearchModule.FK02Siyokbn.SiyoAll, "", "")
+            ' FK02.gusrFK02_Tanto, which this search fills.
+            FK02.FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "")
 
-            If SystemModule.gunyJYU_APPROVAL_DENPYO = 0 Then
+            If FK01.gunyJYU_APPROVAL_DENPYO = 0 Then
                 '承認を使用しない
                 PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
-            ElseIf ProductSearchModule.gusrFK02_Tanto.JYU_NOT_APPROVAL_FL = 1 And
-                   (-ProductSearchModule.gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN <= m_BdTotal.ZEIOFF And
-                    m_BdTotal.ZEIOFF <= ProductSearchModule.gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN) Then
+            ElseIf FK02.gusrFK02_Tanto.JYU_NOT_APPROVAL_FL = 1 And
+                   (-FK02.gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN <= m_BdTotal.ZEIOFF And
+                    m_BdTotal.ZEIOFF <= FK02.gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN) Then
                 '承認不要金額の範囲内
                 PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
-            ElseIf ProductSearchModule.gusrFK02_Tanto.JYU_END_APPROVER_MAIN = "" Then
+            ElseIf FK02.gusrFK02_Tanto.JYU_END_APPROVER_MAIN = "" Then
                 '最終承認者なし
                 PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
             Else
@@ -1034,7 +1037,7 @@ Module OrderImporter
     ' <概　要>    受注リストから受注データを登録
     '
     ' <関　数>    InsertJyuDataFromList(
-    '               PI_frmSyori As ProgressForm,    （入力）処理画面
+    '               PI_frmSyori As FRM_COM09_001,    （入力）処理画面
     '               PO_ErrMsg As String             （出力）エラーメッセージ
     '               PO_SaiWrnMsg As String          （出力）再発行確認メッセージ
     '             As Integer                        （戻値）終了ステータス
@@ -1045,7 +1048,7 @@ Module OrderImporter
     '                                                     100  = ユーザーキャンセル
     ' <引　数>
     ' <備　考>
-    Private Function InsertJyuDataFromList(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
+    Private Function InsertJyuDataFromList(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
         InsertJyuDataFromList = -255
 
         Try
@@ -1053,7 +1056,7 @@ Module OrderImporter
             PO_SaiWrnMsg = ""
             Dim intRet As Integer
             ' One server timestamp is shared by every slip saved in this run.
-            Dim strSvrTime As String = SystemModule.gcnnMain.GetSvrTime(False)
+            Dim strSvrTime As String = FK01.gcnnMain.GetSvrTime(False)
 
             PI_frmSyori.ShowProgress(2, 0, m_JyuHdLst.Count)
             For i As Integer = 0 To m_JyuHdLst.Count - 1
@@ -1188,7 +1191,7 @@ Module OrderImporter
                     ZeigakuNew = CurData.ZEI
 
                     '消費税額(追加分)
-                    ZeigakuIp = CDec(RoundingModule.COM07_RoundDecimal(ZeigakuIp, 0, CType(PI_TaxHsuFl, RoundingModule.Com07_RoundKbn), False))
+                    ZeigakuIp = CDec(Com07.COM07_RoundDecimal(ZeigakuIp, 0, CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), False))
                     ' HasuuZei is the slip tax minus the sum of the line taxes. It can be negative
                     ' when line rounding came out higher than slip rounding. In the example above
                     ' it is 272 - 270 = 2.
@@ -1287,12 +1290,12 @@ Module OrderImporter
             Select Case PI_TaxProcFl
                 Case FKDef.genmTaxProcFl.DenUti
                     '内税処理
-                    RoundingModule.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, RoundingModule.Com07_Zeikbn.Uti,
-                                           CType(PI_TaxHsuFl, RoundingModule.Com07_RoundKbn), ZeiOff, Zeigaku)
+                    Com07.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07.Com07_Zeikbn.Uti,
+                                           CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), ZeiOff, Zeigaku)
                 Case FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                     '外税処理
-                    RoundingModule.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, RoundingModule.Com07_Zeikbn.Soto,
-                                           CType(PI_TaxHsuFl, RoundingModule.Com07_RoundKbn), ZeiOff, Zeigaku)
+                    Com07.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07.Com07_Zeikbn.Soto,
+                                           CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), ZeiOff, Zeigaku)
                 Case Else
                     '対象外
                     ZeiOff = PI_Kin
@@ -1391,14 +1394,14 @@ Module OrderImporter
             sql += " DN.TANKA_UPD_FL <> " & 0 & " AND "
             ' An empty base date means no date cut-off.
             If Not Trim(PI_GenkaKjnYmd) = "" Then
-                sql += " SH.DEN_YMD <= '" & Replace(DateFormatModule.Com06_99toDD(PI_GenkaKjnYmd), "'", "''") & "' AND "
+                sql += " SH.DEN_YMD <= '" & Replace(Com06.Com06_99toDD(PI_GenkaKjnYmd), "'", "''") & "' AND "
             End If
-            sql += " SH.KAISYA_CD = '" & Replace(SystemModule.gstrKaiCd, "'", "''") & "' "
+            sql += " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             sql += "ORDER BY "
             sql += " SH.DEN_YMD DESC, SH.DATA_NO DESC, SB.LINE_NO DESC, SB.MEI_SEQ DESC "
 
             ds = New DataSet
-            intRet = SystemModule.gcnnMain.ExecuteAdapter(sql, ds, "")
+            intRet = FK01.gcnnMain.ExecuteAdapter(sql, ds, "")
             If intRet <> Com01Def.Com01Err.Ok Then
                 ' No matching purchase returns status 0 with price 0.
                 If intRet = Com01Def.Com01Err.Inv Then
@@ -1462,8 +1465,8 @@ Module OrderImporter
         CalcSoukoAvgTnk = -255
         Dim ZaikoYouhi As FKDef.genmZaikoYouhi
         Dim intRet As Integer
-        Dim winRec As New StockModule.gtypFK11ZaikoM
-        Dim tmpcalcaccm As New StockModule.gtypFK11RuikeiSum
+        Dim winRec As New FK11.gtypFK11ZaikoM
+        Dim tmpcalcaccm As New FK11.gtypFK11RuikeiSum
 
         Try
             '実変数初期化
@@ -1482,7 +1485,7 @@ Module OrderImporter
             End If
 
             '在庫マスタの読み込み
-            intRet = StockModule.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, winRec, ZaikoYouhi, PO_ErrMsg, 0D)
+            intRet = FK11.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, winRec, ZaikoYouhi, PO_ErrMsg, 0D)
             Select Case intRet
                 ' Return 15 is accepted like 0, and the calculation goes on with winRec as it was
                 ' returned.
@@ -1493,7 +1496,7 @@ Module OrderImporter
             End Select
 
             '在庫残（繰越分を含む）と指定期間内の倉庫別集計(在庫累計）からの集計
-            intRet = StockModule.GetRuikeiSum(PI_SoukoCd, PI_HinCd, winRec.ST_KAZN_YMD, PI_GenkaKjnYmd, tmpcalcaccm, PO_ErrMsg, "", 0, True)
+            intRet = FK11.GetRuikeiSum(PI_SoukoCd, PI_HinCd, winRec.ST_KAZN_YMD, PI_GenkaKjnYmd, tmpcalcaccm, PO_ErrMsg, "", 0, True)
             If intRet < 0 Then
                 Exit Try
             End If
@@ -1515,7 +1518,7 @@ Module OrderImporter
             End If
             ' The result is rounded to gKetaTANKA_SYOSU_CALC decimals before any case
             ' multiplication.
-            SoukoAvgTnk = CDec(RoundingModule.COM07_RoundDecimal(SoukoAvgTnk, SystemModule.gKetaTANKA_SYOSU_CALC, RoundingModule.Com07_RoundKbn.UpDown, False))
+            SoukoAvgTnk = CDec(Com07.COM07_RoundDecimal(SoukoAvgTnk, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
             ' The callers in this module pass parSur and 0, so this branch does not apply to them.
             If PI_TankaFl = FKDef.genmTankaFl.parCase Then
                 SoukoAvgTnk *= PI_IriSur
@@ -1553,7 +1556,7 @@ Module OrderImporter
 
         Try
             '原価計算
-            Genka = CDec(RoundingModule.COM07_RoundDecimal(PI_Sur * PI_GenTanka, 0, CType(PI_KngHsuFl, RoundingModule.Com07_RoundKbn), False))
+            Genka = CDec(Com07.COM07_RoundDecimal(PI_Sur * PI_GenTanka, 0, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), False))
 
             If Genka < -99999999999D OrElse Genka > 99999999999D Then
                 blnEx = True
@@ -1615,7 +1618,7 @@ Module OrderImporter
     ' <概　要>    カートリストの削除・更新
     '
     ' <関　数>    DeleteCartList(
-    '               PI_frmSyori As ProgressForm,    （入力）処理画面
+    '               PI_frmSyori As FRM_COM09_001,    （入力）処理画面
     '               PO_ErrMsg As String             （出力）エラーメッセージ
     '             As Integer                        （戻値）終了ステータス
     '                                                     -255 = 例外エラー
@@ -1623,7 +1626,7 @@ Module OrderImporter
     '                                                     100  = ユーザーキャンセル
     ' <引　数>
     ' <備　考>
-    Private Function DeleteCartList(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function DeleteCartList(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         DeleteCartList = -255
         Dim sbSql As New StringBuilder
         Dim intWork As Integer
@@ -1646,7 +1649,7 @@ Module OrderImporter
                     sbSql.AppendLine("SELECT RECORD_NO FROM App_BB11_CartList WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "' ")
                     dsCartList = New DataSet
                     'カートリストの同一レコードを読込む
-                    intWork = SystemModule.gcnnMain.ExecuteAdapter(sbSql.ToString, dsCartList, "")
+                    intWork = FK01.gcnnMain.ExecuteAdapter(sbSql.ToString, dsCartList, "")
                     Select Case intWork
                         Case Com01Def.Com01Err.LockErr '障害
                             PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（レコードNo= " & CStr(.Rows(i)("RECORD_NO")) & "）"
@@ -1669,7 +1672,7 @@ Module OrderImporter
                         Case enmSyoriFl.Torikomi
                             sbSql.Length = 0
                             sbSql.AppendLine("UPDATE App_BB11_CartList SET STATE = 3 WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "'")
-                            intWork = SystemModule.gcnnMain.RunSql(sbSql.ToString, 0)
+                            intWork = FK01.gcnnMain.RunSql(sbSql.ToString, 0)
                             If intWork <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "カートリストの状況の更新に失敗しました"
                                 Exit Try
@@ -1677,7 +1680,7 @@ Module OrderImporter
                         Case enmSyoriFl.Del
                             sbSql.Length = 0
                             sbSql.AppendLine("DELETE FROM App_BB11_CartList WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "'")
-                            intWork = SystemModule.gcnnMain.RunSql(sbSql.ToString, 0)
+                            intWork = FK01.gcnnMain.RunSql(sbSql.ToString, 0)
                             If intWork <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "カートリストの削除に失敗しました"
                                 Exit Try
@@ -1689,7 +1692,7 @@ Module OrderImporter
                         Case enmSyoriFl.Cancel
                             sbSql.Length = 0
                             sbSql.AppendLine("UPDATE App_BB11_CartList SET STATE = 9 WHERE RECORD_NO = '" & Replace(CStr(.Rows(i)("RECORD_NO")), "'", "''") & "'")
-                            intWork = SystemModule.gcnnMain.RunSql(sbSql.ToString, 0)
+                            intWork = FK01.gcnnMain.RunSql(sbSql.ToString, 0)
                             If intWork <> Com01Def.Com01Err.Ok Then
                                 PO_ErrMsg = "カートリストの状況の更新に失敗しました"
                                 Exit Try
