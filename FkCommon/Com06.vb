@@ -130,6 +130,14 @@ Public Module Com06
     End Function
 
     '********************************************************************************
+    '*  機能   : Nothing / DBNull を空文字にし、それ以外は文字列にする
+    '********************************************************************************
+    Public Function ConvertNullToStrEmpty(ByVal PI_Value As Object) As String
+        If PI_Value Is Nothing OrElse IsDBNull(PI_Value) Then Return ""
+        Return CStr(PI_Value)
+    End Function
+
+    '********************************************************************************
     '*  機能   : 文字列のバイト数（Shift-JIS）
     '********************************************************************************
     Public Function GetByteLength(ByVal PI_Str As String) As Integer

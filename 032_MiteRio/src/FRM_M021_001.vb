@@ -337,7 +337,7 @@ Public Class FRM_M021_001
 
             ' Steps 1 to 4 are measured against the fixed total of 4 in SetProgress, so adding a
             ' step means changing that total as well.
-            SetProgress(frmCom09_001, 1)
+            If Not SetProgress(frmCom09_001, 1) Then Exit Sub
 
             'DELETE～INSERT処理
             Dim objInsert As M021_Insert _
@@ -352,7 +352,7 @@ Public Class FRM_M021_001
 
             objInsert = Nothing
 
-            SetProgress(frmCom09_001, 2)
+            If Not SetProgress(frmCom09_001, 2) Then Exit Sub
 
             'UPDATE処理
             Dim objupdate As M021_Update _
@@ -572,7 +572,7 @@ Public Class FRM_M021_001
             Next
 
             '呼び出し元の決算日を初期表示
-            If PgParam(CINT_PARAM_SETTLING_DAY) IsNot Nothing Then
+            If PgParam.Length > CINT_PARAM_SETTLING_DAY AndAlso PgParam(CINT_PARAM_SETTLING_DAY) IsNot Nothing Then
                 ' Preselects the settle date passed in by the caller, in slash form to match the
                 ' list items.
                 cboSettlingDayOld.Text = ToYMDFormat(CStr(PgParam(CINT_PARAM_SETTLING_DAY)), FORMAT_DATE_TYPE.SLASH_YMD)
@@ -1181,6 +1181,7 @@ Public Class FRM_M021_001
             SetExceptionMsg(ex, MessageBoxButtons.OK, _
                                    MessageBoxIcon.Warning, _
                                    New System.Diagnostics.StackTrace().GetFrame(0))
+            Return (False)
         End Try
 
         Return (True)

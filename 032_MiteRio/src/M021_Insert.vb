@@ -126,6 +126,7 @@ Public Class M021_Insert
             'ワークテーブル削除､再作成
             If MyDbManager.RunSql(SQL_DEL_WM021_CODE_CHANGE_CD(), 0) <> Com01Def.Com01Err.Ok Then
                 _strMSG = CMSG_DB_DEL_WK_ERR
+                MyDbManager.RollBack()
                 Return False
             End If
 
@@ -141,9 +142,11 @@ Public Class M021_Insert
                     '重複している場合はワーニングで返す
                     If intResult.Equals(Com01Def.Com01Err.PrKeyErr) Then
                         _strMSG = CMSG_DB_INS_WK_PK
+                        MyDbManager.RollBack()
                         Return False
                     Else
                         _strMSG = CMSG_DB_INS_WK_ERR
+                        MyDbManager.RollBack()
                         Return False
                     End If
                 End If
@@ -157,6 +160,7 @@ Public Class M021_Insert
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, sf)
             ' An exception rolls back the delete and any rows already inserted.
             MyDbManager.RollBack()
+            Return False
         End Try
 
         Return True

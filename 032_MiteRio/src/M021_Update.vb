@@ -116,6 +116,7 @@ Public Class M021_Update
                     ' the lock message.
                     If dbError.Equals(0) = False And dbError.Equals(15) = False Then
                         _strMSG = CMSG_DB_LOCK_ERR
+                        MyDbManager.RollBack()
                         Return False
                     End If
                 End With
@@ -124,6 +125,7 @@ Public Class M021_Update
                 dbError = CType(MDL_M021_Main.MyDbManager.ExecuteAdapter(SQL_UPD_TABLE(dr), rtnDs, ""), Integer)
                 If dbError.Equals(0) = False And dbError.Equals(15) = False Then
                     _strMSG = CMSG_DB_UPD_ERR
+                    MyDbManager.RollBack()
                     Return False
                 End If
             Next
@@ -134,6 +136,7 @@ Public Class M021_Update
                 dbError = CType(MDL_M021_Main.MyDbManager.ExecuteAdapter(SQL_UPD_C02_HANB_NDO(MyInsData.Rows(i)), rtnDs, ""), Integer)
                 If dbError.Equals(0) = False And dbError.Equals(15) = False Then
                     _strMSG = CMSG_DB_UPD_ERR
+                    MyDbManager.RollBack()
                     Return False
                 End If
             Next
@@ -148,6 +151,7 @@ Public Class M021_Update
                 ' above.
                 If MyDbManager.RunSql(SQL_INS_M021_RIREKI(dr), 0) <> Com01Def.Com01Err.Ok Then
                     _strMSG = CMSG_DB_INS_RIREKI_ERR
+                    MyDbManager.RollBack()
                     Return False
                 End If
             Next
@@ -317,7 +321,7 @@ Public Class M021_Update
         Dim str As New StringBuilder
         Dim bufSUB As New StringBuilder
         Dim bufSQL As New StringBuilder
-        Dim dbCom As New Com01
+        Dim dbCom As Com01 = MyDbManager
         Dim tableNm As String = String.Empty
 
         Try
@@ -384,7 +388,7 @@ Public Class M021_Update
         Dim str As New StringBuilder
         Dim bufSUB As New StringBuilder
         Dim bufSQL As New StringBuilder
-        Dim dbCom As New Com01
+        Dim dbCom As Com01 = MyDbManager
 
         Try
 
@@ -454,7 +458,7 @@ Public Class M021_Update
         ' UPD_FL is always 1. UPD_YMD and TRK_YMD come from two separate server-time calls:
         ' the first is inserted as returned, the second goes through CDate.
         Dim str As New StringBuilder
-        Dim dbCom As New Com01
+        Dim dbCom As Com01 = MyDbManager
 
         Try
 
