@@ -1,7 +1,8 @@
 -- ==========================================================================================
 --   メインメニュー: 承認待ち伝票の通知（MDL_Menu_001.MakeSql_*/CountSql_*_Tanto）が数える伝票ヘッダと、
 --   担当者マスタの承認者（担当者登録 M29 の承認設定と同じ列名）。伝票ヘッダはここで数える列だけを
---   持つ。伝票を書く部品は自分の列を ALTER TABLE ... ADD COLUMN IF NOT EXISTS で加える。
+--   持つ（キーは CREATE、他の列は ALTER で加えるので、どの順に読み込んでも列がそろう）。
+--   伝票を書く部品は自分の列を ALTER TABLE ... ADD COLUMN IF NOT EXISTS で加える。
 --   Loaded by db/setup.sh; safe to load again.
 -- ==========================================================================================
 
@@ -9,66 +10,71 @@
 CREATE TABLE IF NOT EXISTS D01_MIT_HD (
     KAISYA_CD       varchar     NOT NULL,
     DATA_NO         integer     NOT NULL,
-    TAN_CD          varchar     NOT NULL DEFAULT '',    -- 担当者
-    APPROVAL_FL     integer     NOT NULL DEFAULT 0,     -- 承認フラグ (FKDef.genmApprovalFl)
-    TRK_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    MNT_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    INPMAN          varchar     NOT NULL DEFAULT '',
-    CNTER           integer     NOT NULL DEFAULT 0,
     PRIMARY KEY (KAISYA_CD, DATA_NO)
 );
+ALTER TABLE D01_MIT_HD
+    ADD COLUMN IF NOT EXISTS TAN_CD varchar NOT NULL DEFAULT '',    -- 担当者
+    ADD COLUMN IF NOT EXISTS APPROVAL_FL integer NOT NULL DEFAULT 0,    -- 承認フラグ (FKDef.genmApprovalFl)
+    ADD COLUMN IF NOT EXISTS TRK_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN varchar NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER integer NOT NULL DEFAULT 0;
 
 -- 受注伝票ヘッダ
 CREATE TABLE IF NOT EXISTS D06_JYU_HD (
     KAISYA_CD       varchar     NOT NULL,
     DATA_NO         integer     NOT NULL,
-    TAN_CD          varchar     NOT NULL DEFAULT '',    -- 担当者
-    APPROVAL_FL     integer     NOT NULL DEFAULT 0,     -- 承認フラグ (FKDef.genmApprovalFl)
-    TRK_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    MNT_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    INPMAN          varchar     NOT NULL DEFAULT '',
-    CNTER           integer     NOT NULL DEFAULT 0,
     PRIMARY KEY (KAISYA_CD, DATA_NO)
 );
+ALTER TABLE D06_JYU_HD
+    ADD COLUMN IF NOT EXISTS TAN_CD varchar NOT NULL DEFAULT '',    -- 担当者
+    ADD COLUMN IF NOT EXISTS APPROVAL_FL integer NOT NULL DEFAULT 0,    -- 承認フラグ (FKDef.genmApprovalFl)
+    ADD COLUMN IF NOT EXISTS TRK_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN varchar NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER integer NOT NULL DEFAULT 0;
 
 -- 売上伝票ヘッダ
 CREATE TABLE IF NOT EXISTS D11_URI_HD (
     KAISYA_CD       varchar     NOT NULL,
     DATA_NO         integer     NOT NULL,
-    TAN_CD          varchar     NOT NULL DEFAULT '',    -- 担当者
-    APPROVAL_FL     integer     NOT NULL DEFAULT 0,     -- 承認フラグ (FKDef.genmApprovalFl)
-    TRK_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    MNT_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    INPMAN          varchar     NOT NULL DEFAULT '',
-    CNTER           integer     NOT NULL DEFAULT 0,
     PRIMARY KEY (KAISYA_CD, DATA_NO)
 );
+ALTER TABLE D11_URI_HD
+    ADD COLUMN IF NOT EXISTS TAN_CD varchar NOT NULL DEFAULT '',    -- 担当者
+    ADD COLUMN IF NOT EXISTS APPROVAL_FL integer NOT NULL DEFAULT 0,    -- 承認フラグ (FKDef.genmApprovalFl)
+    ADD COLUMN IF NOT EXISTS TRK_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN varchar NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER integer NOT NULL DEFAULT 0;
 
 -- 発注伝票ヘッダ
 CREATE TABLE IF NOT EXISTS D21_HTU_HD (
     KAISYA_CD       varchar     NOT NULL,
     DATA_NO         integer     NOT NULL,
-    TAN_CD          varchar     NOT NULL DEFAULT '',    -- 担当者
-    APPROVAL_FL     integer     NOT NULL DEFAULT 0,     -- 承認フラグ (FKDef.genmApprovalFl)
-    TRK_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    MNT_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    INPMAN          varchar     NOT NULL DEFAULT '',
-    CNTER           integer     NOT NULL DEFAULT 0,
     PRIMARY KEY (KAISYA_CD, DATA_NO)
 );
+ALTER TABLE D21_HTU_HD
+    ADD COLUMN IF NOT EXISTS TAN_CD varchar NOT NULL DEFAULT '',    -- 担当者
+    ADD COLUMN IF NOT EXISTS APPROVAL_FL integer NOT NULL DEFAULT 0,    -- 承認フラグ (FKDef.genmApprovalFl)
+    ADD COLUMN IF NOT EXISTS TRK_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN varchar NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER integer NOT NULL DEFAULT 0;
 
 -- 仕入伝票ヘッダ
 CREATE TABLE IF NOT EXISTS D31_SIR_HD (
     KAISYA_CD       varchar     NOT NULL,
     DATA_NO         integer     NOT NULL,
-    TAN_CD          varchar     NOT NULL DEFAULT '',    -- 担当者
-    APPROVAL_FL     integer     NOT NULL DEFAULT 0,     -- 承認フラグ (FKDef.genmApprovalFl)
-    TRK_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    MNT_YMD         timestamp   NOT NULL DEFAULT localtimestamp(0),
-    INPMAN          varchar     NOT NULL DEFAULT '',
-    CNTER           integer     NOT NULL DEFAULT 0,
     PRIMARY KEY (KAISYA_CD, DATA_NO)
 );
+ALTER TABLE D31_SIR_HD
+    ADD COLUMN IF NOT EXISTS TAN_CD varchar NOT NULL DEFAULT '',    -- 担当者
+    ADD COLUMN IF NOT EXISTS APPROVAL_FL integer NOT NULL DEFAULT 0,    -- 承認フラグ (FKDef.genmApprovalFl)
+    ADD COLUMN IF NOT EXISTS TRK_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD timestamp NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS INPMAN varchar NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS CNTER integer NOT NULL DEFAULT 0;
 
 -- 承認者（伝票の種類ごとに 承認レベル1・2 の承認者・代理承認者の担当者コード）
 ALTER TABLE M29_TANTO
