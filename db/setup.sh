@@ -48,6 +48,12 @@ if [ -z "$(psql_su -c "SELECT 1 FROM pg_database WHERE datname = '$DB'")" ]; the
     psql_su -c "CREATE DATABASE \"$DB\" OWNER \"$DB_USER\" ENCODING 'UTF8' TEMPLATE template0 LC_COLLATE 'C.UTF-8' LC_CTYPE 'C.UTF-8'"
 fi
 
+# T-SQL converts a string to a datetime where a datetime column takes it (INSERT ... SELECT DISTINCT
+# '2026/01/01 10:00:00' ...); PostgreSQL does so through an assignment cast, which only a superuser makes
+if [ -z "$(psql_su -d "$DB" -c "SELECT 1 FROM pg_cast WHERE castsource = 'text'::regtype AND casttarget = 'timestamp'::regtype")" ]; then
+    psql_su -d "$DB" -c "CREATE CAST (text AS timestamp) WITH INOUT AS ASSIGNMENT"
+fi
+
 # 4. stand-in functions, schema, seed (as the database's owner, over TCP like the program)
 export PGOPTIONS="-c client_min_messages=warning"
 load() {

@@ -4,10 +4,11 @@ using System.Diagnostics;
 using System.Windows.Forms;
 using System.Data.SqlClient;
 using GrapeCity.Win.Editors;
-using GrapeCity.Win.Editors.Events;
 using MiteRio;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
+
+namespace MiteRio;
 
 static partial class ProfitLossQueries
 {
@@ -27,19 +28,19 @@ static partial class ProfitLossQueries
             PO_ErrMsg = "";
 
             // バー初期化
-            MDL_LZ21_Main.m_frmSyori.SetBarValue(28, 0, 0);
+            MDL_LZ21_Main.m_frmSyori.SetBarValue(36, 0, 0);
 
             // ワークテーブルクリア
             stbSql.Length = 0;
             // Only rows for this terminal and company are removed, so other terminals can build
             // their own reports in the same tables at the same time.
-            stbSql.Append("DELETE FROM WLZ21_SONEKI WHERE TANID = '" + AppGlobals.gstrTanmatu + "' AND KAISYA_CD = '" + AppGlobals.gstrKaiCd + "'");
+            stbSql.Append("DELETE FROM WLZ21_SONEKI WHERE TANID = '" + FK01.gstrTanmatu + "' AND KAISYA_CD = '" + FK01.gstrKaiCd + "'");
 
             // SQL発行
             rowCount = 0;
             // For these two deletes only a negative result from RunSql counts as failure, and
             // deleting zero rows is a normal result.
-            if (AppGlobals.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) < 0)
+            if (FK01.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) < 0)
             {
                 PO_ErrMsg = "ワークテーブルのクリアに失敗しました";
                 goto ExitFunction;
@@ -47,11 +48,11 @@ static partial class ProfitLossQueries
 
             // ワークテーブルクリア
             stbSql.Length = 0;
-            stbSql.Append("DELETE FROM WLZ21_SONEKI_2 WHERE TANID = '" + AppGlobals.gstrTanmatu + "' AND KAISYA_CD = '" + AppGlobals.gstrKaiCd + "'");
+            stbSql.Append("DELETE FROM WLZ21_SONEKI_2 WHERE TANID = '" + FK01.gstrTanmatu + "' AND KAISYA_CD = '" + FK01.gstrKaiCd + "'");
 
             // SQL発行
             rowCount = 0;
-            if (AppGlobals.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) < 0)
+            if (FK01.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) < 0)
             {
                 PO_ErrMsg = "ワークテーブルのクリアに失敗しました";
                 goto ExitFunction;
@@ -679,13 +680,13 @@ static partial class ProfitLossQueries
             stbSql.AppendLine(") ");
 
             stbSql.AppendLine("SELECT DISTINCT ");
-            stbSql.AppendLine(" '" + AppGlobals.gstrTanmatu + "' AS TANID,");
-            stbSql.AppendLine(" '" + AppGlobals.gstrKaiCd + "' AS KAISYA_CD,");
+            stbSql.AppendLine(" '" + FK01.gstrTanmatu + "' AS TANID,");
+            stbSql.AppendLine(" '" + FK01.gstrKaiCd + "' AS KAISYA_CD,");
             // Every row loaded here is stamped with ZAICHOKU_FL '1'.
             stbSql.AppendLine(" '1' AS ZAICHOKU_FL,");
             stbSql.AppendLine(" R31.SOUKO_CD AS SOUKO_CD,");
             stbSql.AppendLine(" R31.HIN_CD,");
-            stbSql.AppendLine(" '" + AppGlobals.gstrKaiRyk + "' AS KAISYA_RYK,");
+            stbSql.AppendLine(" '" + FK01.gstrKaiRyk + "' AS KAISYA_RYK,");
             // Items with no name get a single space instead of NULL.
             stbSql.AppendLine(" IsNull(HN.HIN_RM, ' '),");
             if (MDL_LZ21_Main.m_Joken.ReportType != PrintSortType.ItemReport)
@@ -693,10 +694,10 @@ static partial class ProfitLossQueries
                 stbSql.AppendLine(" IsNull(HNB.HIN_BNR_CD, ' '),");
                 stbSql.AppendLine(" IsNull(HNB.HIN_BNR_NM, ' '),");
             }
-            stbSql.AppendLine(" '" + AppGlobals.gunyZAIKO_KAISI_YMD + "',");
-            stbSql.AppendLine("'" + AppGlobals.gcnnMain.GetSvrTime(false) + "',");
-            stbSql.AppendLine("'" + AppGlobals.gcnnMain.GetSvrTime(false) + "',");
-            stbSql.AppendLine(" '" + AppGlobals.gstrInpMan + "' AS INPMAN ");
+            stbSql.AppendLine(" '" + FK01.gunyZAIKO_KAISI_YMD + "',");
+            stbSql.AppendLine("'" + FK01.gcnnMain.GetSvrTime(false) + "',");
+            stbSql.AppendLine("'" + FK01.gcnnMain.GetSvrTime(false) + "',");
+            stbSql.AppendLine(" '" + FK01.gstrInpMan + "' AS INPMAN ");
             stbSql.AppendLine("FROM");
             stbSql.AppendLine(" R31_SOUKO_HIN AS R31 ");
             // INNER JOIN drops warehouse rows whose item has no master row for the same company.
@@ -750,7 +751,7 @@ static partial class ProfitLossQueries
             }
             // The company-wide valuation basis decides whether the cut-off date is compared with
             // the in/out date or with the slip date.
-            if (AppGlobals.gunyZAIKO_KJN == FKDef.genmZaikoKjn.HaitYmd) //全社在庫計算基準日
+            if (FK01.gunyZAIKO_KJN == FKDef.genmZaikoKjn.HaitYmd) //全社在庫計算基準日
             {
                 stbSql.AppendLine(" R31.INOUT_YMD <= '" + EscapeSqlText(Convert.ToString(MDL_LZ21_Main.m_Joken.KikanTo)) + "' AND ");
             }
@@ -758,7 +759,7 @@ static partial class ProfitLossQueries
             {
                 stbSql.AppendLine(" R31.DEN_YMD <= '" + EscapeSqlText(Convert.ToString(MDL_LZ21_Main.m_Joken.KikanTo)) + "' AND ");
             }
-            stbSql.AppendLine(" R31.KAISYA_CD = '" + AppGlobals.gstrKaiCd + "' ");
+            stbSql.AppendLine(" R31.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
 
             //グループ化指定
             stbSql.AppendLine(" GROUP BY");
@@ -773,7 +774,7 @@ static partial class ProfitLossQueries
             stbSql.AppendLine(" R31.KAISYA_CD");
 
             // SQL発行
-            if (AppGlobals.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) != 0)
+            if (FK01.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) != 0)
             {
                 PO_ErrMsg = "商品損益ワーク残高データの更新に失敗しました。";
                 goto ExitFunction;
@@ -829,7 +830,7 @@ static partial class ProfitLossQueries
             // Only rows with an empty DEN_BNR_CD and a DATA_NO of 0 count toward the opening
             // balance.
             stbSql.AppendLine(" R31.DEN_BNR_CD ='' AND R31.DATA_NO =0 AND  ");
-            stbSql.AppendLine(" R31.KAISYA_CD ='" + AppGlobals.gstrKaiCd + "' ");
+            stbSql.AppendLine(" R31.KAISYA_CD ='" + FK01.gstrKaiCd + "' ");
             stbSql.AppendLine(" GROUP BY  ");
             stbSql.AppendLine(" R31.SOUKO_CD, ");
             stbSql.AppendLine(" R31.HIN_CD ");
@@ -840,10 +841,10 @@ static partial class ProfitLossQueries
             // Without this filter, the update would also overwrite the rows of other terminals
             // that share the table.
             stbSql.AppendLine(" WHERE  ");
-            stbSql.AppendLine(" W.TANID ='" + AppGlobals.gstrTanmatu + "' AND W.KAISYA_CD ='" + AppGlobals.gstrKaiCd + "' ");
+            stbSql.AppendLine(" W.TANID ='" + FK01.gstrTanmatu + "' AND W.KAISYA_CD ='" + FK01.gstrKaiCd + "' ");
 
             // SQL発行
-            if (AppGlobals.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) != 0)
+            if (FK01.gcnnMain.RunSql(stbSql.ToString(), ref rowCount) != 0)
             {
                 PO_ErrMsg = "開始残高の更新に失敗しました";
                 goto ExitFunction;

@@ -31,7 +31,7 @@ namespace MiteRio
                     // Builds the mutex name from the full exe path with backslashes removed,
                     // because a backslash in a named mutex is read as a namespace separator. The
                     // name is therefore unique per install path.
-                    MtxNm = Microsoft.VisualBasic.Strings.Replace(My.MyProject.Application.Info.DirectoryPath + My.MyProject.Application.Info.AssemblyName + ".exe", @"\", "", 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+                    MtxNm = Microsoft.VisualBasic.Strings.Replace(Application.StartupPath + System.Reflection.Assembly.GetExecutingAssembly().GetName().Name + ".exe", @"\", "", 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
                     m_mutex = new System.Threading.Mutex(false, MtxNm);
                     // A zero timeout means the check does not wait. If another copy holds the
                     // mutex, this one shows a message and stops.
@@ -50,16 +50,16 @@ namespace MiteRio
 
                         Application.EnableVisualStyles();
                         Application.SetCompatibleTextRenderingDefault(false);
-                        AppGlobals.gstrPgID = C_PG_ID;
+                        FK01.gstrPgID = C_PG_ID;
 
 
-                        if (AppGlobals.FK01_Initialize(true, ref strMsg) != 0)
+                        if (FK01.FK01_Initialize(true, ref strMsg) != 0)
                         {
                             // An initialization failure returns here, and the finally block still
                             // shows strMsg and releases the mutex.
                             return;
                         }
-                        AppGlobals.FK01_WriteOpeLog("起動", "");
+                        FK01.FK01_WriteOpeLog("起動", "");
 
                         using (var frm = new FRM_LZ21_001())
                         {
@@ -69,7 +69,7 @@ namespace MiteRio
                                 Application.Run(frm);
                         }
 
-                        AppGlobals.FK01_Finalize();
+                        FK01.FK01_Finalize();
 
                     }
                 }

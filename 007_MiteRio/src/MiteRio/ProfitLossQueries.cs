@@ -53,10 +53,10 @@ namespace MiteRio
                 sbSQL.AppendLine(" WHERE ");
                 // Only this terminal's rows for the current company are updated. Other terminals
                 // writing to the same work table are left alone.
-                sbSQL.AppendLine(" WK.TANID = '" + SqlText(AppGlobals.gstrTanmatu) + "' AND " + "WK.KAISYA_CD ='" + SqlText(AppGlobals.gstrKaiCd) + "'  ");
+                sbSQL.AppendLine(" WK.TANID = '" + SqlText(FK01.gstrTanmatu) + "' AND " + "WK.KAISYA_CD ='" + SqlText(FK01.gstrKaiCd) + "'  ");
 
 
-                DbSession cCom01 = AppGlobals.gcnnMain;
+                Com01 cCom01 = FK01.gcnnMain;
                 string argSQL = sbSQL.ToString();
                 int argSyoriKensu = 0;
                 // A nonzero result from RunSql is treated as failure. The affected row count is
@@ -143,12 +143,12 @@ namespace MiteRio
                 sbSQL.AppendLine(" FROM M52_HIN AS M52");
 
                 sbSQL.AppendLine(" WHERE");
-                sbSQL.AppendLine(" WLZ21_SONEKI.TANID = '" + SqlText(AppGlobals.gstrTanmatu) + "' AND");
+                sbSQL.AppendLine(" WLZ21_SONEKI.TANID = '" + SqlText(FK01.gstrTanmatu) + "' AND");
                 //会社コード
-                sbSQL.AppendLine(" WLZ21_SONEKI.KAISYA_CD = '" + SqlText(AppGlobals.gstrKaiCd) + "'");
+                sbSQL.AppendLine(" WLZ21_SONEKI.KAISYA_CD = '" + SqlText(FK01.gstrKaiCd) + "'");
 
 
-                DbSession cCom01 = AppGlobals.gcnnMain;
+                Com01 cCom01 = FK01.gcnnMain;
                 string argSQL = sbSQL.ToString();
                 int argSyoriKensu = 0;
                 if (cCom01.RunSql(argSQL, ref argSyoriKensu) != 0)
@@ -219,11 +219,11 @@ namespace MiteRio
                 sbSQL.AppendLine(" FROM M52_HIN AS M52");
 
                 sbSQL.AppendLine(" WHERE");
-                sbSQL.AppendLine(" WLZ21_SONEKI.TANID = '" + SqlText(AppGlobals.gstrTanmatu) + "' AND");
+                sbSQL.AppendLine(" WLZ21_SONEKI.TANID = '" + SqlText(FK01.gstrTanmatu) + "' AND");
                 //会社コード
-                sbSQL.AppendLine(" WLZ21_SONEKI.KAISYA_CD = '" + SqlText(AppGlobals.gstrKaiCd) + "'");
+                sbSQL.AppendLine(" WLZ21_SONEKI.KAISYA_CD = '" + SqlText(FK01.gstrKaiCd) + "'");
 
-                DbSession cCom01 = AppGlobals.gcnnMain;
+                Com01 cCom01 = FK01.gcnnMain;
                 string argSQL = sbSQL.ToString();
                 int argSyoriKensu = 0;
                 if (cCom01.RunSql(argSQL, ref argSyoriKensu) != 0)
