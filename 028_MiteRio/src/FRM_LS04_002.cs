@@ -1,16 +1,8 @@
 using Microsoft.VisualBasic;
-using VBFunctionTransfer;
-using FormCommon;
-using DaoConst;
-using Ability.Biz.SysRandomUtil;
 using System.Windows.Forms;
-using DbCommon.Biz.Exchange;
 using GrapeCity.Win.Editors;
-using ArxsCommon.Biz.Util.Journal;
-using VBFunctionTransfer.Data;
 using System.Security.Cryptography;
 using System.Resources;
-using DevelopmentSupplies;
 namespace MiteRio
 {
 	[Microsoft.VisualBasic.CompilerServices.DesignerGenerated()]
