@@ -59,6 +59,23 @@ Public Class Ctl_GcColorDate
 
 #End Region
 
+#Region " 値 "
+
+    ''' <summary>
+    ''' 日付の数字だけの文字列（yyyyMMdd、年月の書式なら yyyyMM）。値が無ければ ""。
+    ''' 呼出し元はこの形のまま SQL の日付列（yyyyMMdd）と比べる。設定は区切りの有無を問わない
+    ''' </summary>
+    Public Overrides Property Text() As String
+        Get
+            Return New String(MyBase.Text.Where(AddressOf Char.IsDigit).ToArray)
+        End Get
+        Set(ByVal Value As String)
+            MyBase.Text = Value
+        End Set
+    End Property
+
+#End Region
+
 #Region " 初期表示 "
 
     Public Sub New()

@@ -61,6 +61,10 @@ load() {
         -v ON_ERROR_STOP=1 -q -X -f "$1" >/dev/null
 }
 load "$ROOT/stubs/SqlServer/sqlserver.sql"
-for f in "$HERE"/schema/*.sql; do load "$f"; done
+# the common layer's tables first: the parts' files add their columns to them with ALTER TABLE
+for f in "$HERE"/schema/common.sql "$HERE"/schema/master.sql "$HERE"/schema/menu.sql; do load "$f"; done
+for f in "$HERE"/schema/*.sql; do
+    case "$(basename "$f")" in common.sql|master.sql|menu.sql) ;; *) load "$f" ;; esac
+done
 for f in "$HERE"/seed/*.sql; do load "$f"; done
 echo "setup.sh: database $DB ready on 127.0.0.1:$PORT"
