@@ -671,6 +671,7 @@ Module MDL_D16_001
                         If dr.Item("KAZEI_RM") Is System.DBNull.Value Then
                             PO_ErrMsg = "消込対象となる売上伝票の中に課税区分が空白の明細があるため" & vbCrLf & _
                                         "消込処理を行えません"
+                            Exit Try
                         Else
                             .KAZEI_RM = CStr(dr.Item("KAZEI_RM")).Trim
 

@@ -350,6 +350,7 @@ Module MDL_D51_001
             sb.AppendLine("R31_SOUKO_HIN  AS R31 ")
             sb.AppendLine("WHERE  ")
             sb.AppendLine("R31.DEN_BNR_CD ='' AND DATA_NO =0 AND  ")
+            sb.AppendLine("R31.SOUKO_CD ='" & SqlStr(m_Joken.SoukoCd) & "' AND")
             sb.AppendLine("R31.SUR <>0 AND  ")
             sb.AppendLine("R31.KAISYA_CD='" & gstrKaiCd & "' ")
             sb.AppendLine("UNION ALL ")

@@ -480,7 +480,7 @@ Module MDL_D73_001
                         '口座マスタを通して請求先を検索
                         m_clsToksk.m_Joken.Initialize()
                         ' Only the first matching account is used to find the customer.
-                        m_clsToksk.m_Joken.KozaCd = kozaList(0).KOZA_NO
+                        m_clsToksk.m_Joken.KozaCd = kozaList(0).KOZA_CD
                         tokskList.Clear()
                         ret = m_clsToksk.GetToksk(tokskList, PO_ErrMsg)
                         If ret < 0 Then
@@ -705,7 +705,7 @@ Module MDL_D73_001
                     If kozaList.Count > 0 Then
                         '口座マスタを通して請求先を検索
                         m_clsToksk.m_Joken.Initialize()
-                        m_clsToksk.m_Joken.KozaCd = kozaList(0).KOZA_NO
+                        m_clsToksk.m_Joken.KozaCd = kozaList(0).KOZA_CD
                         tokskList.Clear()
                         ret = m_clsToksk.GetToksk(tokskList, PO_ErrMsg)
                         If ret < 0 Then
