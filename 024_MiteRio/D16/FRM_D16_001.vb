@@ -90,7 +90,9 @@ Public Class FRM_D16_001
         grd.Columns(colIdx.OTHER_KESI).HeaderText = "他入金の消込"
         grd.Columns(colIdx.KON_KESI).HeaderText = "今回消込"
         grd.Columns(colIdx.KESI_KBN).HeaderText = "消込状況"
-        grd.Columns(colIdx.HIN_NM1).Width = 220
+        For Each c As colIdx In [Enum].GetValues(GetType(colIdx))
+            grd.Columns(c).Width = If(c = colIdx.HIN_NM1, 200, If(c >= colIdx.MEI_KIN AndAlso c <= colIdx.KON_KESI, 90, 64))
+        Next
         grd.Columns(colIdx.KON_KESI).DefaultCellStyle.BackColor = Color.FromArgb(255, 255, 192)
 
         Me.pnl1.Controls.Add(pnlJoken)
