@@ -38,7 +38,7 @@ Public Class FRM_D51_001
         txtDenYmd = AddText(pnlJoken, "棚卸日（yyyyMMdd）", 250, 8, 90)
         txtHinBnrCd = AddText(pnlJoken, "品分類１", 520, 8, 80)
         txtHinCdFr = AddText(pnlJoken, "商品コード", 8, 36, 120)
-        txtHinCdTo = AddText(pnlJoken, "～", 250, 36, 120)
+        txtHinCdTo = AddText(pnlJoken, "～", 266, 36, 120)
         txtDenYmd.Text = Today.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
 
         grdHin = NewGrid(DockStyle.Fill)
@@ -218,6 +218,12 @@ Public Class FRM_D51_001
         Dim decSur As Decimal = 0, decZeioff As Decimal = 0
         If ds IsNot Nothing Then
             grdTana.DataSource = ds.Tables(0)
+            grdTana.Columns("HIN_CD").HeaderText = "商品コード"
+            grdTana.Columns("CALC_FL").HeaderText = "評価法"
+            grdTana.Columns("SUR").HeaderText = "棚卸数量"
+            grdTana.Columns("ZEIOFF").HeaderText = "棚卸金額"
+            grdTana.Columns("SUR").DefaultCellStyle.Format = "#,##0.##"
+            grdTana.Columns("ZEIOFF").DefaultCellStyle.Format = "#,##0"
             For Each dr As DataRow In ds.Tables(0).Rows
                 decSur += CDec(dr("SUR"))
                 decZeioff += CDec(dr("ZEIOFF"))
