@@ -18,7 +18,7 @@ Public Class FRM_D73_001
     Private WithEvents btnDir As Button
     Private txtKaisyuYm As TextBox
     Private lblKensu As Label
-    Private grd As DataGridView
+    Private WithEvents grd As DataGridView
 
     Public Sub New()
         MyBase.New()
@@ -47,8 +47,8 @@ Public Class FRM_D73_001
 
         grd = New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
                                      .RowHeadersVisible = False, .AutoGenerateColumns = False}
-        grd.Columns.Add(New DataGridViewCheckBoxColumn With {.Name = "TAISYO_FL", .DataPropertyName = "TAISYO_FL", .HeaderText = "対象",
-                                                            .TrueValue = 1, .FalseValue = 0, .Width = 40})
+        '対象（TAISYO_FL）はチェックボックスで見せ、変えたら表の TAISYO_FL に書き戻す
+        grd.Columns.Add(New DataGridViewCheckBoxColumn With {.Name = "TAISYO", .HeaderText = "対象", .Width = 40})
         AddCol("TOKSK_CD", "請求先", 80)
         AddCol("TOKSK_NM", "請求先名", 180)
         AddCol("FURI_YMD", "振込日", 80)
@@ -115,6 +115,9 @@ Public Class FRM_D73_001
             If GetData(txtDirPath.Text.Trim, ds, strErrMsg) <> RTN_OK Then Exit Try
 
             grd.DataSource = m_dtFB
+            For Each row As DataGridViewRow In grd.Rows
+                row.Cells("TAISYO").Value = (CInt(m_dtFB.Rows(row.Index)("TAISYO_FL")) <> 0)
+            Next
             lblKensu.Text = "振込 " & m_dtFB.Rows.Count & " 件（請求先を引き当てた " & m_dtFB.Select("TOKSK_CD <> ''").Length & " 件を対象にしています）"
             If m_dtFB.Rows.Count > 0 Then SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
 
@@ -131,6 +134,15 @@ Public Class FRM_D73_001
                 MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
+    End Sub
+
+    Private Sub grd_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles grd.CurrentCellDirtyStateChanged
+        If grd.IsCurrentCellDirty Then grd.CommitEdit(DataGridViewDataErrorContexts.Commit)
+    End Sub
+
+    Private Sub grd_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles grd.CellValueChanged
+        If e.RowIndex < 0 OrElse grd.Columns(e.ColumnIndex).Name <> "TAISYO" Then Exit Sub
+        m_dtFB.Rows(e.RowIndex)("TAISYO_FL") = If(CBool(grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value), 1, 0)
     End Sub
 
     '---------------------------------------------------------------------------------
