@@ -73,6 +73,7 @@ Public Class FRM_D71_002
     Private m_sSql_Mae As String = ""
     Private m_sBgErrMsg As String = ""
     Private m_nTargetNykDataNo As Integer = 0
+    Private m_SimeYmdPrm(1) As Object                   ' 請求締日（自・至）の SQL パラメータ（@p0, @p1）
 #End Region
 
 #Region "フォームイベント処理"
@@ -389,7 +390,7 @@ Public Class FRM_D71_002
     '-----------------------------------------------------------------------------------------------
     ' Control.KeyDown：KeyEventArgs
     '-----------------------------------------------------------------------------------------------
-    Private Sub cboUnEditableFirstBlank_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub cboUnEditableFirstBlank_KeyDown(sender As Object, e As KeyEventArgs) Handles cboTuka.KeyDown
         '''直前にドロップダウン・リストを閉じるためのW-ENTER時はここに来てしまう
         If CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Exit Sub
@@ -419,7 +420,7 @@ Public Class FRM_D71_002
 #End Region
 
 #Region "spd1"
-    Private Sub spd1_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs)
+    Private Sub spd1_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs) Handles spd1.ColumnWidthChanged
         With spd1_Main
             For Each extents As FarPoint.Win.Spread.ColumnWidthChangeExtents In e.ColumnList
                 For i As Integer = extents.FirstColumn To extents.LastColumn
@@ -736,6 +737,8 @@ Public Class FRM_D71_002
             End If
 
             'SQL文作成 ----------------------------------------
+            m_SimeYmdPrm(0) = SimeYmd99(txtSimeYmd_Fr)
+            m_SimeYmdPrm(1) = SimeYmd99(txtSimeYmd_To)
             If MakeSqlRead(m_sSql, strErrMsg) <> RTN_OK Then
                 Exit Try
             End If
@@ -821,6 +824,14 @@ Public Class FRM_D71_002
             End If
             If Trim(Me.txtDenYmd_To.Text) <> "" Then
                 sbSql.AppendLine(" D11.DEN_YMD <= '" & Me.txtDenYmd_To.Text & "' AND ")
+            End If
+
+            '請求締日FROM-TO（末日は 99）
+            If Me.txtSimeYmd_Fr.Value.HasValue Then
+                sbSql.AppendLine(" D11.SIME_YMD >= @p0 AND ")
+            End If
+            If Me.txtSimeYmd_To.Value.HasValue Then
+                sbSql.AppendLine(" D11.SIME_YMD <= @p1 AND ")
             End If
 
             '売上担当者
@@ -1018,6 +1029,14 @@ Public Class FRM_D71_002
                 sbSql.AppendLine(" D45.KYK_YMD <= '" & Me.txtDenYmd_To.Text & "' AND ")
             End If
 
+            '請求締日FROM-TO（末日は 99）
+            If Me.txtSimeYmd_Fr.Value.HasValue Then
+                sbSql.AppendLine(" D45.SIME_YMD >= @p0 AND ")
+            End If
+            If Me.txtSimeYmd_To.Value.HasValue Then
+                sbSql.AppendLine(" D45.SIME_YMD <= @p1 AND ")
+            End If
+
             '売上担当者
             If Trim(Me.txtTanCd.Text) <> "" Then
                 sbSql.AppendLine(" D45.TAN_CD = '" & Replace(Trim(Me.txtTanCd.Text), "'", "''") & "' AND ")
@@ -1087,6 +1106,14 @@ Public Class FRM_D71_002
         End Try
 
         Return nFncRtn
+    End Function
+
+    ''' <summary>
+    ''' 請求締日の入力（yyyyMMdd、末日は 99。未入力は ""）
+    ''' </summary>
+    Private Function SimeYmd99(ByVal PI_Txt As Ctl_GcColorDate) As String
+        If Not PI_Txt.Value.HasValue Then Return ""
+        Return Com06_DDto99(PI_Txt.Value.Value.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture))
     End Function
 
     Private Sub SelectRowsAllOrNone(ByVal PI_Select As Boolean)
@@ -1189,6 +1216,8 @@ Public Class FRM_D71_002
                 .UriYmd_Fr = txtDenYmd_Fr.Text
                 .UriYmd_To = txtDenYmd_To.Text
                 .UriTanCd = txtTanCd.Text
+                .SimeYmd_Fr = SimeYmd99(txtSimeYmd_Fr)
+                .SimeYmd_To = SimeYmd99(txtSimeYmd_To)
                 .TUKA_CD = g_TukaLst(cboTuka.SelectedIndex).TUKA_CD
 
                 ' The totals are read back from the formatted label text. This works because
@@ -1260,7 +1289,7 @@ Public Class FRM_D71_002
             strSql = strSql & "ORDER BY  DEN_YMD ASC, DATA_NO ASC "
 
             ' SQLの実行
-            nFncRtn = gcnnMain.ExecuteAdapter(strSql, m_ds, "")
+            nFncRtn = gcnnMain.ExecuteAdapter(strSql, m_ds, "", m_SimeYmdPrm)
 
             Select Case nFncRtn
                 Case Com01Def.Com01Err.Ok

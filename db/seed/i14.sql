@@ -1,5 +1,5 @@
 -- ==========================================================================================
---   024 D73 FB入金インポート が要るもの: 和暦の年号（FBデータの日付は年号なしの和暦）と、
+--   024 D73 FB入金インポート・D71 売上伝票指定 が要るもの: 和暦の年号（FBデータの日付は年号なしの和暦）と、
 --   入金伝票の伝区（FncKousin が書く 610 入金・611 手数料・617 値引・680 前受入金。
 --   売掛符号・前受符号は入金伝票が累計 R11/R12/R14 に書く金額の符号）。
 --   Loaded by db/setup.sh; rows already there are left as they are.
@@ -16,4 +16,9 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, URIK_FUGO, MUK
     ('0001', '611', '手数料', '6', -1, 0),
     ('0001', '617', '値引', '6', -1, 0),
     ('0001', '680', '前受入金', '6', 0, -1)
+ON CONFLICT DO NOTHING;
+
+-- 通貨: 入金入力の売上伝票指定（FRM_D71_002）は通貨マスタの通貨で伝票を絞るため、自国通貨が要る
+INSERT INTO M65_TUKA (KAISYA_CD, TUKA_CD, TUKA_NM, TUKA_KIGO, TANKA_KETA, KIN_KETA)
+VALUES ('0001', 'JPY', '日本円', '￥', 0, 0)
 ON CONFLICT DO NOTHING;

@@ -22,6 +22,8 @@ Namespace SqlServer
         Private m_Timeout As Integer = 30
         Private m_Type As CommandType = CommandType.Text
         Private ReadOnly m_Params As NpgsqlParameterCollection = New NpgsqlCommand().Parameters
+        ' statements (as rewritten) whose UNION string columns are cast to the number type of another branch
+        Private Shared ReadOnly m_UnionCast As New ConcurrentDictionary(Of String, String)
 
         Public Overrides Property CommandText() As String
             Get
@@ -129,6 +131,10 @@ Namespace SqlServer
                 Throw SqlServerException.From(ex)
             End Try
             Dim names As Dictionary(Of String, String) = TSqlRewriter.Spellings(m_Text)
+            For Each st As PgStatement In statements
+                If m_UnionCast.ContainsKey(st.Text) Then st.Text = m_UnionCast(st.Text)
+            Next
+            Dim current As PgStatement = Nothing
 
             Dim needLock As Boolean = statements.Exists(Function(s) s.LockTables.Count > 0)
             If tx Is Nothing AndAlso needLock Then
@@ -139,6 +145,7 @@ Namespace SqlServer
             End If
             Try
                 For Each st As PgStatement In statements
+                    current = st
                     If st.LockTables.Count > 0 Then
                         Using lk As New NpgsqlCommand("LOCK TABLE " & String.Join(", ", st.LockTables) & " IN SHARE ROW EXCLUSIVE MODE", npg, If(ownTx, tx))
                             lk.CommandTimeout = m_Timeout
@@ -171,11 +178,60 @@ Namespace SqlServer
                     End If
                 Catch
                 End Try
+                ' a UNION of a number and a string column: run again with the strings cast
+                If CastUnionColumns(ex, npg, tx, current) Then Return Run(affected)
                 Throw SqlServerException.From(ex)
             Finally
                 If ownTx IsNot Nothing Then ownTx.Dispose()
             End Try
             Return tables
+        End Function
+
+        ''' <summary>
+        ''' SQL Server gives a UNION column that is a number in one branch and a string in another
+        ''' the number type and converts the strings; PostgreSQL refuses (42804). Reads the column
+        ''' types of each branch of the failed statement and has its string columns cast to the
+        ''' number type. False when the error is another one or nothing is to change.
+        ''' </summary>
+        Private Function CastUnionColumns(ByVal ex As Exception, ByVal npg As NpgsqlConnection, ByVal tx As NpgsqlTransaction, ByVal st As PgStatement) As Boolean
+            Dim pe As PostgresException = TryCast(ex, PostgresException)
+            If pe Is Nothing OrElse pe.SqlState <> "42804" OrElse st Is Nothing Then Return False
+            Try
+                Dim branches As List(Of String) = TSqlRewriter.SetOpBranches(st.Text)
+                If branches Is Nothing Then Return False
+                Dim types As New List(Of List(Of String))
+                If tx IsNot Nothing Then tx.Save("sqlsrv__types")
+                Try
+                    For Each b As String In branches
+                        Dim cols As New List(Of String)
+                        Using cmd As New NpgsqlCommand(b, npg, tx)
+                            For Each p As NpgsqlParameter In m_Params
+                                cmd.Parameters.Add(p.Clone())
+                            Next
+                            Using r As NpgsqlDataReader = cmd.ExecuteReader(CommandBehavior.SchemaOnly)
+                                For i As Integer = 0 To r.FieldCount - 1
+                                    cols.Add(r.GetDataTypeName(i))
+                                Next
+                            End Using
+                        End Using
+                        types.Add(cols)
+                    Next
+                    If tx IsNot Nothing Then tx.Release("sqlsrv__types")
+                Catch
+                    If tx IsNot Nothing Then tx.Rollback("sqlsrv__types") : tx.Release("sqlsrv__types")
+                    Return False
+                End Try
+                Dim text As String = TSqlRewriter.CastUnionColumns(st.Text, types)
+                If text Is Nothing Then Return False
+                Dim key As String = st.Text
+                For Each kv As KeyValuePair(Of String, String) In m_UnionCast
+                    If kv.Value = st.Text Then key = kv.Key
+                Next
+                m_UnionCast(key) = text
+                Return True
+            Catch
+                Return False
+            End Try
         End Function
 
         ''' <summary>Reads one result set into a table, naming the columns as SQL Server would.</summary>

@@ -746,6 +746,135 @@ Namespace SqlServer
         End Function
 
         '------------------------------------------------------------------------------
+        ' UNION of a number column and a string column
+        '------------------------------------------------------------------------------
+        ' SQL Server gives such a column the number type (data type precedence) and converts the
+        ' strings; PostgreSQL refuses to match them (42804). The command reads the column types of
+        ' each branch and has the string columns cast to the number type here.
+        Private Shared ReadOnly NumberTypes As String() = {"double precision", "real", "numeric", "bigint", "integer", "smallint"}
+        Private Shared ReadOnly StringTypes As New HashSet(Of String) From {"text", "character varying", "character", "unknown"}
+
+        ''' <summary>
+        ''' Token ranges (start, end) of the query blocks that UNION/EXCEPT/INTERSECT join at the top
+        ''' level, the last one without the ORDER BY of the whole result; Nothing when there are none.
+        ''' </summary>
+        Private Shared Function SetOpRanges(ByVal toks As List(Of Tok)) As List(Of Integer())
+            Dim ranges As New List(Of Integer())
+            Dim depth As Integer = 0
+            Dim start As Integer = NextSig(toks, -1)
+            Dim j As Integer = start
+            While j < toks.Count
+                Dim t As Tok = toks(j)
+                If t.Kind = TokKind.LParen Then
+                    depth += 1
+                ElseIf t.Kind = TokKind.RParen Then
+                    depth -= 1
+                ElseIf depth = 0 AndAlso t.IsWord("UNION", "EXCEPT", "INTERSECT") Then
+                    ranges.Add({start, j})
+                    start = NextSig(toks, j)
+                    If At(toks, start).IsWord("ALL", "DISTINCT") Then start = NextSig(toks, start)
+                    j = start
+                    Continue While
+                ElseIf depth = 0 AndAlso ranges.Count > 0 AndAlso t.IsWord("ORDER") Then
+                    Exit While
+                End If
+                j += 1
+            End While
+            If ranges.Count = 0 Then Return Nothing
+            ranges.Add({start, j})
+            Return ranges
+        End Function
+
+        ''' <summary>The query blocks of a top-level UNION/EXCEPT/INTERSECT (Nothing when there is none).</summary>
+        Public Shared Function SetOpBranches(ByVal sql As String) As List(Of String)
+            Dim toks As List(Of Tok) = Tokenize(sql)
+            Dim ranges As List(Of Integer()) = SetOpRanges(toks)
+            If ranges Is Nothing Then Return Nothing
+            Return ranges.ConvertAll(Function(r) Emit(toks.GetRange(r(0), r(1) - r(0))))
+        End Function
+
+        ''' <summary>
+        ''' Given the column types of each branch, casts to the number type the string columns of a
+        ''' column that is a number in another branch. Returns the new text, Nothing when nothing is
+        ''' to change.
+        ''' </summary>
+        Public Shared Function CastUnionColumns(ByVal sql As String, ByVal types As List(Of List(Of String))) As String
+            Dim toks As List(Of Tok) = Tokenize(sql)
+            Dim ranges As List(Of Integer()) = SetOpRanges(toks)
+            If ranges Is Nothing OrElse ranges.Count <> types.Count Then Return Nothing
+            Dim target(types(0).Count - 1) As String
+            For c As Integer = 0 To target.Length - 1
+                Dim best As Integer = -1
+                Dim hasString As Boolean = False
+                For Each cols As List(Of String) In types
+                    If c >= cols.Count Then Return Nothing
+                    Dim k As Integer = Array.IndexOf(NumberTypes, cols(c))
+                    If k >= 0 AndAlso (best < 0 OrElse k < best) Then best = k
+                    If StringTypes.Contains(cols(c)) Then hasString = True
+                Next
+                If best >= 0 AndAlso hasString Then target(c) = NumberTypes(best)
+            Next
+
+            Dim repl As New Dictionary(Of Integer, KeyValuePair(Of Integer, String))   'item start -> (item end, new text)
+            For b As Integer = 0 To ranges.Count - 1
+                Dim i As Integer = ranges(b)(0)
+                If Not At(toks, i).IsWord("SELECT") Then Return Nothing
+                i = NextSig(toks, i)
+                If At(toks, i).IsWord("DISTINCT", "ALL") Then i = NextSig(toks, i)
+                Dim col As Integer = 0
+                Dim itemStart As Integer = i
+                Dim depth As Integer = 0
+                For j As Integer = i To ranges(b)(1)
+                    Dim t As Tok = At(toks, j)
+                    If t.Kind = TokKind.LParen Then depth += 1
+                    If t.Kind = TokKind.RParen Then depth -= 1
+                    Dim endOfItem As Boolean = (j = ranges(b)(1)) OrElse (depth = 0 AndAlso (t.Kind = TokKind.Comma OrElse t.IsWord("FROM")))
+                    If Not endOfItem Then Continue For
+                    If col < target.Length AndAlso target(col) IsNot Nothing AndAlso StringTypes.Contains(types(b)(col)) Then
+                        Dim item As List(Of Tok) = toks.GetRange(itemStart, j - itemStart).FindAll(Function(x) x.Kind <> TokKind.Space)
+                        Dim expr As List(Of Tok) = item
+                        Dim strAlias As String = Nothing
+                        If item.Count >= 3 AndAlso item(item.Count - 2).IsWord("AS") Then
+                            expr = item.GetRange(0, item.Count - 2)
+                            strAlias = item(item.Count - 1).Text
+                        ElseIf item.TrueForAll(Function(x) x.Kind = TokKind.Word OrElse x.Kind = TokKind.Dot) Then
+                            strAlias = item(item.Count - 1).Text
+                        End If
+                        repl(itemStart) = New KeyValuePair(Of Integer, String)(j, " CAST(" & EmitItem(expr) & " AS " & target(col) & ")" & If(strAlias Is Nothing, "", " AS " & strAlias) & " ")
+                    End If
+                    col += 1
+                    itemStart = j + 1
+                    If t.IsWord("FROM") Then Exit For
+                Next
+            Next
+            If repl.Count = 0 Then Return Nothing
+
+            Dim sb As New StringBuilder
+            Dim n As Integer = 0
+            While n < toks.Count
+                Dim r As KeyValuePair(Of Integer, String) = Nothing
+                If repl.TryGetValue(n, r) Then
+                    sb.Append(r.Value)
+                    n = r.Key
+                Else
+                    sb.Append(toks(n).Text)
+                    n += 1
+                End If
+            End While
+            Return sb.ToString().Trim()
+        End Function
+
+        ''' <summary>The text of an expression's tokens (spaces between them, none around dots).</summary>
+        Private Shared Function EmitItem(ByVal toks As List(Of Tok)) As String
+            Dim sb As New StringBuilder
+            For i As Integer = 0 To toks.Count - 1
+                If i > 0 AndAlso toks(i).Kind <> TokKind.Dot AndAlso toks(i - 1).Kind <> TokKind.Dot Then sb.Append(" ")
+                sb.Append(toks(i).Text)
+            Next
+            Return sb.ToString()
+        End Function
+
+        '------------------------------------------------------------------------------
         ' Result column names
         '------------------------------------------------------------------------------
         ''' <summary>
