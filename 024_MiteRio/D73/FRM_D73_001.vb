@@ -120,6 +120,7 @@ Public Class FRM_D73_001
             Next
             lblKensu.Text = "振込 " & m_dtFB.Rows.Count & " 件（請求先を引き当てた " & m_dtFB.Select("TOKSK_CD <> ''").Length & " 件を対象にしています）"
             If m_dtFB.Rows.Count > 0 Then SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+            grd.Focus()
 
         Catch ex As Exception
             strErrMsg = ex.Message
