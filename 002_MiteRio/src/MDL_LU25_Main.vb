@@ -9,7 +9,7 @@ Module MDL_LU25_Main
 	''' <summary>条件</summary>
 	Public m_Joken As SalesPlanData.Joken
 	''' <summary>処理画面</summary>
-	Public m_frmSyori As ProgressDialog = Nothing
+	Public m_frmSyori As FRM_COM09_001 = Nothing
 
 	Public Sub Main()
 

@@ -2,7 +2,7 @@ Imports FarPoint
 Imports GrapeCity.Win.Editors
 
 Partial Public Class RegularSalesScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '----------------------------------------------------------------------------------------------------------------------
     'Win-ONE HOME用の定数
@@ -31,37 +31,37 @@ Partial Public Class RegularSalesScheduleForm
             pnl1.Dock = DockStyle.Fill
 
             'フォームの位置と大きさをiniファイルから読み込む
-            If CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuff) = 0 And strBuff <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuff) = 0 And strBuff <> "" Then
                 ' WindowState is stored as the enum's number string, as FormClosing writes it, so
                 ' the comparison is against CStr of the enum and not its name.
                 If strBuff = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strBuff <> CStr(FormWindowState.Minimized) Then
-                    If CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuff) = 0 And strBuff <> "" Then
                         ' CInt throws on a non-numeric ini value; the Catch then shows the message
                         ' and the form is aborted.
                         Me.Width = CInt(strBuff)
                     End If
-                    If CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuff) = 0 And strBuff <> "" Then
                         Me.Height = CInt(strBuff)
                     End If
-                    If CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuff) = 0 And strBuff <> "" Then
                         Me.Top = CInt(strBuff)
                     End If
-                    If CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuff) = 0 And strBuff <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuff) = 0 And strBuff <> "" Then
                         Me.Left = CInt(strBuff)
                     End If
                 End If
             End If
             'プレビュー
-            If CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "Preview", strBuff) = 0 And strBuff = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strBuff) = 0 And strBuff = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
             'Excel帳票テンプレート名設定
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & ProgramContext.gstrPgID & "_" & ProgramContext.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' m_Joken is initialized before ReadIni, and the business office combo and txtTanCd
             ' below read from it, so these steps must keep this order.
@@ -89,13 +89,13 @@ Partial Public Class RegularSalesScheduleForm
             'アクセス可否チェック
             '----------------------------------------------------------------------------------------------------------------------
             'データ入力権限取得
-            If ProgramContext.FK01_GetKengen(C_KYKINP_PGID, _
-                                    ProgramContext.gstrInpMan, _
+            If FK01.FK01_GetKengen(C_KYKINP_PGID, _
+                                    FK01.gstrInpMan, _
                                     _kykInpPermissionKind, strMsg) <> 0 Then
                 Exit Sub
             End If
 
-            CommonIniUtility.Com05_PathBuild(ProgramContext.gstrExeDirNm, _
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, _
                                   C_KYKINP_EXENAME, _
                                   m_exePath_KykInp)
 
@@ -127,8 +127,8 @@ Partial Public Class RegularSalesScheduleForm
             ContractNoToBox.Text = ""
 
             '事業所コンボ設定 ---------------------------
-            ComboBoxHelper.FK04_SetCombo_Jigyou(True, strMsg, BusinessComboBox)
-            ComboBoxHelper.FK04_GetComboSelectIndex(BusinessComboBox, m_Joken.DenJigyouCd, True, -1, 0)
+            FK04.FK04_SetCombo_Jigyou(True, strMsg, BusinessComboBox)
+            FK04.FK04_GetComboSelectIndex(BusinessComboBox, m_Joken.DenJigyouCd, True, -1, 0)
             '------------------------------------------------------------------
 
             txtTanCd.Text = m_Joken.DenTanCd
@@ -154,7 +154,7 @@ Partial Public Class RegularSalesScheduleForm
 
         Try
             'アクティブなPG
-            If ProgramContext.FK01_UpdateActivePG(ProgramContext.gstrPgID, MyBase.Handle, strMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, MyBase.Handle, strMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -178,19 +178,19 @@ Partial Public Class RegularSalesScheduleForm
     End Sub
 
     Private Sub RegularSalesScheduleForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        ProgramContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         'フォームの位置と大きさをiniファイルに書き込む
-        CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         ' Writes "1" or "0" to match the exact "0" test in the constructor.
         If chkPreview.Checked = True Then
-            CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         'tripの設定（tripに渡すデータは条件退避情報に記録）

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread
 
 Partial Public Class RegularSalesScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "特有 定数定義"
 
@@ -102,7 +102,7 @@ Partial Public Class RegularSalesScheduleForm
             End If
 
             '数量
-            WW_RESULT = SpdComm.AddNamedStyle_Currency(SalesPlanSpread, C_STYLENAME_SUR, ProgramContext.gKetaSUR_SYOSU_DISP, _
+            WW_RESULT = SpdComm.AddNamedStyle_Currency(SalesPlanSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, _
                                             -9999999, 9999999, True, WW_ERR_MES, _
                                             True, True, True, _
                                             FarPoint.Win.Spread.CellHorizontalAlignment.Right, _
@@ -113,7 +113,7 @@ Partial Public Class RegularSalesScheduleForm
             End If
 
             '単価
-            WW_RESULT = SpdComm.AddNamedStyle_Currency(SalesPlanSpread, C_STYLENAME_TANKA, ProgramContext.gKetaTANKA_SYOSU_DISP, _
+            WW_RESULT = SpdComm.AddNamedStyle_Currency(SalesPlanSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, _
                                             -999999999, 999999999, True, WW_ERR_MES, _
                                             True, True, True, _
                                             FarPoint.Win.Spread.CellHorizontalAlignment.Right, _
@@ -261,7 +261,7 @@ Partial Public Class RegularSalesScheduleForm
             End If
 
             'ログ書き込み
-            Call ProgramContext.FK01_WriteOpeLog("集計", "予定年月: " & txtUriYmFr.Text & _
+            Call FK01.FK01_WriteOpeLog("集計", "予定年月: " & txtUriYmFr.Text & _
                                                                                       " ～ " & txtUriYmTo.Text & _
                                                         ", 得意先コード: " & txtTokskCd.Text & _
                                                         ", 商品コード: " & txtHinCd.Text)
@@ -270,7 +270,7 @@ Partial Public Class RegularSalesScheduleForm
             SalesPlanSpread.Visible = False
 
             '処理中画面の表示
-            m_frmSyori = New ProgressDialog(Me, True, New String() {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             'データ取得
@@ -307,7 +307,7 @@ Partial Public Class RegularSalesScheduleForm
             SalesPlanSpread.ActiveSheet.SetActiveCell(0, 0)
             SalesPlanSpread.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            Call ProgramContext.FK01_FncToTopGamen(Me.Handle, WW_ERR_MES)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, WW_ERR_MES)
 
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -325,7 +325,7 @@ Partial Public Class RegularSalesScheduleForm
             ' still shown.
             Try
                 If m_frmSyori IsNot Nothing Then
-                    Call ProgramContext.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     m_frmSyori.Close()
                     m_frmSyori = Nothing

@@ -3,7 +3,7 @@ Imports _Object = System.Object
 Imports VB = Microsoft.VisualBasic
 Imports GrapeCity.Win.Editors
 Partial Public Class RegularSalesScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '================================================================================
     '   定期売上予定表

@@ -1,5 +1,5 @@
 Partial Class RegularSalesScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
@@ -284,7 +284,7 @@ Partial Class RegularSalesScheduleForm
         Me.txtHinCd.orgNeedKeyDownSansyo = True
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
-        Me.txtHinCd.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCd.TabIndex = 4
@@ -313,7 +313,7 @@ Partial Class RegularSalesScheduleForm
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCd.TabIndex = 3
@@ -1139,7 +1139,7 @@ Partial Class RegularSalesScheduleForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 6

@@ -3,7 +3,7 @@ Imports PrmCon = Advance.Ctl01.ctlCon01
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class RegularSalesScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private components As System.ComponentModel.IContainer
 

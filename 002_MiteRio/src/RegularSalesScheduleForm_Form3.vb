@@ -1,5 +1,5 @@
 Partial Public Class RegularSalesScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
 #Region "定数"
@@ -385,7 +385,7 @@ Partial Public Class RegularSalesScheduleForm
 
             ' The progress dialog stays open through PrintData, which sets its maximum and counts
             ' up per row.
-            m_frmSyori = New ProgressDialog(Me, True, New String() {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             m_prtJoken.Length = 0

@@ -200,10 +200,10 @@ Module SalesPlanData
 			L_SbSql.AppendLine(" H.HIN_CD = '" & m_Joken.HinCd.Trim.Replace("'", "''") & "' AND ")
 		End If
 		If m_Joken.KykNoFr.Trim <> "" Then
-			L_SbSql.AppendLine(" H.KYK_NO >= '" & DateFormatter.Com06_ForSql(m_Joken.KykNoFr, False) & "' AND ")
+			L_SbSql.AppendLine(" H.KYK_NO >= '" & Com06.Com06_ForSql(m_Joken.KykNoFr, False) & "' AND ")
 		End If
 		If m_Joken.KykNoTo.Trim <> "" Then
-			L_SbSql.AppendLine(" H.KYK_NO <= '" & DateFormatter.Com06_ForSql(m_Joken.KykNoTo, False) & "' AND ")
+			L_SbSql.AppendLine(" H.KYK_NO <= '" & Com06.Com06_ForSql(m_Joken.KykNoTo, False) & "' AND ")
 		End If
 		If m_Joken.DenJigyouCd.Trim <> "" Then
 			L_SbSql.AppendLine(" H.JIGYOU_CD = '" & m_Joken.DenJigyouCd.Trim.Replace("'", "''") & "' AND ")

@@ -26,24 +26,24 @@ Public Class SalesPlanDetailForm
             ' The INI section is the form's Name with "002" replaced by "001", so "FRM_LU25_002"
             ' reads and writes "FRM_LU25_001". Renaming the form moves the remembered printer to
             ' another section.
-            If (CommonIniUtility.Com05_IniGet(ProgramContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", iniText) = 0) And (iniText <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", iniText) = 0) And (iniText <> "") Then
                 ZenkaiPrinterName = Trim(iniText)
             End If
 
             ' An empty result falls back to the default printer.
             Dim selectPrinter As String = Com02.Com02_CheckWanPrinter(ZenkaiPrinterName, "", False)
 
-            Dim printers() As String = ComboBoxHelper.FK04_GetPrinter(Zen_PrinterNm_DefaultPrtName)
+            Dim printers() As String = FK04.FK04_GetPrinter(Zen_PrinterNm_DefaultPrtName)
 
             For i As Integer = 0 To printers.Length - 1
                 Me.cboPrinter.AddList(printers(i), printers(i))
             Next
             '前回
             If selectPrinter <> "" Then
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboPrinter, selectPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, selectPrinter, True, 0, 1)
             Else
                 'デフォルト
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboPrinter, Zen_PrinterNm_DefaultPrtName, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, Zen_PrinterNm_DefaultPrtName, True, 0, 1)
                 ' If the default printer is not in the list, the first entry is selected.
                 If cboPrinter.SelectedIndex = -1 And cboPrinter.Items.Count > 0 Then
                     cboPrinter.SelectedIndex = 0
@@ -110,7 +110,7 @@ Public Class SalesPlanDetailForm
 
             ' The printer is saved only after the conditions are stored, using the same section
             ' name as the constructor reads.
-            CommonIniUtility.Com05_IniSet(ProgramContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()

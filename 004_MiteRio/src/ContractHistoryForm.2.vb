@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 Imports MiteRio.Com2
 
 Partial Public Class ContractHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '*******************************************************************************
     '*                          クラス内変数宣言

@@ -7,7 +7,7 @@ Imports FarPoint.Win
 Imports System.ComponentModel
 
 Partial Public Class ContractHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 #Region "メンバー定数定義"
 #End Region
 
@@ -22,14 +22,14 @@ Partial Public Class ContractHistoryForm
 
         Try
             'アクティブPG更新
-            Dim lPgId As String = AppSession.gstrPgID
+            Dim lPgId As String = FK01.gstrPgID
             ' Reading Handle creates the window handle if it does not exist yet, so a real handle
             ' is passed to FK01_UpdateActivePG during Load.
             Dim lMyHandle As IntPtr = Me.Handle
             ' Only a negative result counts as failure here, while the helpers below fail on any
             ' nonzero result. On failure lRtn_True stays False, so Finally switches to InitErr
             ' mode and shows lErrMsg.
-            If AppSession.FK01_UpdateActivePG(lPgId, lMyHandle, lErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(lPgId, lMyHandle, lErrMsg) < 0 Then
                 Exit Try
             End If
 
@@ -56,7 +56,7 @@ Partial Public Class ContractHistoryForm
             '-------------------------------------------------------------------------------
             ' 画面のサイズ位置の復元
             '-------------------------------------------------------------------------------
-            If Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", lWork) = 0 _
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", lWork) = 0 _
                 Then
                 ' If the read fails or the value is not numeric, the designer's window state and
                 ' bounds are kept.
@@ -77,16 +77,16 @@ Partial Public Class ContractHistoryForm
                         Case Else                                                 '通常の大きさ
                             ' Each bound is applied on its own, so one missing or non-numeric
                             ' entry keeps only that designer value.
-                            If Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", lWork) = 0 Then
+                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", lWork) = 0 Then
                                 If IsNumeric(lWork) = True Then Me.Left = CInt(lWork)
                             End If
-                            If Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", lWork) = 0 Then
+                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", lWork) = 0 Then
                                 If IsNumeric(lWork) = True Then Me.Top = CInt(lWork)
                             End If
-                            If Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", lWork) = 0 Then
+                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", lWork) = 0 Then
                                 If IsNumeric(lWork) = True Then Me.Width = CInt(lWork)
                             End If
-                            If Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", lWork) = 0 Then
+                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", lWork) = 0 Then
                                 If IsNumeric(lWork) = True Then Me.Height = CInt(lWork)
                             End If
                     End Select
@@ -211,23 +211,23 @@ Partial Public Class ContractHistoryForm
             '-------------------------------------------------------------------------------
             ' 操作ログ書き込み(終了)
             '-------------------------------------------------------------------------------
-            AppSession.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
             ContractSearch.EndSansyo()
 
             ' Saved as the FormWindowState number that Load reads back.
-            Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState",
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState",
                                 CInt(WindowState))
 
             ' Bounds are saved in every state. When the form is maximized they are the maximized
             ' bounds, which Load ignores because it restores only the state.
-            Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft",
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft",
                                 CInt(Me.Left))
-            Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop",
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop",
                                 CInt(Me.Top))
-            Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth",
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth",
                                 CInt(Me.Width))
-            Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight",
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight",
                             CInt(Me.Height))
 
             '-------------------------------------------------------------------------------
@@ -237,7 +237,7 @@ Partial Public Class ContractHistoryForm
 
                 Dim lHwnd As IntPtr = m_Yobidasimoto_Handle
                 Dim lRrn As String = ""
-                AppSession.FK01_FncToTopGamenEx(lHwnd, lRrn)
+                FK01.FK01_FncToTopGamenEx(lHwnd, lRrn)
 
             End If
 
@@ -326,7 +326,7 @@ Partial Public Class ContractHistoryForm
                     '-------------------------------------------------------------------------------
                     '  戻ってきたらメイン画面をTOPへ
                     '-------------------------------------------------------------------------------
-                    AppSession.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     If lRtn = 0 Then  '0:選択なり 　0以外：キャンセル
                         ' Only the first record of the returned list is used.
@@ -360,7 +360,7 @@ Partial Public Class ContractHistoryForm
                     '-------------------------------------------------------------------------------
                     '  戻ってきたらメイン画面をTOPへ
                     '-------------------------------------------------------------------------------
-                    AppSession.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
 
                     If lRtn = 0 Then  '0:選択なり 　0以外：キャンセル
@@ -683,11 +683,11 @@ Partial Public Class ContractHistoryForm
             '数量・金額　ゼロ表示なし
             If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_INTEGER_HIDE_ZERO, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, False, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then Exit Try
             '数量
-            If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, AppSession.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
             '重量
-            If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_JUR, AppSession.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
             '単価
-            If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, AppSession.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
             SpdMakeNamedStyle = 0
         Catch ex As Exception

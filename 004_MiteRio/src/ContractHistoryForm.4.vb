@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread                         'FpSpread関連
 Imports FarPoint.Win.Spread.Model                   'FpSpread関連
 
 Partial Public Class ContractHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "画面の共通処理"
     ''' <summary>
@@ -438,7 +438,7 @@ Partial Public Class ContractHistoryForm
             '   1.データを表示している時に処理を受け付けないようにする
             '   2.入力項目等をクリア
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            Call AppSession.FK01_WriteOpeLog("表示", "契約No: " & Me.ContractNoBox.Text & ",  得意先コード: " & Me.lblTokskCd.Text)
+            Call FK01.FK01_WriteOpeLog("表示", "契約No: " & Me.ContractNoBox.Text & ",  得意先コード: " & Me.lblTokskCd.Text)
             ' Every Exit Sub below still runs Finally, so the form is always re-enabled, focus is
             ' set and any Msg is shown.
             Me.Enabled = False                  'データを表示している時に処理を受け付けないようにする
@@ -622,25 +622,25 @@ Partial Public Class ContractHistoryForm
             lblHinCd.Text = .HIN_CD
             lblHinNm1.Text = .HIN_NM1
             lblKikaku.Text = .KIKAKU
-            If AppSession.gKetaSUR_SYOSU_DISP = 0 Then
-                lblSur.Text = ToCurrency(ToEffectiveDigit_Zero(.SUR.ToString(), AppSession.gKetaSUR_SYOSU_DISP))
+            If FK01.gKetaSUR_SYOSU_DISP = 0 Then
+                lblSur.Text = ToCurrency(ToEffectiveDigit_Zero(.SUR.ToString(), FK01.gKetaSUR_SYOSU_DISP))
             Else
                 ' With decimals shown, trailing zeros and then a bare point are trimmed: "12.50"
                 ' becomes "12.5" and "12.00" becomes "12". The zero-decimal branch skips trimming
                 ' because a string such as "1,200" would lose its zeros.
-                lblSur.Text = ToCurrency(ToEffectiveDigit_Zero(.SUR.ToString(), AppSession.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                lblSur.Text = ToCurrency(ToEffectiveDigit_Zero(.SUR.ToString(), FK01.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
             End If
             lblTaniNm.Text = .TANI_NM
-            If AppSession.gKetaTANKA_SYOSU_DISP = 0 Then
-                lblTanka.Text = ToCurrency(ToEffectiveDigit_Zero(.TANKA.ToString(), AppSession.gKetaTANKA_SYOSU_DISP))
+            If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                lblTanka.Text = ToCurrency(ToEffectiveDigit_Zero(.TANKA.ToString(), FK01.gKetaTANKA_SYOSU_DISP))
             Else
-                lblTanka.Text = ToCurrency(ToEffectiveDigit_Zero(.TANKA.ToString(), AppSession.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                lblTanka.Text = ToCurrency(ToEffectiveDigit_Zero(.TANKA.ToString(), FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
             End If
             ' Cost unit price uses the unit price decimal setting, not a separate one.
-            If AppSession.gKetaTANKA_SYOSU_DISP = 0 Then
-                lblGentanka.Text = ToCurrency(ToEffectiveDigit_Zero(.GENTANKA.ToString(), AppSession.gKetaTANKA_SYOSU_DISP))
+            If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                lblGentanka.Text = ToCurrency(ToEffectiveDigit_Zero(.GENTANKA.ToString(), FK01.gKetaTANKA_SYOSU_DISP))
             Else
-                lblGentanka.Text = ToCurrency(ToEffectiveDigit_Zero(.GENTANKA.ToString(), AppSession.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                lblGentanka.Text = ToCurrency(ToEffectiveDigit_Zero(.GENTANKA.ToString(), FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
             End If
             SetNumericLabelText(lblKin, .KIN)
             SetNumericLabelText(lblGenZeioff, .GEN_ZEIOFF)

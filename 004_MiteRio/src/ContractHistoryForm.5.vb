@@ -1,5 +1,5 @@
 Partial Public Class ContractHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー変数"
 #End Region

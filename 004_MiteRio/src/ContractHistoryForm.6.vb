@@ -1,5 +1,5 @@
 Partial Public Class ContractHistoryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     '********************************************************************************
     '```仕様  :ヘッダー部データをPO_Structに設定
@@ -335,7 +335,7 @@ Partial Public Class ContractHistoryForm
                     ' Only an eight-character value is reformatted to slash form. Any other length
                     ' is shown as stored.
                     If objData.Fld_3.Length = 8 Then
-                        objData.Fld_3 = DateFormatUtil.ToYMDFormat(objData.Fld_3, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD)
+                        objData.Fld_3 = Com06.ToYMDFormat(objData.Fld_3, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     objData.Fld_4 = PI_DataLst(ii).TOKSK_NM1
                     objData.Fld_5 = PI_DataLst(ii).HIN_CD

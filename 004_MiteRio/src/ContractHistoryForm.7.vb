@@ -1,5 +1,5 @@
 Partial Public Class ContractHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '一覧表示項目の項目Index
     Private Enum fldId

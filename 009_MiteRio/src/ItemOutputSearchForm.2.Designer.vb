@@ -20,7 +20,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCd.TabIndex = 3
@@ -65,7 +65,7 @@ Partial Class ItemOutputSearchForm
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtBukaCd.TabIndex = 10
@@ -92,7 +92,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 11
@@ -295,7 +295,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTikuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTikuCd.TabIndex = 5
@@ -436,7 +436,7 @@ Partial Class ItemOutputSearchForm
         Me.txtNounyuCd.orgNeedKeyDownSansyo = True
         Me.txtNounyuCd.orgNeedValidCheck = True
         Me.txtNounyuCd.orgNeedZaikoYou = False
-        Me.txtNounyuCd.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtNounyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtNounyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd.Size = New System.Drawing.Size(126, 19)
         Me.txtNounyuCd.TabIndex = 0
@@ -559,7 +559,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTokBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd5.orgNeedValidCheck = True
         Me.txtTokBnrCd5.orgNeedZaikoYou = False
-        Me.txtTokBnrCd5.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTokBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr5
         Me.txtTokBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd5.TabIndex = 9
@@ -586,7 +586,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTokBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd4.orgNeedValidCheck = True
         Me.txtTokBnrCd4.orgNeedZaikoYou = False
-        Me.txtTokBnrCd4.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTokBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr4
         Me.txtTokBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd4.TabIndex = 8
@@ -631,7 +631,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTokBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd3.orgNeedValidCheck = True
         Me.txtTokBnrCd3.orgNeedZaikoYou = False
-        Me.txtTokBnrCd3.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTokBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr3
         Me.txtTokBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd3.TabIndex = 7
@@ -658,7 +658,7 @@ Partial Class ItemOutputSearchForm
         Me.txtTokBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd2.orgNeedValidCheck = True
         Me.txtTokBnrCd2.orgNeedZaikoYou = False
-        Me.txtTokBnrCd2.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtTokBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr2
         Me.txtTokBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd2.TabIndex = 6
@@ -694,7 +694,7 @@ Partial Class ItemOutputSearchForm
         Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
-        Me.txtHinBnrCd6.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 26
@@ -730,7 +730,7 @@ Partial Class ItemOutputSearchForm
         Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
-        Me.txtHinBnrCd5.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd5.TabIndex = 25
@@ -766,7 +766,7 @@ Partial Class ItemOutputSearchForm
         Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
-        Me.txtHinBnrCd4.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd4.TabIndex = 24
@@ -802,7 +802,7 @@ Partial Class ItemOutputSearchForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 23
@@ -838,7 +838,7 @@ Partial Class ItemOutputSearchForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = FK02.UsageClassification.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 22

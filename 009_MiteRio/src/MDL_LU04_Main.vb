@@ -48,7 +48,7 @@ Module MDL_LU04_Main
     Public m_defaultJoken As New List(Of String)            'デフォルト条件
     Public m_DefaultJokenCount As Integer     'デフォルト条件数
     Public m_ExcelTemplateNm As String             'Excelテンプレート名
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>選択した出力条件</summary>
     Public Structure typKinouInfo
@@ -96,7 +96,7 @@ Module MDL_LU04_Main
         '-------------------------------------------------
         ' 機能：アイテムコピー
         '-------------------------------------------------
-        Public Sub CopyItem(ByRef PI_Unyo As AppFramework.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             Me.TAN_CD = PI_Unyo.TAN_CD
             Me.PGID = PI_Unyo.PGID
             Me.KEY_NM = PI_Unyo.KEY_NM
@@ -155,7 +155,7 @@ Module MDL_LU04_Main
                 Exit Sub
             End If
             ' Reached only after initialization succeeded, so failed starts are not logged.
-            AppFramework.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using frmMen As New ContractReportForm()
                 ' Abort here means the form decided during construction not to open. Exit Try

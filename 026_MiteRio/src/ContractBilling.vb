@@ -204,8 +204,8 @@ Friend Module ContractBilling
 
         Dim strSvrDateTime As String, saiWrnMsg As String
 
-        Dim kykHd As New ContractDataAccess.gtypKykHd   '読み込んでそのまま更新する契約Hdデータ
-        Dim kykHdAll As New ContractDataAccess.gtypKykHd   '前受計上する場合、予定行全部を取得する
+        Dim kykHd As New CLS_D45_Kyk.gtypKykHd   '読み込んでそのまま更新する契約Hdデータ
+        Dim kykHdAll As New CLS_D45_Kyk.gtypKykHd   '前受計上する場合、予定行全部を取得する
         Dim tokskInfo As New CLS_M32_Toksk.gtypToksk
         Dim tokskInfoOya As New CLS_M32_Toksk.gtypToksk
         Dim simeArgs As New gtypSimeYmdChkArgs
@@ -266,7 +266,7 @@ Friend Module ContractBilling
                     End If
 
                     '更新する契約を読み込む
-                    kykHd = New ContractDataAccess.gtypKykHd
+                    kykHd = New CLS_D45_Kyk.gtypKykHd
                     kykHd.Initialize()
                     lngSts = ContractData.GetOneDenpyo(CInt(.Item("DATA_NO")), kykHd, PO_ErrMsg, False, intMeiSeq)
                     If lngSts <> 0 Then
@@ -286,7 +286,7 @@ Friend Module ContractBilling
                     If m_Joken.KykUriTypeFl = genmKykUriTypeFl.MaeSieq Then
                         '前受計上の場合、予定行全部を取得するための読込
                         '契約伝票を読み込み
-                        kykHdAll = New ContractDataAccess.gtypKykHd
+                        kykHdAll = New CLS_D45_Kyk.gtypKykHd
                         kykHdAll.Initialize()
                         lngSts = ContractData.GetOneDenpyo(CInt(.Item("DATA_NO")), kykHdAll, PO_ErrMsg, False, -1)
                         If lngSts <> 0 Then
@@ -428,7 +428,7 @@ Friend Module ContractBilling
     ''' <param name="PO_ErrMsg">エラー時に返却するエラーメッセージ</param>
     ''' <returns>0以上=正常。負数＝異常</returns>
     ''' <remarks>PO_ErrMsgにはエラー発生場所のタイトル等は格納せず、エラー旨とする</remarks>
-    Private Function FncInsert_Uriden(ByRef PI_kykHd As ContractDataAccess.gtypKykHd, _
+    Private Function FncInsert_Uriden(ByRef PI_kykHd As CLS_D45_Kyk.gtypKykHd, _
                                       ByRef PI_tokskInfo As CLS_M32_Toksk.gtypToksk, _
                                       ByRef PI_simeArgs As gtypSimeYmdChkArgs, _
                                       ByRef PI_tantoInfo As gtypTanto_Rec, _
@@ -480,7 +480,7 @@ Friend Module ContractBilling
     ''' <param name="PO_ErrMsg">エラー時に返却するエラーメッセージ</param>
     ''' <returns>0以上=正常。負数＝異常</returns>
     ''' <remarks>PO_ErrMsgにはエラー発生場所のタイトル等は格納せず、エラー旨とする</remarks>
-    Private Function FncInsert_Uriden_MaeSeiq(ByRef PI_kykHd As ContractDataAccess.gtypKykHd, _
+    Private Function FncInsert_Uriden_MaeSeiq(ByRef PI_kykHd As CLS_D45_Kyk.gtypKykHd, _
                                               ByRef PI_tokskInfo As CLS_M32_Toksk.gtypToksk, _
                                               ByRef PI_simeArgs As gtypSimeYmdChkArgs, _
                                               ByRef PI_tantoInfo As gtypTanto_Rec, _
@@ -599,7 +599,7 @@ Friend Module ContractBilling
     ''' <param name="PI_isKake">True:掛け売上 False:現金売上</param>
     ''' <param name="PI_uriKin">売上額。PI_isKake=Trueの場合のみ使用</param>
     ''' <returns>0以上=正常。負数＝異常</returns>
-    Public Function MakeUriHd(ByRef PI_kykHd As ContractDataAccess.gtypKykHd, _
+    Public Function MakeUriHd(ByRef PI_kykHd As CLS_D45_Kyk.gtypKykHd, _
                               ByRef PI_tokskInfo As CLS_M32_Toksk.gtypToksk, _
                               ByRef PI_simeArgs As gtypSimeYmdChkArgs, _
                               ByRef PI_tantoInfo As gtypTanto_Rec, _
@@ -722,7 +722,7 @@ Friend Module ContractBilling
     ''' 売上データ作成（明細行）
     ''' </summary>
     ''' <param name="PI_urikin">売上額。契約の明細行で作成されるもののほかにこの関数内で作成される行（消費税行等）がある場合はそれは除く。つまり、この関数内で作成される金額のうち明細行に直接含められるものの額のみが入っている</param>
-    Public Function MakeUriBd(ByRef PI_kykHd As ContractDataAccess.gtypKykHd, _
+    Public Function MakeUriBd(ByRef PI_kykHd As CLS_D45_Kyk.gtypKykHd, _
                                ByRef PI_hinInfo As gtypHin_Rec, _
                                ByVal PI_urikin As Decimal, _
                                ByRef PO_uriHd As CLS_D11_Uri.gtypUriHd, _

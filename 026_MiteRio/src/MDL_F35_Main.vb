@@ -13,10 +13,10 @@ Module MDL_F35_Main
 
     ' D11_Uriクラスのメンバ変数
     Public m_clsUri As CLS_D11_Uri
-    Public ContractData As ContractDataAccess
+    Public ContractData As CLS_D45_Kyk
     Public m_clsToksk As CLS_M32_Toksk
     Public m_Joken As ContractBilling.Joken = Nothing
-    Public m_frmSyori As ProgressDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public ContractTable As Data.DataTable
     ''' <summary>

@@ -120,7 +120,7 @@ Public Class RecurringSalesForm
             pnlTitle.SendToBack()
 
             '契約クラスインスタンス生成
-            ContractData = New ContractDataAccess(gcnnMain)
+            ContractData = New CLS_D45_Kyk(gcnnMain)
 
             '売上クラスインスタンス生成
             m_clsUri = New CLS_D11_Uri(gcnnMain)
@@ -326,7 +326,7 @@ Public Class RecurringSalesForm
 
             'データ取得中の旨を表示する
             If m_frmSyori IsNot Nothing Then
-                m_frmSyori = New ProgressDialog(Me, True, New String() {"データ取得中", "データ表示中"}) '検索中を表示するフォームをオープンする
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"}) '検索中を表示するフォームをオープンする
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
