@@ -21,6 +21,7 @@ Public Module Com06
     Public Enum FORMAT_DATE_TYPE
         SLASH_YMD = 0    'yyyy/MM/dd
         SLASH_YM = 1     'yyyy/MM
+        JP_YM = 2        'yyyy年MM月
     End Enum
 
     '********************************************************************************
@@ -123,6 +124,9 @@ Public Module Com06
             Case FORMAT_DATE_TYPE.SLASH_YM
                 If strDigits.Length < 6 Then Return If(PI_Str, "")
                 Return strDigits.Substring(0, 4) & "/" & strDigits.Substring(4, 2)
+            Case FORMAT_DATE_TYPE.JP_YM
+                If strDigits.Length < 6 Then Return If(PI_Str, "")
+                Return strDigits.Substring(0, 4) & "年" & strDigits.Substring(4, 2) & "月"
             Case Else
                 If strDigits.Length < 8 Then Return If(PI_Str, "")
                 Return Com06_DayFmt(strDigits.Substring(0, 8))
@@ -165,6 +169,26 @@ Public Module Com06
             strWork = If(PI_LR = "R", Space(PI_Len - intBytes) & strWork, strWork & Space(PI_Len - intBytes))
         End If
         Return strWork
+    End Function
+
+    '********************************************************************************
+    '*  機能   : 数値の文字列を小数 PI_Keta 桁（0 埋め、四捨五入）の文字列にする。数値でなければそのまま返す
+    '********************************************************************************
+    Public Function ToEffectiveDigit_Zero(ByVal PI_Str As String, ByVal PI_Keta As Integer) As String
+        Dim decValue As Decimal
+        If Not Decimal.TryParse(If(PI_Str, ""), Globalization.NumberStyles.Number, m_Inv, decValue) Then Return If(PI_Str, "")
+        Return Math.Round(decValue, PI_Keta, MidpointRounding.AwayFromZero).ToString("F" & PI_Keta, m_Inv)
+    End Function
+
+    '********************************************************************************
+    '*  機能   : 数値の文字列を 3 桁区切りにする（小数部の桁数はそのまま）。数値でなければそのまま返す
+    '********************************************************************************
+    Public Function ToCurrency(ByVal PI_Str As String) As String
+        Dim decValue As Decimal
+        If Not Decimal.TryParse(If(PI_Str, ""), Globalization.NumberStyles.Number, m_Inv, decValue) Then Return If(PI_Str, "")
+        Dim intDot As Integer = PI_Str.Trim.IndexOf("."c)
+        Dim intKeta As Integer = If(intDot < 0, 0, PI_Str.Trim.Length - intDot - 1)
+        Return decValue.ToString("#,##0" & If(intKeta > 0, "." & New String("0"c, intKeta), ""), m_Inv)
     End Function
 
 End Module

@@ -718,11 +718,11 @@ Partial Public Class ContractHistoryForm
                 .DanSuu = 1
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                ' fldId values 0 through id_ROW are the displayed fields. The values after it, up
-                ' to id_KEKIJI_PSSHIYOKI_BETU_END, are hidden. The enum order is therefore the
+                ' fldId values 0 through URI_DEN_NO are the displayed fields. The values after it, up
+                ' to Dummy, are hidden. The enum order is therefore the
                 ' column order.
-                .FldCnt_Dsp = fldId.id_ROW + 1
-                .FldCnt_All = fldId.id_KEKIJI_PSSHIYOKI_BETU_END + 1
+                .FldCnt_Dsp = fldId.URI_DEN_NO + 1
+                .FldCnt_All = fldId.Dummy + 1
 
                 ' ReDim takes the upper bound, so FldCnt_All - 1 gives exactly FldCnt_All
                 ' elements.
@@ -738,7 +738,7 @@ Partial Public Class ContractHistoryForm
             Dim LSpdCol As Integer = 0
             Dim i As Integer = 0
 
-            For i = 0 To fldId.id_ROW
+            For i = 0 To fldId.URI_DEN_NO
                 With m_SpdInfo.Fld(i)
                     .Initialize()
                     .Nm = CType(i, fldId).ToString
@@ -754,56 +754,56 @@ Partial Public Class ContractHistoryForm
                     ' one falls to Case Else, which fails the whole setup with the mismatch
                     ' message.
                     Select Case i
-                        Case fldId.id_PC_KB
+                        Case fldId.URI_YMD
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
 
                             ' Each displayed field takes the next column, so the third value in
                             ' the enum gets Retu 2.
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_SURYO
+                        Case fldId.YOTEI_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D  '数量
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_TANKA
+                        Case fldId.YOTEI_TANKA
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D  '単価
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_KINGAKU_KI
+                        Case fldId.YOTEI_KIN
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_KINGAKU_FZ_KI
+                        Case fldId.YOTEI_GENTANKA
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_SEIKYU_KINGAKU_KI
+                        Case fldId.YOTEI_GEN_ZEIOFF
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
                             LSpdCol = LSpdCol + 1
 
-                        Case fldId.id_TUIKA_SET_DT
+                        Case fldId.SOUKO_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_TUIKA_K_NAME
+                        Case fldId.SOUKO_RM
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             LSpdCol = LSpdCol + 1
 
-                        Case fldId.id_TUIKA_TORI_NAME
+                        Case fldId.BIKOU
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                            ' TUIKA_TORI_NAME and ZEI_KBN_FL are the only displayed fields with
+                            ' BIKOU and STOP_FL are the only displayed fields with
                             ' CanEditAsNewRow True.
                             .CanEditAsNewRow = True
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_ZEI_KBN_FL
+                        Case fldId.STOP_FL
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
                             LSpdCol = LSpdCol + 1
-                        Case fldId.id_BIKOU_KI
+                        Case fldId.URI_DEN_NO
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
                             LSpdCol = LSpdCol + 1
@@ -825,7 +825,7 @@ Partial Public Class ContractHistoryForm
             '*非表示フィールドは別途・・・
             Dim LFldNO As Integer = -1
 
-            For i = fldId.id_ROW + 1 To fldId.id_KEKIJI_PSSHIYOKI_BETU_END
+            For i = fldId.URI_DEN_NO + 1 To fldId.Dummy
                 With m_SpdInfo.Fld(i)
                     .Initialize()
                     .Nm = CType(i, fldId).ToString
@@ -842,7 +842,7 @@ Partial Public Class ContractHistoryForm
                     .Dan = 0
 
                     Select Case i
-                        Case fldId.id_KEKIJI_PSSHIYOKI_BETU_END
+                        Case fldId.Dummy
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
                         Case Else

@@ -409,6 +409,8 @@ Partial Public Class ContractHistoryForm
 
             ' M50_SOUKO 倉庫マスタ
             WW_Sql.AppendLine(" , ISNULL(SO.SOUKO_RM, '') AS SOUKO_RM ")
+            ' D11_URI_HD 売上伝票ヘッダ（この明細から作った売上伝票No）
+            WW_Sql.AppendLine(" , ISNULL((SELECT CONVERT(varchar, MIN(UH.DEN_NO)) FROM D11_URI_HD AS UH WHERE UH.KYK_DATA_NO = B.DATA_NO AND UH.KYK_MEI_SEQ = B.MEI_SEQ AND UH.KAISYA_CD = B.KAISYA_CD), '') AS URI_DEN_NO ")
 
             ' FROM
             WW_Sql.AppendLine("FROM ")
@@ -663,6 +665,8 @@ Exit_P:
 
             ' M50_SOUKO 倉庫マスタ
             WW_Sql.AppendLine(" , ISNULL(SO.SOUKO_RM, '') AS SOUKO_RM ")
+            ' D11_URI_HD 売上伝票ヘッダ（この明細から作った売上伝票No）
+            WW_Sql.AppendLine(" , ISNULL((SELECT CONVERT(varchar, MIN(UH.DEN_NO)) FROM D11_URI_HD AS UH WHERE UH.KYK_DATA_NO = B.DATA_NO AND UH.KYK_MEI_SEQ = B.MEI_SEQ AND UH.KAISYA_CD = B.KAISYA_CD), '') AS URI_DEN_NO ")
 
             ' FROM
             WW_Sql.AppendLine("FROM ")

@@ -105,6 +105,7 @@ Partial Public Class ContractHistoryForm
         PO_Struct.SOUKO_RM = CStr(PI_dr.Item("SOUKO_RM")).Trim
         PO_Struct.BIKOU = CStr(PI_dr.Item("BIKOU")).Trim
         PO_Struct.STOP_FL = CInt(PI_dr.Item("STOP_FL"))
+        PO_Struct.URI_DEN_NO = CStr(PI_dr.Item("URI_DEN_NO")).Trim
 
     End Sub
 

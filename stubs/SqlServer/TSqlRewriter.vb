@@ -6,6 +6,7 @@
 '     - batches of several statements without ";"           -> one statement each
 '     - SET LOCK_TIMEOUT n                                   -> SET lock_timeout
 '     - N'...'  and  [name]                                  -> '...'  and  "name"
+'     - 'yyyy/MM/dd HH:mm:ss:fff'                           -> 'yyyy/MM/dd HH:mm:ss.fff'
 '     - SELECT [DISTINCT] TOP n / TOP (n)                    -> LIMIT n at the end of that SELECT
 '     - table hints WITH (NOLOCK | ROWLOCK | UPDLOCK | TABLOCK ...)
 '           UPDLOCK / XLOCK                                  -> FOR UPDATE OF <alias>, or a table
@@ -131,7 +132,12 @@ Namespace SqlServer
                         End If
                         j += 1
                     End While
-                    toks.Add(New Tok(TokKind.Str, s.Substring(i, Math.Min(j + 1, n) - i)))
+                    Dim lit As String = s.Substring(i, Math.Min(j + 1, n) - i)
+                    ' 'yyyy/MM/dd HH:mm:ss:fff' : T-SQL reads a colon before the milliseconds, PostgreSQL a dot.
+                    If RegularExpressions.Regex.IsMatch(lit, "^'\d{4}[/-]\d{1,2}[/-]\d{1,2} \d{1,2}:\d{2}:\d{2}:\d{1,3}'$") Then
+                        lit = lit.Substring(0, lit.LastIndexOf(":"c)) & "." & lit.Substring(lit.LastIndexOf(":"c) + 1)
+                    End If
+                    toks.Add(New Tok(TokKind.Str, lit))
                     i = j + 1
                 ElseIf c = "["c OrElse c = """"c Then
                     Dim close As Char = If(c = "["c, "]"c, """"c)
