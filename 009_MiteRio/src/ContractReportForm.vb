@@ -46,7 +46,7 @@ Public Class ContractReportForm
 
         lstJoken.Items.Clear()
         For Each kv As KeyValuePair(Of String, Object) In m_Joken.Values
-            If kv.Value IsNot Nothing AndAlso CStr(kv.Value) <> "" AndAlso Not (TypeOf kv.Value Is Boolean AndAlso CBool(kv.Value) = False) Then
+            If kv.Value IsNot Nothing AndAlso CStr(kv.Value) <> "" AndAlso CStr(kv.Value) <> "-1" AndAlso Not (TypeOf kv.Value Is Boolean AndAlso CBool(kv.Value) = False) Then
                 lstJoken.Items.Add(kv.Key & " : " & CStr(kv.Value))
             End If
         Next
