@@ -1,0 +1,230 @@
+-- ==========================================================================================
+--   定期売上の表と列: 契約更新履歴照会（DR45, 004）、定期売上予定表（LU25, 002）、
+--   定期売上作成（F35, 026）が読む契約（D45_KYK_HD / D46_KYK_BD）とその履歴（DR45 / DR46）、
+--   契約から作った売上伝票（D11_URI_HD / D12_URI_BD の契約の列）、前受の残高（M63 / R14）。
+--   キーは CREATE、他の列は ALTER ... ADD COLUMN IF NOT EXISTS（どの順に読み込んでも列がそろう）。
+--   Loaded by db/setup.sh; safe to load again.
+-- ==========================================================================================
+
+-- 契約データヘッダ
+CREATE TABLE IF NOT EXISTS D45_KYK_HD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO)
+);
+ALTER TABLE D45_KYK_HD
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MIT_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_FROM     varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_TO       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KEIJO_DD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TANI_NM           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KAZEI_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM1        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM2        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MNT_PG_ID         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MNT_PC_NM         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MMEI_SEQ          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISU             integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL   integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SUR               numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TANKA             numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KIN               numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS ZEIOFF            numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS IKKATUZEI         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS GENTANKA          numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS GEN_ZEIOFF        numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0),
+    ADD COLUMN IF NOT EXISTS MNT_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0);
+
+-- 契約データボディ（売上予定）
+CREATE TABLE IF NOT EXISTS D46_KYK_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
+);
+ALTER TABLE D46_KYK_BD
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS URI_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SOUKO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS LINE_NO           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS STOP_FL           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_SUR         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_TANKA       numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_GENTANKA    numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_GEN_ZEIOFF  numeric     NOT NULL DEFAULT 0;
+
+-- 契約データヘッダログ（DR45 は MNT_YMD で明細のログと組む）
+CREATE TABLE IF NOT EXISTS DR45_KYK_HD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MNT_YMD, LOG_FL)
+);
+ALTER TABLE DR45_KYK_HD_LOG
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MIT_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM1         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_NM2         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_FROM     varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAN_YM_TO       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KEIJO_DD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SIME_YMD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS HIN_NM1           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KIKAKU            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TANI_NM           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KAZEI_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TAN_CD            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS JIGYOU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_CD         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM1        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS NOUNYU_NM2        varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS POST_NO           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR1              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ADR2              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TELNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS FAXNO             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS GOTANTOU          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TOKSK_TNO         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KENMEI            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BUSYO_NM          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TIKU_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_CD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM1          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS TEKI_NM2          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MEMO              varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MNT_PG_ID         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MNT_PC_NM         varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS INPMAN            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS MDATA_NO          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS MMEI_SEQ          integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TAX_PROC_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KAISU             integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL   integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS CNTER             integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS SUR               numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TANKA             numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KIN               numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS ZEIOFF            numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS IKKATUZEI         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS GENTANKA          numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS GEN_ZEIOFF        numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS TRK_YMD           timestamp   NOT NULL DEFAULT localtimestamp(0);
+
+-- 契約データボディログ
+CREATE TABLE IF NOT EXISTS DR46_KYK_BD_LOG (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ, MNT_YMD)
+);
+ALTER TABLE DR46_KYK_BD_LOG
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS URI_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS SOUKO_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS BIKOU             varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS LINE_NO           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS STOP_FL           integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_SUR         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_TANKA       numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_KIN         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_GENTANKA    numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS YOTEI_GEN_ZEIOFF  numeric     NOT NULL DEFAULT 0;
+
+-- 売上伝票ヘッダ（契約から作った伝票の契約の列）
+CREATE TABLE IF NOT EXISTS D11_URI_HD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO)
+);
+ALTER TABLE D11_URI_HD
+    ADD COLUMN IF NOT EXISTS DEN_NO            integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_DATA_NO       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_MEI_SEQ       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL   integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS APPROVAL_FL       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS APPROVER_CD       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS IMPORT_FL         integer     NOT NULL DEFAULT 0;
+
+-- 売上伝票ボディ（契約の列）
+CREATE TABLE IF NOT EXISTS D12_URI_BD (
+    KAISYA_CD       varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
+);
+ALTER TABLE D12_URI_BD
+    ADD COLUMN IF NOT EXISTS IKKATUZEI         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_DATA_NO       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_MEI_SEQ       integer     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_NO            varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL   integer     NOT NULL DEFAULT 0;
+
+-- 請求先残高（前受残の起点）
+CREATE TABLE IF NOT EXISTS M63_SEQSK_ZAN (
+    KAISYA_CD       varchar     NOT NULL,
+    SEQSK_CD        varchar     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, SEQSK_CD)
+);
+ALTER TABLE M63_SEQSK_ZAN
+    ADD COLUMN IF NOT EXISTS ST_MAZN_YMD       varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ST_MAZN_KIN       numeric     NOT NULL DEFAULT 0;
+
+-- 売上・入金・前受の累計（前受残）
+CREATE TABLE IF NOT EXISTS R14_URINYUKNMAE (
+    KAISYA_CD       varchar     NOT NULL,
+    DEN_BNR_CD      varchar     NOT NULL,
+    DATA_NO         integer     NOT NULL,
+    DENKU_CD        varchar     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD)
+);
+ALTER TABLE R14_URINYUKNMAE
+    ADD COLUMN IF NOT EXISTS SEQSK_CD          varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS DEN_YMD           varchar     NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS ZEIOFF            numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS IKKATUZEI         numeric     NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KEIJO_FL          integer     NOT NULL DEFAULT 0;
