@@ -61,7 +61,7 @@ Partial Public Class RegularSalesScheduleForm
             End If
 
             'Excel帳票テンプレート名設定
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = GC_XLS_TEMPLATE_FIX & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' m_Joken is initialized before ReadIni, and the business office combo and txtTanCd
             ' below read from it, so these steps must keep this order.

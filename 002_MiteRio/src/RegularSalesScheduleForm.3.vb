@@ -161,28 +161,28 @@ Partial Public Class RegularSalesScheduleForm
         Select Case sender.GetType().Name
 
             'カスタムテキストボックス
-            Case "Ctl_ColorText"
+            Case "Ctl_GcColorText"
                 With CType(sender, Ctl_GcColorText)
                     If .DroppedDown Then
                         GetCustomControlIsDroppedDown = True
                     End If
                 End With
                 '日付コントロール
-            Case "Ctl_ColorDate"
+            Case "Ctl_GcColorDate"
                 With CType(sender, Ctl_GcColorDate)
                     If .DroppedDown Then
                         GetCustomControlIsDroppedDown = True
                     End If
                 End With
                 '数字コントロール
-            Case "Ctl_ColorNum"
+            Case "Ctl_GcColorNum"
                 With CType(sender, Ctl_GcColorNum)
                     If .DroppedDown Then
                         GetCustomControlIsDroppedDown = True
                     End If
                 End With
                 'コンボボックスコントロール
-            Case "Ctl_ColorCombo"
+            Case "Ctl_GcColorCombo"
                 With CType(sender, Ctl_GcColorCombo)
                     If .DroppedDown Then
                         GetCustomControlIsDroppedDown = True

@@ -55,7 +55,7 @@ Partial Public Class RegularSalesScheduleForm
     ''' The same ID, D45, is embedded in C_KYKINP_EXENAME below.
     ''' </summary>
     Private Const C_KYKINP_PGID As String = "D45"
-    Private Const C_KYKINP_EXENAME As String = "SeldaFen_D45.exe"
+    Private Const C_KYKINP_EXENAME As String = "FkHb_D45.exe"
 
     Private Const C_XLS_SHEET_NM As String = "定期売上予定表"
 

@@ -228,8 +228,8 @@ Partial Public Class RegularSalesScheduleForm
             bolWanPrinterCanPrint = False
             wanPrinterNm = ""
 
-            '前回のプリンタ名
-            Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strZenkaiPrinterNm)
+            '前回のプリンタ名（詳細設定 FRM_LU25_002 が書く節）
+            Com05_IniGet(gstrMyPgIniFullPath, "FRM_LU25_001", "ZenkaiPrinterName", strZenkaiPrinterNm)
 
             strPrinterNm = ""
             strPrinterNm = Com02_CheckWanPrinter(strZenkaiPrinterNm, wanPrinterNm, bolWanPrinterCanPrint)

@@ -232,12 +232,13 @@ Module SalesPlanData
 		L_SbSql.AppendLine(" B.KAISYA_CD = '" & gstrKaiCd & "' ")
 
 		L_SbSql.AppendLine("ORDER BY ")
-		' HinUriYmd has no own Case and uses date order.
 		Select Case m_Joken.Tyohyo
 			Case PrintTarget.KykNoUriYmd
 				L_SbSql.AppendLine(" H.KYK_NO, B.URI_YMD, ")
 			Case PrintTarget.TokskUriYmd
 				L_SbSql.AppendLine(" H.TOKSK_CD, B.URI_YMD, H.KYK_NO, ")
+			Case PrintTarget.HinUriYmd
+				L_SbSql.AppendLine(" H.HIN_CD, B.URI_YMD, H.KYK_NO, ")
 			Case Else   '日付順
 				L_SbSql.AppendLine(" B.URI_YMD, H.KYK_NO, ")
 		End Select
