@@ -212,6 +212,7 @@ Module MDL_F09_001
             ' Opening balance plus sales before KikanFr plus notes issued before KikanFr that were
             ' still unsettled after KikanTo.
             sql.AppendLine(" (ZAN.ST_URZN_KIN + IsNull(URIK_ZEN.KIN, 0) + IsNull(TEG_ZEN.KIN, 0)) AS ZAN_KIN, ")
+            sql.AppendLine(" IsNull(TEG_ZEN.KIN, 0) AS TEG_ZEN_KIN, ")
             ' Opening balance plus sales up to today plus notes whose settlement date is after
             ' today.
             sql.AppendLine(" (ZAN.ST_URZN_KIN + IsNull(URIK_NOW.KIN, 0) + IsNull(TEG_NOW.KIN, 0)) AS NOW_KIN ")
@@ -490,7 +491,9 @@ Module MDL_F09_001
                     ' The limit is the highest balance seen. It starts at the opening amount and
                     ' each month can only raise it.
                     lYsnGak = CDec(ldrTana.Item("ZAN_KIN"))    '取込額
-                    lNowSaiken = CDec(ldrTana.Item("ZAN_KIN"))    '現在決済分を加算する
+                    ' The notes in TEG_ZEN_KIN are unsettled at every month end of the period, so the
+                    ' month loop below adds them; the running balance starts without them.
+                    lNowSaiken = CDec(ldrTana.Item("ZAN_KIN")) - CDec(ldrTana.Item("TEG_ZEN_KIN"))    '現在決済分を加算する
                     lCalcSaiken = 0
 
                     ' Month 0 is the month of KikanFr, and twelve steps end at the month of
@@ -684,13 +687,12 @@ Module MDL_F09_001
             ' the run.
             Dim client As New Net.Mail.SmtpClient(gunySMTP_SERVER, gunyMAIL_PORT) 'SMTPサーバとポート番号の設定
             ' ★★★設定要SMTP-AUTHを使用して、ServerやISP経由でメール送信するために必須★★★
-            client.UseDefaultCredentials = True
+            client.UseDefaultCredentials = False
             ' タイムアウトを200秒に設定
             client.Timeout = 200000
             ' クライアントにユーザー名とパスワードを設定(SMTP認証)
             Dim cred As New Net.NetworkCredential()
-            ' Assigning Credentials below replaces the default credentials set above, so the login
-            ' staff's account is used.
+            ' The login staff's account is used.
             cred.UserName = m_loginTanto.MAIL_ACCOUNT
             cred.Password = m_loginTanto.MAIL_PASS
             client.Credentials = cred
