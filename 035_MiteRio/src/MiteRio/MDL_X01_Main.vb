@@ -117,12 +117,13 @@ Module MDL_X01_Main
                     End If
 
                     ' A return of 15 (no sub-accounts) is not below zero, so this call runs with
-                    ' the empty initial list. WriteHjoList clears strErrMsg, so that message is
-                    ' not logged.
+                    ' the empty initial list. Its message is kept and logged after the write.
+                    Dim strHjoMsg As String = strErrMsg
                     iRet = WriteHjoList(m_HjoList, m_FilePath, strErrMsg)
                     If iRet < 0 Then
                         Exit Sub
                     End If
+                    strErrMsg = strHjoMsg
                 Case 1
                     '連携する弥生会計19インストールフォルダを設定する処理
                     iRet = WriteSDKPath(m_FilePath, strErrMsg)
@@ -476,8 +477,7 @@ Module MDL_X01_Main
 
 
     ''' <summary>
-    ''' Overwrites the file in Shift_JIS. An exception returns -255 with PO_ErrMsg left empty, so
-    ''' Main logs nothing for it.
+    ''' Overwrites the file in Shift_JIS. An exception returns -255 with its message.
     ''' </summary>
     Public Function WriteHjoList(ByRef PI_HjoList As List(Of String), ByRef PI_FilePath As String, ByRef PO_ErrMsg As String) As Integer
 
@@ -503,6 +503,9 @@ Module MDL_X01_Main
             iRtn = 0
 
         Catch ex As Exception
+            Dim objStack As New StackTrace()
+            Dim objFrame As StackFrame = objStack.GetFrame(0)
+            PO_ErrMsg = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
 
         Finally
             If sw IsNot Nothing Then
@@ -545,8 +548,7 @@ Module MDL_X01_Main
                 strPath = Trim(strDantai) & "\" & Trim(strKaikei)
             End If
 
-            ' Overwrites the file with a single line in Shift_JIS. An exception returns -255 with
-            ' no message.
+            ' Overwrites the file with a single line in Shift_JIS.
             sw = New StreamWriter(PI_FilePath, False, Encoding.GetEncoding("shift_jis"))
             sw.WriteLine(strPath)
             sw.Close()
@@ -556,6 +558,9 @@ Module MDL_X01_Main
             iRtn = 0
 
         Catch ex As Exception
+            Dim objStack As New StackTrace()
+            Dim objFrame As StackFrame = objStack.GetFrame(0)
+            PO_ErrMsg = ex.Message & vbNewLine & vbNewLine & objFrame.GetMethod.ReflectedType.ToString & vbNewLine & objFrame.GetMethod.Name
 
         Finally
             If sw IsNot Nothing Then
