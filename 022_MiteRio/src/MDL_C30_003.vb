@@ -889,7 +889,6 @@ Module MDL_C30_003
                         sw_sql.AppendLine("WK.DATA_NO = SHA.DATA_NO AND  ")
                 End Select
 
-                sw_sql.AppendLine("WK.DATA_NO = SHA.DATA_NO AND  ")
                 Select Case strTable(ii)
                     Case "R21_SIRSHA", "R22_SIHA"
                         '明細に没入金伝票区分の検索があり、全部削除されてしまうので変更
@@ -1464,7 +1463,7 @@ Module MDL_C30_003
             '　　〇売上の締日が入っていない　＝　削除されない
 
             '未売上
-            sw_sql.AppendLine("(HD.KYK_YMD = '' ")
+            sw_sql.AppendLine("((HD.KYK_YMD = '' ")
             ' An unsigned contract (empty KYK_YMD) needs only its period end. Only the first six
             ' characters of the cutoff are compared, e.g. "YYYYMMDD" becomes "YYYYMM", so the
             ' whole cutoff month counts. A cutoff shorter than six characters throws and ends in
@@ -1497,7 +1496,7 @@ Module MDL_C30_003
             sw_sql.AppendLine("　 ) ")
 
             sw_sql.AppendLine(" --契約期間終了の契約済み分ここまで")
-            sw_sql.AppendLine(") ")
+            sw_sql.AppendLine(")) ")
             sw_sql.AppendLine("")
 
             sw_sql.AppendLine(" AND HD.KAISYA_CD = '" & gstrKaiCd & "'  ")
