@@ -147,8 +147,8 @@ CREATE TABLE IF NOT EXISTS R31_SOUKO_HIN (
     HIN_CD          varchar     NOT NULL,
     DEN_BNR_CD      varchar     NOT NULL,
     DATA_NO         integer     NOT NULL,
-    MEI_SEQ         integer     NOT NULL,
-    PRIMARY KEY (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ)
+    DENKU_CD        varchar     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, DENKU_CD)
 );
 
 -- 見積
