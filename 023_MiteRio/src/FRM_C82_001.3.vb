@@ -168,10 +168,10 @@ Partial Public Class FRM_C82_001
             m_SpdInfo.ColCnt_All = 0
 
             ' 項目数設定
-            m_SpdInfo.FldCnt_Dsp = fldId.partSetHidden
-            ' partSetHidden is both the count of displayed fields and the last index. This holds
+            m_SpdInfo.FldCnt_Dsp = fldId.Count_Dsp
+            ' Count_Dsp is both the count of displayed fields and the last index. This holds
             ' only while every displayed field comes before it and it stays the final fldId value.
-            m_SpdInfo.FldCnt_All = fldId.partSetHidden + 1
+            m_SpdInfo.FldCnt_All = fldId.Count_Dsp + 1
 
             ' 項目情報の領域確保
             ReDim m_SpdInfo.Fld(m_SpdInfo.FldCnt_All - 1)
@@ -181,9 +181,9 @@ Partial Public Class FRM_C82_001
             m_SpdInfo.BlankCellValue = ""
 
             ' *セル各種設定
-            For i As Integer = 0 To fldId.keisanKyoujin
-                ' Only indexes 0 to keisanKyoujin are set up here. Any fldId added after
-                ' keisanKyoujin needs a Case below, or the loop range must change.
+            For i As Integer = 0 To fldId.KASI_ZEIKEISAN
+                ' Only indexes 0 to KASI_ZEIKEISAN are set up here. Any fldId added after
+                ' KASI_ZEIKEISAN needs a Case below, or the loop range must change.
                 With m_SpdInfo.Fld(i)
                     ' デフォルト設定を初期化
                     .Initialize()
@@ -194,17 +194,17 @@ Partial Public Class FRM_C82_001
                     .IsSkip = False
                     .CanEditAsNewRow = False
                     Select Case i
-                        Case fldId.no
+                        Case fldId.DENKU_CD
                             .Retu = 0
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-                        Case fldId.dangen
+                        Case fldId.DENKU_RM
                             .Retu = 0
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-                        Case fldId.kariHasei
+                        Case fldId.GENKAKE_FL_NM
                             .Retu = 1
                             .Dan = 0
                             ' This field spans both rows of its record, so no other field uses
@@ -212,76 +212,76 @@ Partial Public Class FRM_C82_001
                             .RowSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-                        Case fldId.kariKbn
+                        Case fldId.EdtBtn
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-                            ' kariKbn and kariHasDsp are the only displayed fields editable on a
+                            ' EdtBtn and DelChk are the only displayed fields editable on a
                             ' new row.
                             .CanEditAsNewRow = True
-                        Case fldId.kariHasDsp
+                        Case fldId.DelChk
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
-                        Case fldId.kariKmkHasKbn
+                        Case fldId.KARI_BMN_FL
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "□"
-                        Case fldId.kariKmkHasSetkei
+                        Case fldId.KARI_BMN
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.kariKmkNyrk
+                        Case fldId.KARI_KMK
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.kashiKbn
+                        Case fldId.KARI_HJO_FL
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "□"
-                        Case fldId.kashiKmkHasSetkei
+                        Case fldId.KARI_HJO
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.kashiKakenai
+                        Case fldId.KARI_ZEIKEISAN
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.keigenKbn
+                        Case fldId.KASI_BMN_FL
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "□"
-                        Case fldId.keigenKmkSetkei
+                        Case fldId.KASI_BMN
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.keigenKmkMnm
+                        Case fldId.KASI_KMK
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.keigenBmnKbn
+                        Case fldId.KASI_HJO_FL
                             .Retu = 9
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "□"
-                        Case fldId.keigenBmnMnm
+                        Case fldId.KASI_HJO
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.keisanKyoujin
+                        Case fldId.KASI_ZEIKEISAN
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -295,7 +295,7 @@ Partial Public Class FRM_C82_001
                             Exit Try
                     End Select
                     ' Both counts move together here, so hidden columns are placed after the last
-                    ' visible one. For example, keisanKyoujin at Retu 10 with a span of 1 gives 11
+                    ' visible one. For example, KASI_ZEIKEISAN at Retu 10 with a span of 1 gives 11
                     ' visible columns.
                     If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
                         m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
@@ -307,7 +307,7 @@ Partial Public Class FRM_C82_001
             ' *隠し情報
             Dim w_iColIdx As Integer = m_SpdInfo.ColCnt_Dsp ' 列インデックス
             Dim w_iDan As Integer = -1      ' 段
-            For i As Integer = fldId.partSetHidden To fldId.partSetHidden               ' fldIdの隠し項目スタートから
+            For i As Integer = fldId.Dummy To fldId.Dummy               ' fldIdの隠し項目スタートから
                 w_iDan += 1
                 If w_iDan > 1 Then
                     w_iDan = 0
@@ -328,7 +328,7 @@ Partial Public Class FRM_C82_001
 
                     Select Case i
 
-                        Case fldId.partSetHidden
+                        Case fldId.Dummy
 
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0

@@ -10,29 +10,6 @@ Partial Public Class FRM_C82_002
     Inherits System.Windows.Forms.Form
 
     '**********************************************************************************
-    '補足説明(定数)
-    '**********************************************************************************
-    '■■口座使用
-    '■■売上分割
-    '■■加工費仕訳
-    '■■口座使用
-    Private Const C_BUN_KMK_SETUMEI_KOZA_FL As String = "口座の種類によって勘定科目を別々に設定する場合のみ、チェックをONにします"
-    ''' <summary>
-    ''' These help texts are stored per side in m_BunKmkSetumei by SetBunKmkVisible. Text 1 belongs
-    ''' to split code 1 and text 2 to split code 2.
-    ''' </summary>
-    Private Const C_BUN_KMK_SETUMEI_KOZA_KMK1 As String = "口座が当座預金の場合の勘定奉行の科目を入力して下さい"
-    Private Const C_BUN_KMK_SETUMEI_KOZA_KMK2 As String = "口座が普通預金の場合の勘定奉行の科目を入力して下さい"
-    '■■売上分割
-    Private Const C_BUN_KMK_SETUMEI_URI_FL As String = "売上区分によって勘定科目を別々に設定する場合のみ、チェックをONにします"
-    Private Const C_BUN_KMK_SETUMEI_URI_KMK1 As String = "売上区分Ａに仕訳される場合の勘定奉行の科目を入力して下さい"
-    Private Const C_BUN_KMK_SETUMEI_URI_KMK2 As String = "売上区分Ｂに仕訳される場合の勘定奉行の科目を入力して下さい"
-    '■■加工費仕訳
-    Private Const C_BUN_KMK_SETUMEI_SIR_FL As String = "仕入伝票と加工伝票の勘定科目を別々に設定する場合のみ、チェックをONにします"
-    Private Const C_BUN_KMK_SETUMEI_SIR_KMK1 As String = "仕入伝票(加工伝票区分＝仕入)の場合の勘定奉行の科目を入力して下さい"
-    Private Const C_BUN_KMK_SETUMEI_SIR_KMK2 As String = "加工伝票(加工伝票区分＝加工)の場合の勘定奉行の科目を入力して下さい"
-
-    '**********************************************************************************
     '変数定義部
     '**********************************************************************************
 

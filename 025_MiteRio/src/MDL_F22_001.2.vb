@@ -148,13 +148,17 @@ Partial Module MDL_F22_001
     Public g_bShaFukugou As Boolean = False
 
     '各区分の摘要出力区分
-    Public g_nUriTekiyou As genmTekiyou = genmTekiyou.Shohin
-    Public g_nNykTekiyou As genmTekiyou = genmTekiyou.Shohin
-    Public g_nSirTekiyou As genmTekiyou = genmTekiyou.Shohin
-    Public g_nShaTekiyou As genmTekiyou = genmTekiyou.Shohin
+    Public g_nUriTekiyou As genmTekiyou = genmTekiyou.DataNo
+    Public g_nNykTekiyou As genmTekiyou = genmTekiyou.DataNo
+    Public g_nSirTekiyou As genmTekiyou = genmTekiyou.DataNo
+    Public g_nShaTekiyou As genmTekiyou = genmTekiyou.DataNo
 
     '和暦補正値
     Public g_nWarekiHosei As Integer = 0
+
+    '摘要設定画面（FRM_F22_003）とやりとりする伝票種類名と摘要出力区分
+    Public g_sDenBnrNm As String = ""
+    Public g_nTekiyou As genmTekiyou = genmTekiyou.DataNo
 
 #End Region
 

@@ -309,7 +309,7 @@ Partial Module MDL_F22_001
                 ' check below.
                 System.Windows.Forms.Application.DoEvents()
                 '処理中止
-                If PI_frmSyori.CancelClicked() Then
+                If PI_frmSyori.CancelClicked Then
                     ' Exit Try skips the last-group flag and IntRtn = 0. Entries already written
                     ' stay in the array, and the slots after LastIdx stay default.
                     IntRtn = -100

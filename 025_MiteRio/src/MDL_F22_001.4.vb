@@ -70,12 +70,12 @@ Partial Module MDL_F22_001
                 sSql = sSql + "FROM "
                 sSql = sSql + " WF22_SIWAKE_SHA AS SW "
                 sSql = sSql + "WHERE "
-                ' Only Hondata rows written with LOG_FL = Init are reversed. DISTINCT makes each
+                ' Only Real (DATA_KBN 0) rows written with LOG_FL = Init are reversed. DISTINCT makes each
                 ' DATA_NO get looked up and reversed once, however many rows it has in the work
                 ' table.
                 sSql = sSql + " SW.LOG_FL = " & genmLogKbn.Init & " AND "
                 sSql = sSql + " SW.TENSO_FL = " & 2 & " AND "
-                sSql = sSql + " SW.DATA_KBN = " & enmDataKbn.Hondata & " "
+                sSql = sSql + " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 dsHistory = New DataSet()
 
@@ -528,9 +528,9 @@ Partial Module MDL_F22_001
             sSql = sSql + " KASI_KMK "
             sSql = sSql + ") "
             sSql = sSql + "SELECT "
-            ' Every row inserted here gets DATA_KBN Hondata and LOG_FL Init, the same pair
+            ' Every row inserted here gets DATA_KBN Real (0) and LOG_FL Init, the same pair
             ' MakeWkData_Sha selects on in the payment work table.
-            sSql = sSql + " " & enmDataKbn.Hondata & " AS DATA_KBN, "
+            sSql = sSql + " " & enmDataKbn.Real & " AS DATA_KBN, "
             sSql = sSql + " UH.DATA_NO, "
             sSql = sSql + " UB.MEI_SEQ,"
             sSql = sSql + " UH.DEN_YMD, "

@@ -178,7 +178,7 @@ Partial Module MDL_F22_001
     Private Function Insert_WF22_SIWAKE_NYK_Kuro(ByRef PO_ErrMsg As String) As Integer
 
         ' Copies, in one statement, every current receipt line that passes the module filters.
-        ' DATA_KBN and LOG_FL are fixed to Hyou and Init, while the history version copies LOG_FL from the
+        ' DATA_KBN and LOG_FL are fixed to Real (0) and Init, while the history version copies LOG_FL from the
         ' log.
         Dim cnErr As Com01Def.Com01Err
         Dim strSQL As String
@@ -216,7 +216,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & " KASI_KMK "
             strSQL = strSQL & ") "
             strSQL = strSQL & "SELECT "
-            strSQL = strSQL & " " & enmDataKbn.Hyou & " AS DATA_KBN, "
+            strSQL = strSQL & " " & enmDataKbn.Real & " AS DATA_KBN, "
             strSQL = strSQL & " NH.DATA_NO, "
             strSQL = strSQL & " NB.MEI_SEQ,"
             strSQL = strSQL & " NH.DEN_YMD, "
@@ -495,7 +495,7 @@ Partial Module MDL_F22_001
     Private Function Insert_WF22_SIWAKE_SIR_Kuro(ByRef PO_ErrMsg As String) As Integer
 
         ' Copies, in one statement, every current purchase line that passes the module filters
-        ' into WF22_SIWAKE_SIR, with DATA_KBN and LOG_FL fixed to Hyou and Init.
+        ' into WF22_SIWAKE_SIR, with DATA_KBN and LOG_FL fixed to Real (0) and Init.
         Dim cnErr As Com01Def.Com01Err
         Dim strSQL As String
         Dim nRet As Integer = -255
@@ -536,7 +536,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & " KASI_KMK "
             strSQL = strSQL & ") "
             strSQL = strSQL & "SELECT "
-            strSQL = strSQL & " " & enmDataKbn.Hyou & " AS DATA_KBN, "
+            strSQL = strSQL & " " & enmDataKbn.Real & " AS DATA_KBN, "
             strSQL = strSQL & " SH.DATA_NO, "
             strSQL = strSQL & " SB.MEI_SEQ,"
             strSQL = strSQL & " SH.DEN_YMD, "

@@ -174,12 +174,15 @@ Namespace FarPoint.Win.Spread
         End Property
 
         ''' <summary>Format information the designer stores with a typed value (kept).</summary>
-        Public ReadOnly Property ParseFormatInfo As IFormatProvider
+        Public Property ParseFormatInfo As IFormatProvider
             Get
                 Dim d As CellData = First(True)
                 If d.ParseFormatInfo Is Nothing Then d.ParseFormatInfo = CType(Globalization.NumberFormatInfo.CurrentInfo.Clone(), IFormatProvider)
                 Return d.ParseFormatInfo
             End Get
+            Set(v As IFormatProvider)
+                ForEachCell(Sub(r, c) m_area.Data(r, c, True).ParseFormatInfo = v)
+            End Set
         End Property
 
         Public Property ParseFormatString As String
