@@ -41,7 +41,7 @@ Public Class Ctl_GcColorDate
             Return Me.MaxValue.ToString("yyyy/MM/dd")
         End Get
         Set(ByVal Value As String)
-            Me.MaxValue = CDate(Value).Date.AddDays(1).AddTicks(-1)
+            Me.MaxValue = CDate(Value).Date.AddTicks(TimeSpan.TicksPerDay - 1)
         End Set
     End Property
 

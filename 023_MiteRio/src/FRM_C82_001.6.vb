@@ -381,6 +381,7 @@ Partial Public Class FRM_C82_001
                     For intKIdx = 0 To g_DenBnr(intBIdx).KmkLst.Count - 1
                         If g_DenBnr(intBIdx).KmkLst(intKIdx).EdtFlg Then
                             KMK = g_DenBnr(intBIdx).KmkLst(intKIdx)
+                            KMK.INPMAN = gstrInpMan      '更新する担当者
                             '処理指示を決める
                             If KMK.DelChk Then
                                 '起票対象から外れるものは、

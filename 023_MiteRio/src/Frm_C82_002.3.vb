@@ -22,6 +22,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariBmnCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariBmnCd, C_CD_BMN)
         End Select
     End Sub
 
@@ -52,6 +54,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiBmnCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiBmnCd, C_CD_BMN)
         End Select
     End Sub
 
@@ -63,6 +67,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariKmkCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariKmkCd, C_CD_KMK)
         End Select
     End Sub
 
@@ -74,6 +80,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiKmkCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiKmkCd, C_CD_KMK)
         End Select
     End Sub
 
@@ -110,6 +118,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariHjoCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariHjoCd, C_CD_HJO)
         End Select
     End Sub
 
@@ -146,6 +156,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiHjoCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiHjoCd, C_CD_HJO)
         End Select
     End Sub
 
@@ -178,6 +190,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariBunKmkCd1, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariBunKmkCd1, C_CD_KMK)
         End Select
     End Sub
 
@@ -189,6 +203,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariBunKmkCd2, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariBunKmkCd2, C_CD_KMK)
         End Select
     End Sub
 
@@ -220,6 +236,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiBunKmkCd1, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiBunKmkCd1, C_CD_KMK)
         End Select
     End Sub
 
@@ -231,6 +249,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiBunKmkCd2, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiBunKmkCd2, C_CD_KMK)
         End Select
     End Sub
     '**********************************************************************************

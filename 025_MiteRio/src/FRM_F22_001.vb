@@ -275,6 +275,13 @@ Public Class FRM_F22_001
 
       Call SubChangeMode(MyMode.BeforeSiwake)
 
+      '復元した選択に、クリックした時と同じ規則（処理概要、摘要設定ボタン、複合仕訳）をあてる
+      Call radOutKbn_Click(CheckedRadio(pnlOutKbn), EventArgs.Empty)
+      Call radUriTenkiKbn_Click(CheckedRadio(pnlUriTenkiKbn), EventArgs.Empty)
+      Call radNykTenkiKbn_Click(CheckedRadio(pnlNykTenkiKbn), EventArgs.Empty)
+      Call radSirTenkiKbn_Click(CheckedRadio(pnlSirTenkiKbn), EventArgs.Empty)
+      Call radShaTenkiKbn_Click(CheckedRadio(pnlShaTenkiKbn), EventArgs.Empty)
+
       PL_ShokiKensaku = True
 
     Catch ex As Exception
@@ -374,6 +381,10 @@ Public Class FRM_F22_001
     End If
 
   End Sub
+
+  Private Function CheckedRadio(ByVal PI_Panel As Control) As RadioButton
+    Return PI_Panel.Controls.OfType(Of RadioButton).First(Function(PL_Rad) PL_Rad.Checked)
+  End Function
 
   Private Sub radOutKbn_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
       Handles radOutKbn_Mi.Click, _
@@ -1556,6 +1567,7 @@ Public Class FRM_F22_001
 
             For ix As Integer = 1 To g_SiwakeByKessan.Length - 1        '（決算ごとに分けて出力する仕訳データそれぞれでループ）
 
+                PL_GyoNo = 0
                 Try
                     ' A missing or damaged sheet surfaces as an exception here and is turned into
                     ' a specific message. PL_Ret is still -255, so the call fails.
@@ -1608,9 +1620,9 @@ Public Class FRM_F22_001
                 Next
                 XlsxReport1.Page.Next(True)
                 XlsxReport1.Page.End()
-                XlsxReport1.Report.End()
 
             Next
+            XlsxReport1.Report.End()
 
       PL_PreviewFrm = New FRM_COM01_Preview(C_GAMEN_NAME, FK01.gstrMyTmpDirNm & "\" & "奉行仕訳作成", "")
       PL_PreviewFrm.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))

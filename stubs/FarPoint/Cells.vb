@@ -254,7 +254,8 @@ Namespace FarPoint.Win.Spread
             If m_isDefault Then
                 action(Axis.DefaultLine)
             Else
-                For i As Integer = m_i1 To Math.Min(m_i2, Axis.Count - 1)
+                ' Index -1 stands for every line of the area.
+                For i As Integer = Math.Max(m_i1, 0) To If(m_i1 < 0, Axis.Count - 1, Math.Min(m_i2, Axis.Count - 1))
                     action(Axis.Lines(i))
                 Next
             End If

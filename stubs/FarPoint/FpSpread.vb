@@ -39,7 +39,7 @@ Namespace FarPoint.Win.Spread
         Public Sub New()
             m_sheets = New SheetViewCollection(Me)
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                     ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
+                     ControlStyles.ResizeRedraw Or ControlStyles.Selectable Or ControlStyles.SupportsTransparentBackColor, True)
             m_vbar.Visible = False
             m_hbar.Visible = False
             AddHandler m_vbar.Scroll, AddressOf VBar_Scroll
