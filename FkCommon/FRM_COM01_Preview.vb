@@ -37,7 +37,7 @@ Public Class FRM_COM01_Preview
         m_PrinterNm = PI_PrinterNm
         Me.Text = PI_Title & " - プレビュー"
         Me.KeyPreview = True
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Size = New Size(1000, 720)
         Me.CancelButton = btnClose
 
@@ -129,8 +129,18 @@ Public Class FRM_COM01_Preview
                     If cell Is Nothing Then Continue For
                     Dim rect As New Rectangle(intX, r * C_ROW_HEIGHT, intW, C_ROW_HEIGHT)
                     Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPrefix Or TextFormatFlags.SingleLine
-                    If TypeOf cell.Value Is Decimal OrElse TypeOf cell.Value Is Integer OrElse TypeOf cell.Value Is Double Then flags = flags Or TextFormatFlags.Right
-                    TextRenderer.DrawText(g, cell.Text, If(cell.Bold, fntBold, Me.Font), rect, Color.Black, flags)
+                    Dim rectText As Rectangle = rect
+                    If TypeOf cell.Value Is Decimal OrElse TypeOf cell.Value Is Integer OrElse TypeOf cell.Value Is Double Then
+                        flags = flags Or TextFormatFlags.Right
+                    Else
+                        '文字は右の空いたセルにはみ出して表示する
+                        Dim c2 As Integer = c + 1
+                        Do While c2 < page.ColumnCount AndAlso page.GetText(r, c2) = ""
+                            rectText.Width += ColWidth(page, c2)
+                            c2 += 1
+                        Loop
+                    End If
+                    TextRenderer.DrawText(g, cell.Text, If(cell.Bold, fntBold, Me.Font), rectText, Color.Black, flags)
                     If (cell.Borders And CellBorders.Left) <> 0 Then g.DrawLine(Pens.Black, rect.Left, rect.Top, rect.Left, rect.Bottom)
                     If (cell.Borders And CellBorders.Top) <> 0 Then g.DrawLine(Pens.Black, rect.Left, rect.Top, rect.Right, rect.Top)
                     If (cell.Borders And CellBorders.Right) <> 0 Then g.DrawLine(Pens.Black, rect.Right, rect.Top, rect.Right, rect.Bottom)

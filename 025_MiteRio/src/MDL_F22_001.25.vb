@@ -152,9 +152,9 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
             strSQL = strSQL & "WHERE "
-            ' Only work rows already transferred or with TENSO_FL 2, and whose KEIJO_FL is
+            ' Only work rows not yet transferred or with TENSO_FL 2, and whose KEIJO_FL is
             ' Sumi, mark their history.
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Sumi & ", " & 2 & ") AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & 2 & ") AND "
             strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
@@ -290,7 +290,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
             strSQL = strSQL & "WHERE"
             strSQL = strSQL & " SW.DATA_KBN = " & 0 & " AND "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Sumi & ", " & 2 & ") AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & 2 & ") AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             'SQLを実行
@@ -353,7 +353,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Sumi & ", " & 2 & ") AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & 2 & ") AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             'SQLを実行

@@ -138,10 +138,14 @@ Namespace GrapeCity.Win.Editors
             End Get
         End Property
 
-        ''' <summary>The text; setting it sets Value from it (Nothing when it holds no date).</summary>
+        ''' <summary>The value as the digits of the input pattern without its fixed text ("yyyyMMdd" for
+        ''' "yyyy/MM/dd", "yyyyMM" for "yyyy/MM"; "" when empty), as the screens compare and store it;
+        ''' DisplayText is the shown form. Setting it sets Value from it (Nothing when it holds no date).</summary>
         Public Overrides Property Text() As String
             Get
-                Return MyBase.Text
+                If Not m_Value.HasValue Then Return ""
+                Dim t As String = InputText(m_Value)
+                Return String.Concat(m_Slots.Where(Function(sl) sl.Editable).Select(Function(sl) t.Substring(sl.Start, sl.Length)))
             End Get
             Set(ByVal s As String)
                 Value = ParseDate(s)
