@@ -108,10 +108,11 @@ Public Module FKDef
     End Enum
 
     ''' <summary>連動会計ソフト (C15 KAIKEI_SOFT). Values set by the order of the older menu's list
-    ''' (弥生, 奉行, 奉行i, 大臣), 0 for none; 2 (奉行) is no longer offered.</summary>
+    ''' (弥生, 奉行, 奉行i, 大臣), 0 for none.</summary>
     Public Enum genmKaikeiSoft
         Nasi = 0
         Yayoi = 1
+        Bugyo = 2
         Bugyo_i = 3
         Daijin = 4
     End Enum

@@ -404,9 +404,12 @@ Partial Public Class frmSysMenu
                     ' designer put in Tag is rewritten to the id for gunyKAIKEI_SOFT, and the
                     ' click handler later reads that Tag to pick the program row. With no matching
                     ' software only the local id changes, and the Tag keeps its design value.
-                    If strPgid = C_PGID_YAYOI_SETTEI Or strPgid = C_PGID_DAIJIN_SETTEI Or strPgid = C_PGID_BUGYO_I_SETTEI Then
+                    If strPgid = C_PGID_YAYOI_SETTEI Or strPgid = C_PGID_BUGYO_SETTEI Or strPgid = C_PGID_DAIJIN_SETTEI Or strPgid = C_PGID_BUGYO_I_SETTEI Then
                         If gunyKAIKEI_SOFT = genmKaikeiSoft.Yayoi Then
                             strPgid = C_PGID_YAYOI_SETTEI
+                            ctCurrent.Tag = strPgid
+                        ElseIf gunyKAIKEI_SOFT = genmKaikeiSoft.Bugyo Then
+                            strPgid = C_PGID_BUGYO_SETTEI
                             ctCurrent.Tag = strPgid
                         ElseIf gunyKAIKEI_SOFT = genmKaikeiSoft.Bugyo_i Then
                             strPgid = C_PGID_BUGYO_I_SETTEI
@@ -421,9 +424,12 @@ Partial Public Class frmSysMenu
 
                     ' Same rewrite for the three data-creation ids, so each button or link starts
                     ' the program for the accounting software in use.
-                    If strPgid = C_PGID_YAYOI_SAKUSEI Or strPgid = C_PGID_DAIJIN_SAKUSEI Or strPgid = C_PGID_BUGYO_I_SAKUSEI Then
+                    If strPgid = C_PGID_YAYOI_SAKUSEI Or strPgid = C_PGID_BUGYO_SAKUSEI Or strPgid = C_PGID_DAIJIN_SAKUSEI Or strPgid = C_PGID_BUGYO_I_SAKUSEI Then
                         If gunyKAIKEI_SOFT = genmKaikeiSoft.Yayoi Then
                             strPgid = C_PGID_YAYOI_SAKUSEI
+                            ctCurrent.Tag = strPgid
+                        ElseIf gunyKAIKEI_SOFT = genmKaikeiSoft.Bugyo Then
+                            strPgid = C_PGID_BUGYO_SAKUSEI
                             ctCurrent.Tag = strPgid
                         ElseIf gunyKAIKEI_SOFT = genmKaikeiSoft.Bugyo_i Then
                             strPgid = C_PGID_BUGYO_I_SAKUSEI

@@ -344,9 +344,12 @@ Partial Public Class frmSysMenu
                             End If
                         End If
                         '雑収入の設定
-                        If tmpPgID = C_PGID_YAYOI_SETTEI Or tmpPgID = C_PGID_DAIJIN_SETTEI Or tmpPgID = C_PGID_BUGYO_I_SETTEI Then
+                        If tmpPgID = C_PGID_YAYOI_SETTEI Or tmpPgID = C_PGID_BUGYO_SETTEI Or tmpPgID = C_PGID_DAIJIN_SETTEI Or tmpPgID = C_PGID_BUGYO_I_SETTEI Then
                             If gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
                                 tmpPgID = C_PGID_YAYOI_SETTEI
+                                tmpMenuItem.Tag = tmpPgID
+                            ElseIf gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo Then
+                                tmpPgID = C_PGID_BUGYO_SETTEI
                                 tmpMenuItem.Tag = tmpPgID
                             ElseIf gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
                                 tmpPgID = C_PGID_BUGYO_I_SETTEI
@@ -360,10 +363,13 @@ Partial Public Class frmSysMenu
                             End If
                         End If
 
-                        If tmpPgID = C_PGID_YAYOI_SAKUSEI Or tmpPgID = C_PGID_DAIJIN_SAKUSEI Or tmpPgID = C_PGID_BUGYO_I_SAKUSEI Then
+                        If tmpPgID = C_PGID_YAYOI_SAKUSEI Or tmpPgID = C_PGID_BUGYO_SAKUSEI Or tmpPgID = C_PGID_DAIJIN_SAKUSEI Or tmpPgID = C_PGID_BUGYO_I_SAKUSEI Then
                             If gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
                                 '会計ソフトの設定と作成区分が一致していないと、該当するタグがない
                                 tmpPgID = C_PGID_YAYOI_SAKUSEI
+                                tmpMenuItem.Tag = tmpPgID
+                            ElseIf gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo Then
+                                tmpPgID = C_PGID_BUGYO_SAKUSEI
                                 tmpMenuItem.Tag = tmpPgID
                             ElseIf gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
                                 tmpPgID = C_PGID_BUGYO_I_SAKUSEI
