@@ -50,7 +50,7 @@ Public Class SiwakeTests
         DbFixture.Exec("INSERT INTO " & strHd & " (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, TOKSK_CD, BUKA_CD, TAX_PROC_FL, KEIJO_FL, TENSO_FL, TEKI_NM1, TEKI_NM2, MNT_YMD" &
                        If(strLog = "", "", ", LOG_FL") & ") VALUES ('0001', @p0, '20260610', @p1, 'ZT01', 'ZB1', 1, 1, @p2, '摘要1', '摘要2', @p3" &
                        If(strLog = "", "", ", " & PI_LogFl) & ")",
-                       PI_DataNo, "U" & PI_DataNo, PI_TensoFl, CDate(If(PI_LogYmd, "2026/06/10 10:00:00")))
+                       PI_DataNo, PI_DataNo, PI_TensoFl, CDate(If(PI_LogYmd, "2026/06/10 10:00:00")))
         If PI_LogFl = 4 Then Exit Sub
         DbFixture.Exec("INSERT INTO " & If(strLog = "", "D12_URI_BD", "DR12_URI_BD_LOG") & " (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, KIN, ZEIOFF, ZEI" &
                        If(strLog = "", "", ", MNT_YMD") & ") VALUES ('0001', @p0, 1, 'Z51', @p1, @p1, 0" & If(strLog = "", "", ", @p2") & ")",
@@ -77,22 +77,22 @@ Public Class SiwakeTests
         InsertUri(99102, 15000, 1, "2026/06/05 10:00:00")
         InsertUri(99103, 7000, 1, "2026/06/05 10:00:00")
         InsertUri(99103, 7000, 2, "2026/06/20 10:00:00", 4)
-        DbFixture.Exec("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, SIRSK_CD, BUKA_CD, TAX_PROC_FL, KEIJO_FL) VALUES ('0001', 99104, '20260612', 'S99104', 'ZS01', 'ZB1', 1, 1)")
+        DbFixture.Exec("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, SIRSK_CD, BUKA_CD, TAX_PROC_FL, KEIJO_FL) VALUES ('0001', 99104, '20260612', 99104, 'ZS01', 'ZB1', 1, 1)")
         DbFixture.Exec("INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, KIN, ZEIOFF, ZEI) VALUES ('0001', 99104, 1, 'Z11', 5000, 5000, 500)")
-        DbFixture.Exec("INSERT INTO D81_SHA_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, SIRSK_CD, BUKA_CD) VALUES ('0001', 99105, '20260615', 'P99105', 'ZS01', 'ZB1')")
+        DbFixture.Exec("INSERT INTO D81_SHA_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, SIRSK_CD, BUKA_CD) VALUES ('0001', 99105, '20260615', 99105, 'ZS01', 'ZB1')")
         DbFixture.Exec("INSERT INTO D82_SHA_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, KIN) VALUES ('0001', 99105, 1, 'Z31', 5500)")
 
         Dim strLines() As String = RunSiwake()
 
-        Assert.Equal({"135", "10000", "500", "10000"}, {LinesOf(strLines, "U99101")(0)(5), LinesOf(strLines, "U99101")(0)(7), LinesOf(strLines, "U99101")(0)(13), LinesOf(strLines, "U99101")(0)(15)})
+        Assert.Equal({"135", "10000", "500", "10000"}, {LinesOf(strLines, "99101")(0)(5), LinesOf(strLines, "99101")(0)(7), LinesOf(strLines, "99101")(0)(13), LinesOf(strLines, "99101")(0)(15)})
         '変更: 前回の 15000 を赤（負の金額）で取り消し、今回の 20000 を黒で
-        Dim f99102()() As String = LinesOf(strLines, "U99102")
+        Dim f99102()() As String = LinesOf(strLines, "99102")
         Assert.Equal(2, f99102.Length)
         Assert.Equal({"135", "-15000", "500"}, {f99102(0)(5), f99102(0)(7), f99102(0)(13)})
         Assert.Equal({"135", "20000", "500"}, {f99102(1)(5), f99102(1)(7), f99102(1)(13)})
-        Assert.Equal({"135", "-7000", "500"}, {LinesOf(strLines, "U99103")(0)(5), LinesOf(strLines, "U99103")(0)(7), LinesOf(strLines, "U99103")(0)(13)})
-        Assert.Equal({"510", "5000", "500", "300", "5500"}, {LinesOf(strLines, "S99104")(0)(5), LinesOf(strLines, "S99104")(0)(7), LinesOf(strLines, "S99104")(0)(8), LinesOf(strLines, "S99104")(0)(13), LinesOf(strLines, "S99104")(0)(15)})
-        Assert.Equal({"300", "5500", "111"}, {LinesOf(strLines, "P99105")(0)(5), LinesOf(strLines, "P99105")(0)(7), LinesOf(strLines, "P99105")(0)(13)})
+        Assert.Equal({"135", "-7000", "500"}, {LinesOf(strLines, "99103")(0)(5), LinesOf(strLines, "99103")(0)(7), LinesOf(strLines, "99103")(0)(13)})
+        Assert.Equal({"510", "5000", "500", "300", "5500"}, {LinesOf(strLines, "99104")(0)(5), LinesOf(strLines, "99104")(0)(7), LinesOf(strLines, "99104")(0)(8), LinesOf(strLines, "99104")(0)(13), LinesOf(strLines, "99104")(0)(15)})
+        Assert.Equal({"300", "5500", "111"}, {LinesOf(strLines, "99105")(0)(5), LinesOf(strLines, "99105")(0)(7), LinesOf(strLines, "99105")(0)(13)})
         Assert.Equal(6, strLines.Length)
 
         For Each strTbl As String In {"D11_URI_HD", "DR11_URI_HD_LOG", "D31_SIR_HD", "D81_SHA_HD"}
@@ -109,10 +109,10 @@ Public Class SiwakeTests
     Public Sub SiwakeProc_TekiyouFollowsTheSetting()
         InsertUri(99111, 1000, 0)
         g_nUriTekiyou = genmTekiyou.TekiNm
-        Assert.Equal("摘要1摘要2", LinesOf(RunSiwake(), "U99111")(0)(20))
+        Assert.Equal("摘要1摘要2", LinesOf(RunSiwake(), "99111")(0)(20))
         DbFixture.Exec("UPDATE D11_URI_HD SET TENSO_FL = 0 WHERE KAISYA_CD = '0001' AND DATA_NO = 99111")
         g_nUriTekiyou = genmTekiyou.DataNo
-        Assert.Equal("ZT01 21 U99111(99111)", LinesOf(RunSiwake("2026/07/01 09:10:00"), "U99111")(0)(20))
+        Assert.Equal("ZT01 21  99111(99111)", LinesOf(RunSiwake("2026/07/01 09:10:00"), "99111")(0)(20))
     End Sub
 
     'C82 更新: 読んだ後に他で更新された行は -100（中断）になり、同じ更新の追加分も取り消される
