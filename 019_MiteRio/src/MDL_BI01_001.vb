@@ -26,7 +26,7 @@ Partial Module MDL_BI01_001
         WW_Ret = (PI_Kin - PI_Genka) / PI_Kin
         ' Truncate the fraction to two decimals, so sales 300 and cost 200 give 0.3333... and then
         ' 0.33. The result is a fraction, not a percent.
-        WW_Ret = CDec(Com07.COM07_RoundDecimal(WW_Ret, 2, Com07.Com07_RoundKbn.Down))
+        WW_Ret = CDec(Com07.COM07_RoundDecimal(WW_Ret, 2, Com07.Com07_RoundKbn.Down, False))
 
         CalcArariRitu = WW_Ret
     End Function
