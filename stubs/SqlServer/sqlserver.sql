@@ -9,12 +9,38 @@
 CREATE OR REPLACE FUNCTION isnull(anycompatible, anycompatible) RETURNS anycompatible
     LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, $2)';
 
+-- ISNULL(number, '') is the number's type on SQL Server: '' converts to 0
+CREATE OR REPLACE FUNCTION isnull(integer, text) RETURNS integer
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, coalesce(nullif(trim($2), ''''), ''0'')::integer)';
+CREATE OR REPLACE FUNCTION isnull(numeric, text) RETURNS numeric
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, coalesce(nullif(trim($2), ''''), ''0'')::numeric)';
+-- (and text beside them, so that ISNULL('x', '') still finds one function)
+CREATE OR REPLACE FUNCTION isnull(text, text) RETURNS text
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, $2)';
+
+-- RTRIM(number): SQL Server converts the number to text, which the statements use again as a
+-- number (RTRIM(n) <> 0, ISNULL(RTRIM(n), 0)); the number itself stands for that text here
+CREATE OR REPLACE FUNCTION rtrim(numeric) RETURNS numeric
+    LANGUAGE sql IMMUTABLE AS 'SELECT $1';
+
 -- string + string (NULL + 'x' is NULL, as with CONCAT_NULL_YIELDS_NULL ON)
 DO $$
 BEGIN
     IF NOT EXISTS (SELECT 1 FROM pg_operator
                    WHERE oprname = '+' AND oprleft = 'text'::regtype AND oprright = 'text'::regtype) THEN
         CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = textcat);
+    END IF;
+END
+$$;
+
+-- text = int: SQL Server converts the text to the number (TOKSK_BNR_KBN = 1 on a varchar column)
+CREATE OR REPLACE FUNCTION text_eq_int(text, integer) RETURNS boolean
+    LANGUAGE sql IMMUTABLE AS 'SELECT $1::numeric = $2';
+DO $$
+BEGIN
+    IF NOT EXISTS (SELECT 1 FROM pg_operator
+                   WHERE oprname = '=' AND oprleft = 'text'::regtype AND oprright = 'integer'::regtype) THEN
+        CREATE OPERATOR = (LEFTARG = text, RIGHTARG = integer, FUNCTION = text_eq_int);
     END IF;
 END
 $$;
