@@ -50,6 +50,8 @@ Partial Module MDL_BI01_001
 
         Try
             PO_ErrMsg = ""
+            ' 画面を開かないので、回収予定の作成が使う回収方法マスタのクラスをここで作る
+            m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
 
             'チェック
             '--売上
