@@ -438,7 +438,7 @@ Public Class FRM_BI01_001
 
             ' Ranges are compared as text, so both ends must share the same fixed-width date
             ' format. A range with either end empty is not checked.
-            If txtDenYmdFr.Text.Trim <> "" And txtDenYmdTo.Text.Trim <> "" And m_joken.chkUri = True Then
+            If txtDenYmdFr.Text.Trim <> "" And txtDenYmdTo.Text.Trim <> "" And chkUri.Checked = True Then
                 If txtDenYmdFr.Text > txtDenYmdTo.Text Then
                     Me.ActiveControl = txtDenYmdTo
                     PO_ErrMsg = "売上日/納期の範囲指定が不正です"
@@ -446,7 +446,7 @@ Public Class FRM_BI01_001
                 End If
             End If
 
-            If txtKaiYmdFr.Text.Trim <> "" And txtKaiYmdTo.Text.Trim <> "" And m_joken.chkKai = True Then
+            If txtKaiYmdFr.Text.Trim <> "" And txtKaiYmdTo.Text.Trim <> "" And chkKai.Checked = True Then
                 If txtKaiYmdFr.Text > txtKaiYmdTo.Text Then
                     Me.ActiveControl = txtKaiYmdTo
                     PO_ErrMsg = "回収/支払予定日の範囲指定が不正です"
@@ -454,7 +454,7 @@ Public Class FRM_BI01_001
                 End If
             End If
 
-            If txtZaiYmdFr.Text.Trim <> "" And txtZaiYmdTo.Text.Trim <> "" And m_joken.chkZai = True Then
+            If txtZaiYmdFr.Text.Trim <> "" And txtZaiYmdTo.Text.Trim <> "" And chkZai.Checked = True Then
                 If txtZaiYmdFr.Text > txtZaiYmdTo.Text Then
                     Me.ActiveControl = txtZaiYmdTo
                     PO_ErrMsg = "在庫期間の範囲指定が不正です"
@@ -601,6 +601,7 @@ Public Class FRM_BI01_001
     Protected Overrides Sub SubF10Syori()
 
         Dim strMsg As String = ""
+        Dim strMsg0 As String = ""      '集計結果０件のメッセージ（完了後に表示）
         Dim strSQL As String = ""
         Dim intRes As Integer
         Dim intMaxCnt As Integer = 0
@@ -697,15 +698,15 @@ Public Class FRM_BI01_001
                 End If
 
                 ' An empty result does not stop output; the file is still written. The message
-                ' stays in strMsg and is shown from Finally after the completion box. A later
-                ' empty set replaces an earlier message.
+                ' is kept in strMsg0 (WriteExportFile clears strMsg) and is shown from Finally
+                ' after the completion box. A later empty set replaces an earlier message.
                 If m_ds.Tables(0).Rows.Count = 0 Then
                     If intOutPut1 = 0 Then
-                        strMsg = "売上粗利分析用の集計結果は０件でした。"
+                        strMsg0 = "売上粗利分析用の集計結果は０件でした。"
                     ElseIf intOutPut1 = 1 Then
-                        strMsg = "回収支払予定確認用の集計結果は０件でした。"
+                        strMsg0 = "回収支払予定確認用の集計結果は０件でした。"
                     ElseIf intOutPut1 = 2 Then
-                        strMsg = "在庫分析用の集計結果は０件でした。"
+                        strMsg0 = "在庫分析用の集計結果は０件でした。"
                     End If
                 End If
 
@@ -721,6 +722,7 @@ NextOutPut1:
 
 
             MessageBox.Show("出力しました", "BIデータエクスポート", MessageBoxButtons.OK)
+            strMsg = strMsg0
             Me.Enabled = True
             Me.Cursor = Cursors.Default
 

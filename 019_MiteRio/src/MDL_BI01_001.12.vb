@@ -48,10 +48,9 @@ Partial Module MDL_BI01_001
             cysSQL.Length = 0
             cysSQL.AppendLine("UPDATE WBI01_ZAIKO_1 SET")
 
-            ' PI_Kbn must be one of the six values below, or the SET clause gets no column. Each
-            ' call assigns rather than adds, so PRD_SEIHIN and NYUUKO both write NYU_SUR, and
-            ' PRD_BUZAI and SYUKKO both write SYU_SUR. The later call replaces the value for items
-            ' that both calls match.
+            ' PI_Kbn must be one of the six values below, or the SET clause gets no column.
+            ' PRD_SEIHIN and NYUUKO both go to NYU_SUR, and PRD_BUZAI and SYUKKO both go to
+            ' SYU_SUR: the later call (NYUUKO, SYUKKO) adds to what the earlier one set.
             Select Case PI_Kbn
                 Case "SIR"
                     ' gunyTANA_SUR_KBN selects the JUR sum or the SUR sum. Both sums are always
@@ -85,16 +84,16 @@ Partial Module MDL_BI01_001
 
                 Case "NYUUKO"
                     If gunyTANA_SUR_KBN = FKDef.genmTanaSurKbn.Jur Then
-                        cysSQL.AppendLine(" NYU_SUR = R1.SUM_JUR ")
+                        cysSQL.AppendLine(" NYU_SUR = NYU_SUR + R1.SUM_JUR ")
                     Else
-                        cysSQL.AppendLine(" NYU_SUR = R1.SUM_SUR ")
+                        cysSQL.AppendLine(" NYU_SUR = NYU_SUR + R1.SUM_SUR ")
                     End If
 
                 Case "SYUKKO"
                     If gunyTANA_SUR_KBN = FKDef.genmTanaSurKbn.Jur Then
-                        cysSQL.AppendLine(" SYU_SUR = (R1.SUM_JUR * -1) ")
+                        cysSQL.AppendLine(" SYU_SUR = SYU_SUR + (R1.SUM_JUR * -1) ")
                     Else
-                        cysSQL.AppendLine(" SYU_SUR = (R1.SUM_SUR * -1) ")
+                        cysSQL.AppendLine(" SYU_SUR = SYU_SUR + (R1.SUM_SUR * -1) ")
                     End If
 
             End Select

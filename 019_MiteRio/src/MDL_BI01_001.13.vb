@@ -311,11 +311,11 @@ Partial Module MDL_BI01_001
                     ' in the SQL is replaced here by KON_ZAN_KIN / KON_ZAN_SUR. For example, 1000
                     ' / 3 gives 333.333... before rounding to gKetaTANKA_SYOSU_DISP places.
                     If Not IsDBNull(.Rows(intRow).Item("KON_ZAN_SUR")) AndAlso CDec(.Rows(intRow).Item("KON_ZAN_SUR")) <> 0 AndAlso CStr(.Rows(intRow).Item("TANA_HOU_NM")) = "倉庫移動平均" Then
-                        ' The text of KNG_HSU_FL is matched against the text of genmKngHsuFl.Up
+                        ' The text of KNG_HSU_FL is matched against the number of genmKngHsuFl.Up
                         ' and UpDown. Any other value, DBNull included, falls through to Down.
-                        If .Rows(intRow).Item("KNG_HSU_FL").ToString = genmKngHsuFl.Up.ToString Then
+                        If .Rows(intRow).Item("KNG_HSU_FL").ToString = CInt(genmKngHsuFl.Up).ToString Then
                             .Rows(intRow).Item("TANKA") = COM07_RoundDecimal(CDec(.Rows(intRow).Item("KON_ZAN_KIN")) / CDec(.Rows(intRow).Item("KON_ZAN_SUR")), gKetaTANKA_SYOSU_DISP, Com07_RoundKbn.Up, False) '-- 20150622 再修正
-                        ElseIf .Rows(intRow).Item("KNG_HSU_FL").ToString = genmKngHsuFl.UpDown.ToString Then
+                        ElseIf .Rows(intRow).Item("KNG_HSU_FL").ToString = CInt(genmKngHsuFl.UpDown).ToString Then
                             .Rows(intRow).Item("TANKA") = COM07_RoundDecimal(CDec(.Rows(intRow).Item("KON_ZAN_KIN")) / CDec(.Rows(intRow).Item("KON_ZAN_SUR")), gKetaTANKA_SYOSU_DISP, Com07_RoundKbn.UpDown, False) '-- 20150622 再修正
                         Else
                             .Rows(intRow).Item("TANKA") = COM07_RoundDecimal(CDec(.Rows(intRow).Item("KON_ZAN_KIN")) / CDec(.Rows(intRow).Item("KON_ZAN_SUR")), gKetaTANKA_SYOSU_DISP, Com07_RoundKbn.Down, False) '-- 20150622 再修正

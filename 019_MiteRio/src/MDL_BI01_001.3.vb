@@ -318,6 +318,9 @@ Partial Module MDL_BI01_001
                 Exit Try
             End If
 
+            '倉庫移動平均の在庫単価（SQLでは0）を残高金額÷残高数量にする
+            Call chkZai_EditData_Tanka()
+
             ' Progress and cancellation are handled only in interactive mode. In batch mode no
             ' form is touched.
             If Not m_IsBatch Then

@@ -385,7 +385,7 @@ Partial Module MDL_BI01_001
                             wSb.Append("" & CDec(Com07.COM07_RoundDecimal(CDec(.Rows(index)("KAISYU_KIN")) / 1000, 0, Com07.Com07_RoundKbn.UpDown, False)) & ",")
 
                             '支払予定額 千円単位表示　整数止まり　四捨五入
-                            wSb.Append("" & CDec(Com07.COM07_RoundDecimal(CDec(.Rows(index)("SIHA_KIN")) / 1000, 0, Com07.Com07_RoundKbn.UpDown, False)) & ",")
+                            wSb.Append("" & CDec(Com07.COM07_RoundDecimal(CDec(.Rows(index)("SIHA_KIN")) / 1000, 0, Com07.Com07_RoundKbn.UpDown, False)) & "")
 
                             Sw.WriteLine(wSb)
                             'プログレスアップ
@@ -547,7 +547,7 @@ Partial Module MDL_BI01_001
                             wSb.Append("" & CDec(.Rows(index)("NEN_YSN_ARARI")) & ",")
 
                             '91:売上数量 
-                            wSb.Append("" & CDec(.Rows(index)("SUR")) & ",")
+                            wSb.Append("" & CDec(.Rows(index)("SUR")) & "")
 
                             Sw.WriteLine(wSb)
                             'プログレスアップ
