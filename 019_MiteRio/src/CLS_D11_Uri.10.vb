@@ -105,6 +105,7 @@ Partial Public Class CLS_D11_Uri
             SQL.AppendLine(" TRK_YMD, ") '登録日時
             SQL.AppendLine(" MNT_YMD, ") '更新日時
             SQL.AppendLine(" CHG_YMD, ") '変更日時
+            SQL.AppendLine(" APPROVAL_FL, APPROVER_CD, IMPORT_FL, KYK_DATA_NO, KYK_NO, KYK_URI_TYPE_FL, KYK_MEI_SEQ, ") '承認・取込・契約（値は @p0～@p6）
             SQL.AppendLine(" INPMAN, ") '入力担当者
             SQL.AppendLine(" CNTER ") 'カウンタ
             ' The value list below must stay in the same order and count as the column list above.
@@ -224,6 +225,7 @@ Partial Public Class CLS_D11_Uri
             SQL.AppendLine(" '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ") '登録日時 
             SQL.AppendLine(" '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ") '更新日時 
             SQL.AppendLine(" '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ") '変更日時 
+            SQL.AppendLine(" @p0, @p1, @p2, @p3, @p4, @p5, @p6, ") '承認・取込・契約
             SQL.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.INPMAN, False) & "', ") '入力担当者
             ' A new header always starts with counter 0; each later update adds one.
             SQL.AppendLine(" " & 0 & " ") 'カウンタ
@@ -231,7 +233,9 @@ Partial Public Class CLS_D11_Uri
 
             ' The insert passes 0 and reads no row count; only the returned status decides the
             ' outcome.
-            sRet = m_Com01.RunSql(SQL.ToString, 0)
+            With PI_HdStruct
+                sRet = m_Com01.RunSql(SQL.ToString, 0, CInt(.APPROVAL_FL), If(.APPROVER_CD, ""), .IMPORT_FL, .KYK_DATA_NO, If(.KYK_NO, ""), CInt(.KYK_URI_TYPE_FL), .KYK_MEI_SEQ)
+            End With
             Select Case sRet
                 Case Com01Def.Com01Err.Ok
                 ' A duplicate primary key reported by RunSql is shown with the DATA_NO that was

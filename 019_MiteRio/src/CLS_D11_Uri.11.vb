@@ -72,6 +72,7 @@ Partial Public Class CLS_D11_Uri
             strSQL &= " TRK_YMD, "
             strSQL &= " MNT_YMD, "
             strSQL &= " CHG_YMD, "
+            strSQL &= " KYK_DATA_NO, KYK_NO, KYK_URI_TYPE_FL, KYK_MEI_SEQ, "    '契約（値は @p0～@p3）
             strSQL &= " INPMAN, "
             strSQL &= " CNTER "
             ' VALUES are matched to the column list above by position only, so any column added,
@@ -133,6 +134,7 @@ Partial Public Class CLS_D11_Uri
             strSQL &= " '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', "
             strSQL &= " '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', "
             strSQL &= " '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', "
+            strSQL &= " @p0, @p1, @p2, @p3, "
             strSQL &= " '" & Com06.Com06_ForSql(PI_BdStruct.INPMAN, False) & "', "
             ' CNTER starts at 0 and goes up by one on every update of this row.
             strSQL &= " " & 0 & " "
@@ -143,7 +145,7 @@ Partial Public Class CLS_D11_Uri
             '-----------------------------------------------------
             Dim com01Err As Com01Def.Com01Err
             Dim WK_CNT As Integer
-            com01Err = m_Com01.RunSql(strSQL, WK_CNT)
+            com01Err = m_Com01.RunSql(strSQL, WK_CNT, PI_BdStruct.KYK_DATA_NO, If(PI_BdStruct.KYK_NO, ""), CInt(PI_BdStruct.KYK_URI_TYPE_FL), PI_BdStruct.KYK_MEI_SEQ)
             Select Case com01Err
                 Case Com01Def.Com01Err.Ok
                     ' 何もしない

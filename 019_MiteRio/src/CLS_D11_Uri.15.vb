@@ -242,9 +242,17 @@ Partial Public Class CLS_D11_Uri
         Public GenTnk_Standard As Decimal
         Public GenTnk_LastSir As Decimal
         Public GenTnk_SoukoAvg As Decimal
+        Public KYK_DATA_NO As Integer                       '契約データNo（契約から作った売上）
+        Public KYK_NO As String                             '契約No
+        Public KYK_URI_TYPE_FL As FKDef.genmKykUriTypeFl    '契約売上区分
+        Public KYK_MEI_SEQ As Integer                       '契約明細SEQ
 
         Public Sub Initialize()
             DelChk = False
+            KYK_DATA_NO = 0
+            KYK_NO = ""
+            KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri
+            KYK_MEI_SEQ = 0
             MEI_SEQ = 0
             LINE_NO = 0
             DENKU_CD = ""
@@ -417,8 +425,22 @@ Partial Public Class CLS_D11_Uri
         Public AutoMake_KaisyuYoteiData As CLS_D11_Uri.enmAutoMakeKaisyuYotei
         Public GokeiKin_for_KaisyuYoteiData As Decimal
         Public KaisyuMstRec As CLS_M23_Kaisyu.gtypKaisyu
+        Public APPROVAL_FL As FKDef.genmApprovalFl          '承認フラグ
+        Public APPROVER_CD As String                        '承認者
+        Public IMPORT_FL As Integer                         '取込区分
+        Public KYK_DATA_NO As Integer                       '契約データNo（契約から作った売上）
+        Public KYK_NO As String                             '契約No
+        Public KYK_URI_TYPE_FL As FKDef.genmKykUriTypeFl    '契約売上区分
+        Public KYK_MEI_SEQ As Integer                       '契約明細SEQ
 
         Public Sub Initialize()
+            APPROVAL_FL = FKDef.genmApprovalFl.Save
+            APPROVER_CD = ""
+            IMPORT_FL = 0
+            KYK_DATA_NO = 0
+            KYK_NO = ""
+            KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri
+            KYK_MEI_SEQ = 0
             KAISYA_CD = ""
             DATA_NO = 0
             SETL_YMD = ""

@@ -123,6 +123,13 @@ Partial Public Class CLS_D11_Uri
             PO_HdStruct2.AutoMake_KaisyuYoteiData = PI_HdStruct1.AutoMake_KaisyuYoteiData
             PO_HdStruct2.GokeiKin_for_KaisyuYoteiData = PI_HdStruct1.GokeiKin_for_KaisyuYoteiData
             PO_HdStruct2.KaisyuMstRec = PI_HdStruct1.KaisyuMstRec
+            PO_HdStruct2.APPROVAL_FL = PI_HdStruct1.APPROVAL_FL
+            PO_HdStruct2.APPROVER_CD = PI_HdStruct1.APPROVER_CD
+            PO_HdStruct2.IMPORT_FL = PI_HdStruct1.IMPORT_FL
+            PO_HdStruct2.KYK_DATA_NO = PI_HdStruct1.KYK_DATA_NO
+            PO_HdStruct2.KYK_NO = PI_HdStruct1.KYK_NO
+            PO_HdStruct2.KYK_URI_TYPE_FL = PI_HdStruct1.KYK_URI_TYPE_FL
+            PO_HdStruct2.KYK_MEI_SEQ = PI_HdStruct1.KYK_MEI_SEQ
 
             RtnInt = 0
 

@@ -77,7 +77,14 @@ ALTER TABLE D11_URI_HD
     ADD COLUMN IF NOT EXISTS BUKA_CD             varchar   NOT NULL DEFAULT '',
     ADD COLUMN IF NOT EXISTS TAN_CD              varchar   NOT NULL DEFAULT '',
     ADD COLUMN IF NOT EXISTS TIKU_CD             varchar   NOT NULL DEFAULT '',
-    ADD COLUMN IF NOT EXISTS TUKA_CD             varchar   NOT NULL DEFAULT '';
+    ADD COLUMN IF NOT EXISTS TUKA_CD             varchar   NOT NULL DEFAULT '',
+    -- CLS_D11_Uri.Insert_D11_URI_HD: approval, import and contract of the slips made from contracts
+    ADD COLUMN IF NOT EXISTS APPROVER_CD         varchar   NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS IMPORT_FL           integer   NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_DATA_NO         integer   NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_NO              varchar   NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL     integer   NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_MEI_SEQ         integer   NOT NULL DEFAULT 0;
 
 -- 売上明細
 CREATE TABLE IF NOT EXISTS D12_URI_BD (
@@ -95,7 +102,12 @@ ALTER TABLE D12_URI_BD
     ADD COLUMN IF NOT EXISTS ZEIOFF              numeric   NOT NULL DEFAULT 0,
     ADD COLUMN IF NOT EXISTS ZEI                 numeric   NOT NULL DEFAULT 0,
     ADD COLUMN IF NOT EXISTS GEN_ZEIOFF          numeric   NOT NULL DEFAULT 0,
-    ADD COLUMN IF NOT EXISTS GAI_KIN             numeric   NOT NULL DEFAULT 0;
+    ADD COLUMN IF NOT EXISTS GAI_KIN             numeric   NOT NULL DEFAULT 0,
+    -- CLS_D11_Uri.Insert_D12_URI_BD: the contract line a sales line was made from
+    ADD COLUMN IF NOT EXISTS KYK_DATA_NO         integer   NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_NO              varchar   NOT NULL DEFAULT '',
+    ADD COLUMN IF NOT EXISTS KYK_URI_TYPE_FL     integer   NOT NULL DEFAULT 0,
+    ADD COLUMN IF NOT EXISTS KYK_MEI_SEQ         integer   NOT NULL DEFAULT 0;
 
 -- 発注ヘッダ (menu.sql keys it by DATA_NO; the slips join on HDATA_NO)
 CREATE TABLE IF NOT EXISTS D21_HTU_HD (
