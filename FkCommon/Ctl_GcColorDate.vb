@@ -152,29 +152,8 @@ Public Class Ctl_GcColorDate
         Me.Fields.AddRange("yyyy/MM")
         Me.DisplayFields.Clear()
         Me.DisplayFields.AddRange("yyyy/MM")
-        m_TextFormat = "yyyyMM"
 
     End Sub
-
-#End Region
-
-#Region " テキスト "
-
-    Protected m_TextFormat As String = "yyyyMMdd"
-
-    ''' <summary>
-    ''' 日付のテキスト。区切りのない数字（"yyyyMMdd"、年月書式では "yyyyMM"）で読み書きする。
-    ''' 呼出し元は伝票・マスタの日付列と同じ形として比較・保存する（表示は書式どおり）。
-    ''' </summary>
-    Public Overrides Property Text() As String
-        Get
-            If Not Me.Value.HasValue Then Return ""
-            Return Me.Value.Value.ToString(m_TextFormat, System.Globalization.CultureInfo.InvariantCulture)
-        End Get
-        Set(ByVal Value As String)
-            MyBase.Text = Value
-        End Set
-    End Property
 
 #End Region
 
