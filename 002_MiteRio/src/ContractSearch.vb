@@ -26,9 +26,11 @@ Public Module ContractSearch
             ' earlier call is not emptied.
             m_SansyoInfo.Initialize()
 
-            ' The form is created once and reused. The initial log-data choice is passed only when
-            ' the form is created; later calls do not pass it.
+            ' The form is created once and reused. The initial choices are passed only when
+            ' the form is created; later calls do not pass them.
             If m_SansyoForm Is Nothing Then
+                FrmIni.Default_KykUriTypeFl = PI_InitialCond_KykUriTypeFl
+                FrmIni.Default_KykSumi = PI_InitialCond_KykSumi
                 FrmIni.Default_LogData = PI_InitialCond_LogData
                 m_SansyoForm = New FRM_FK03_KYK(FrmIni)
 
@@ -40,6 +42,8 @@ Public Module ContractSearch
             End If
 
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            '閉じずに隠した参照画面から戻ったら呼出し元を使えるようにする（mono は隠しただけのモーダル画面の呼出し元を使用不可のまま残す）
+            If PI_OwnerForm IsNot Nothing Then PI_OwnerForm.Enabled = True
 
             If m_SansyoInfo.IsSelected Then
                 ' The caller's variable is replaced by the selection list, not filled.
@@ -312,7 +316,7 @@ PROC_EXIT:
                 strSelectSql.AppendLine(" LEFT JOIN D02_MIT_BD AS MB ON")
                 strSelectSql.AppendLine("   KH.MDATA_NO = MB.MDATA_NO AND ")
                 strSelectSql.AppendLine("   KH.MMEI_SEQ = MB.MMEI_SEQ AND ")
-                strSelectSql.AppendLine("   KH.KAISYA_CD = '" & gstrKaiCd & "'")
+                strSelectSql.AppendLine("   MB.KAISYA_CD = '" & gstrKaiCd & "'")
 
                 strSelectSql.AppendLine(" LEFT JOIN M29_TANTO AS TN1 ON ")
                 strSelectSql.AppendLine("   TN1.TAN_CD = KH.TAN_CD AND ")
@@ -693,6 +697,7 @@ PROC_EXIT:
 
     Public Structure gtypFK03KykInitialCond
         Dim Default_KykUriTypeFl As genmFK03KykInitialCond_KykUriTypeFl
+        Dim Default_KykSumi As genmFK03KykInitialCond_KykSumi
         Dim Default_LogData As genmFK03KykInitialCond_LogData
     End Structure
 
