@@ -2,8 +2,9 @@
 --   データ削除 (C30, 022's MDL_C30_001/003): the balances it carries forward (M63 請求先残高,
 --   M64 支払先残高, from the ledgers R11/R12/R14 and R21/R22 and the sales/purchase slips), and
 --   for each slip kind the header, body and log tables it deletes through the work table
---   WC30_DEL_DENPYO, with the columns its SQL reads. Slip tables are declared merge-safe: key
---   columns here (the slip number column the SQL joins on), every other column added.
+--   WC30_DEL_DENPYO, with the columns its SQL reads (the slip logs that other parts' schema declares
+--   are left to it). Slip tables are declared merge-safe: key columns here (the slip number column
+--   the SQL joins on), every other column added.
 --   Loaded by db/setup.sh; safe to load again.
 -- ==========================================================================================
 
@@ -167,11 +168,17 @@ CREATE TABLE IF NOT EXISTS D02_MIT_BD (
 );
 CREATE TABLE IF NOT EXISTS DR01_MIT_HD_LOG (
     KAISYA_CD       varchar     NOT NULL,
-    MDATA_NO        integer     NOT NULL
+    MDATA_NO        integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, MDATA_NO, MNT_YMD, LOG_FL)
 );
 CREATE TABLE IF NOT EXISTS DR02_MIT_BD_LOG (
     KAISYA_CD       varchar     NOT NULL,
-    MDATA_NO        integer     NOT NULL
+    MDATA_NO        integer     NOT NULL,
+    MMEI_SEQ        integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, MDATA_NO, MMEI_SEQ, MNT_YMD)
 );
 
 -- 受注（売上締済みで全行出荷済みのものを削除）
@@ -191,14 +198,6 @@ CREATE TABLE IF NOT EXISTS D07_JYU_BD (
 ALTER TABLE D07_JYU_BD ADD COLUMN IF NOT EXISTS LINE_NO integer NOT NULL DEFAULT 0;
 ALTER TABLE D07_JYU_BD ADD COLUMN IF NOT EXISTS SYUKKA_FL integer NOT NULL DEFAULT 0;
 CREATE TABLE IF NOT EXISTS D08_JYU_SYUKKA (
-    KAISYA_CD       varchar     NOT NULL,
-    JDATA_NO        integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR06_JYU_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    JDATA_NO        integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR07_JYU_BD_LOG (
     KAISYA_CD       varchar     NOT NULL,
     JDATA_NO        integer     NOT NULL
 );
@@ -227,14 +226,6 @@ CREATE TABLE IF NOT EXISTS D12_URI_BD (
 );
 ALTER TABLE D12_URI_BD ADD COLUMN IF NOT EXISTS ZEIOFF numeric NOT NULL DEFAULT 0;
 ALTER TABLE D12_URI_BD ADD COLUMN IF NOT EXISTS IKKATUZEI numeric NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS DR11_URI_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR12_URI_BD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
 
 -- 売上消込
 CREATE TABLE IF NOT EXISTS D16_URI_KESI (
@@ -266,14 +257,6 @@ CREATE TABLE IF NOT EXISTS D23_HTU_NYUUKA (
     KAISYA_CD       varchar     NOT NULL,
     HDATA_NO        integer     NOT NULL
 );
-CREATE TABLE IF NOT EXISTS DR21_HTU_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    HDATA_NO        integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR22_HTU_BD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    HDATA_NO        integer     NOT NULL
-);
 
 -- 仕入
 CREATE TABLE IF NOT EXISTS D31_SIR_HD (
@@ -298,14 +281,6 @@ ALTER TABLE D32_SIR_BD ADD COLUMN IF NOT EXISTS DENKU_CD varchar NOT NULL DEFAUL
 ALTER TABLE D32_SIR_BD ADD COLUMN IF NOT EXISTS ZEIOFF numeric NOT NULL DEFAULT 0;
 ALTER TABLE D32_SIR_BD ADD COLUMN IF NOT EXISTS ZEI numeric NOT NULL DEFAULT 0;
 ALTER TABLE D32_SIR_BD ADD COLUMN IF NOT EXISTS IKKATUZEI numeric NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS DR31_SIR_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR32_SIR_BD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
 
 -- 仕入消込
 CREATE TABLE IF NOT EXISTS D36_SIR_KESI (
@@ -332,11 +307,17 @@ CREATE TABLE IF NOT EXISTS D42_NYUSYU_BD (
 );
 CREATE TABLE IF NOT EXISTS DR41_NYUSYU_HD_LOG (
     KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
+    DATA_NO         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MNT_YMD, LOG_FL)
 );
 CREATE TABLE IF NOT EXISTS DR42_NYUSYU_BD_LOG (
     KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ, MNT_YMD)
 );
 
 -- 契約
@@ -355,14 +336,6 @@ CREATE TABLE IF NOT EXISTS D46_KYK_BD (
     DATA_NO         integer     NOT NULL,
     MEI_SEQ         integer     NOT NULL,
     PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
-);
-CREATE TABLE IF NOT EXISTS DR45_KYK_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR46_KYK_BD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
 );
 
 -- 生産（状態 0 伝票日付・1 開始日・2 終了日で判定）
@@ -383,11 +356,17 @@ CREATE TABLE IF NOT EXISTS D62_PRD_BD (
 );
 CREATE TABLE IF NOT EXISTS DR61_PRD_HD_LOG (
     KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
+    DATA_NO         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    LOG_FL          integer     NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MNT_YMD, LOG_FL)
 );
 CREATE TABLE IF NOT EXISTS DR62_PRD_BD_LOG (
     KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
+    DATA_NO         integer     NOT NULL,
+    MEI_SEQ         integer     NOT NULL,
+    MNT_YMD         timestamp   NOT NULL,
+    PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ, MNT_YMD)
 );
 
 -- 入金
@@ -405,14 +384,6 @@ CREATE TABLE IF NOT EXISTS D72_NYUKN_BD (
     MEI_SEQ         integer     NOT NULL,
     PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
 );
-CREATE TABLE IF NOT EXISTS DR71_NYUKN_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR72_NYUKN_BD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
 
 -- 支払
 CREATE TABLE IF NOT EXISTS D81_SHA_HD (
@@ -428,12 +399,4 @@ CREATE TABLE IF NOT EXISTS D82_SHA_BD (
     DATA_NO         integer     NOT NULL,
     MEI_SEQ         integer     NOT NULL,
     PRIMARY KEY (KAISYA_CD, DATA_NO, MEI_SEQ)
-);
-CREATE TABLE IF NOT EXISTS DR81_SHA_HD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
-);
-CREATE TABLE IF NOT EXISTS DR82_SHA_BD_LOG (
-    KAISYA_CD       varchar     NOT NULL,
-    DATA_NO         integer     NOT NULL
 );
