@@ -707,7 +707,7 @@ ExitPath:
                         PO_ErrMsg = "他の端末または他の処理により削除されています（得意先コード= " & seqSkCd & "）"
                         GoTo ExitPath
                     Case Else
-                        PO_ErrMsg = "見積受注データのロックに失敗しました（得意先コード= " & seqSkCd & "）"
+                        PO_ErrMsg = "得意先データのロックに失敗しました（得意先コード= " & seqSkCd & "）"
                         GoTo ExitPath
                 End Select
                 ' Lock_ds serves only to obtain the status; its rows are never read.
@@ -779,7 +779,7 @@ ExitPath:
                         PO_ErrMsg = "他の端末または他の処理により削除されています（得意先コード= " & seqSkCd & "）"
                         GoTo ExitPath
                     Case Else
-                        PO_ErrMsg = "見積受注データのロックに失敗しました（得意先コード= " & seqSkCd & "）"
+                        PO_ErrMsg = "得意先データのロックに失敗しました（得意先コード= " & seqSkCd & "）"
                         GoTo ExitPath
                 End Select
                 Lock_ds.Dispose()

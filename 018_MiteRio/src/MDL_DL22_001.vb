@@ -452,7 +452,7 @@ Module MDL_DL22_001
             ' A currency missing from M65_TUKA gives 0 digits rather than NULL.
             SQLtxt.AppendLine(" IsNull(TU.TANKA_KETA, 0) AS TANKA_KETA, ")
             SQLtxt.AppendLine(" IsNull(TU.KIN_KETA, 0) AS KIN_KETA, ")
-            SQLtxt.AppendLine(" IsNull(TU.KIN_KETA, 0) AS TUKA_KIGO ")
+            SQLtxt.AppendLine(" IsNull(TU.TUKA_KIGO, '') AS TUKA_KIGO ")
 
             SQLtxt.AppendLine("FROM ")
             SQLtxt.AppendLine(" D21_HTU_HD AS H ")

@@ -369,7 +369,7 @@ Partial Public Module FK01
                                          Optional ByVal PI_HyojiOk As Boolean = True, _
                                          Optional ByVal PI_Bikou1 As String = "", _
                                          Optional ByVal PI_Bikou2 As String = "", _
-                                         Optional ByVal PI_Bikou3 As String = "") As Integer
+                                         Optional ByVal PI_Bikou3 As String = "", Optional ByVal PI_Yobi As String = "") As Integer
         Dim intFuncStatus As Com01Def.Com01Err
         Dim cobjDs As DataSet = Nothing
         Dim lngCnt As Integer

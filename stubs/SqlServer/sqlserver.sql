@@ -38,3 +38,24 @@ CREATE OR REPLACE FUNCTION power(integer, integer) RETURNS numeric
 -- COLLATE Japanese_CI_AS_KS / Japanese_CI_AI (the statements compare LOWER() values)
 CREATE COLLATION IF NOT EXISTS japanese_ci_as_ks (provider = icu, locale = 'ja-JP');
 CREATE COLLATION IF NOT EXISTS japanese_ci_ai (provider = icu, locale = 'ja-JP');
+
+-- ISNULL(int/numeric, '') : SQL Server converts the replacement to the first argument's type ('' is 0);
+-- ISNULL('a', 'b') keeps resolving to text beside these
+CREATE OR REPLACE FUNCTION isnull(integer, text) RETURNS integer
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, coalesce(nullif(trim($2), ''''), ''0'')::integer)';
+CREATE OR REPLACE FUNCTION isnull(numeric, text) RETURNS numeric
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, coalesce(nullif(trim($2), ''''), ''0'')::numeric)';
+CREATE OR REPLACE FUNCTION isnull(text, text) RETURNS text
+    LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, $2)';
+
+-- varchar <> int (B.DENKU_CD <> 091): SQL Server compares the string converted to int
+CREATE OR REPLACE FUNCTION tsql_ne_text_int(text, integer) RETURNS boolean
+    LANGUAGE sql IMMUTABLE AS 'SELECT $1::integer <> $2';
+DO $$
+BEGIN
+    IF NOT EXISTS (SELECT 1 FROM pg_operator
+                   WHERE oprname = '<>' AND oprleft = 'text'::regtype AND oprright = 'integer'::regtype) THEN
+        CREATE OPERATOR <> (LEFTARG = text, RIGHTARG = integer, FUNCTION = tsql_ne_text_int);
+    END IF;
+END
+$$;
