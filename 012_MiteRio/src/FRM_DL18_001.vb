@@ -106,11 +106,11 @@ Public Class FRM_DL18_001
             Me.ActiveControl = txtSimeYmd
             Exit Sub
         End If
-        gusrFK26_Joken.Initialize()
-        gusrFK26_Joken.PgId = "DL18"
-        gusrFK26_Joken.SimeYmd = txtSimeYmd.Text.Trim
-        gusrFK26_Joken.SeqskCdFr = txtSeqskCdFr.Text.Trim
-        gusrFK26_Joken.SeqskCdTo = txtSeqskCdTo.Text.Trim
+        MDL_FK26_SEIQ.gusrFK26_Joken.Initialize()
+        MDL_FK26_SEIQ.gusrFK26_Joken.PgId = "DL18"
+        MDL_FK26_SEIQ.gusrFK26_Joken.SimeYmd = txtSimeYmd.Text.Trim
+        MDL_FK26_SEIQ.gusrFK26_Joken.SeqskCdFr = txtSeqskCdFr.Text.Trim
+        MDL_FK26_SEIQ.gusrFK26_Joken.SeqskCdTo = txtSeqskCdTo.Text.Trim
         If FK26_GetData_Seqsk(strMsg) < 0 Then
             MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
@@ -139,7 +139,7 @@ Public Class FRM_DL18_001
         Dim strMsg As String = ""
         If Not SetPrintOn() Then Exit Sub
         SetJoken()
-        gusrFK26_Joken.SimeYmd = m_Joken.SimeYmd
+        MDL_FK26_SEIQ.gusrFK26_Joken.SimeYmd = m_Joken.SimeYmd
         m_frmSyori = New FRM_COM09_001(Me, True, "請求データの読込")
         Try
             Me.Enabled = False

@@ -409,7 +409,7 @@ ExitPath:
             strSQL.AppendLine(" H.KEIJO_FL = 1 AND ")
             ' The closing date is taken from gusrFK26_Joken.SimeYmd, not from m_Joken.SimeYmd, and
             ' is passed through Com06_DDto99 before the comparison.
-            strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
+            strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(MDL_FK26_SEIQ.gusrFK26_Joken.SimeYmd) & "' AND ")
             If m_Joken.injiTekiyo = True Then
                 ' DN is a LEFT JOIN, but testing DN.GENKAKE_FL turns it into a filter: lines whose
                 ' DENKU_CD has no C06_DENKU row are dropped. With injiTekiyo, lines with DENKU_CD
@@ -561,7 +561,7 @@ ExitPath:
                 End If
                 strSQL.AppendLine(" H.KYK_YMD <> '' AND ")
                 strSQL.AppendLine(" H.KYK_URI_TYPE_FL = 1 AND ")
-                strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
+                strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(MDL_FK26_SEIQ.gusrFK26_Joken.SimeYmd) & "' AND ")
                 If kaiIn <> 0 Then
                     strSQL.AppendLine(" H.TAX_PROC_FL = '1' AND ")
                 End If
@@ -643,7 +643,7 @@ ExitPath:
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '' AND ")
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '9' AND ")
             End If
-            strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
+            strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(MDL_FK26_SEIQ.gusrFK26_Joken.SimeYmd) & "' AND ")
             ' As in the sales query, testing the left-joined DN drops payment lines whose DENKU_CD
             ' has no C06_DENKU row or whose GENKAKE_FL is not 1.
             strSQL.AppendLine(" DN.GENKAKE_FL = 1 AND ")
