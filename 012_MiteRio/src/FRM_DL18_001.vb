@@ -15,7 +15,7 @@ Public Class FRM_DL18_001
     Private txtSeqskCdFr As New Ctl_GcColorText
     Private txtSeqskCdTo As New Ctl_GcColorText
     Private chkInjiNykMei As New CheckBox With {.Text = "入金明細を印字", .AutoSize = True}
-    Private chkInjiTekiyo As New CheckBox With {.Text = "摘要（現掛区分外）を印字", .AutoSize = True}
+    Private chkInjiTekiyo As New CheckBox With {.Text = "摘要行を印字", .AutoSize = True}
     Private chkWRRenkeiOnly As New CheckBox With {.Text = "WebReport連携先のみ", .AutoSize = True}
     Private spdSeqsk As New FarPoint.Win.Spread.FpSpread
     Private spdMeisai As New FarPoint.Win.Spread.FpSpread
