@@ -14,7 +14,7 @@ Public Class DL22Tests
             DbFixture.Exec("INSERT INTO M65_TUKA (KAISYA_CD, TUKA_CD, TUKA_KIGO, KIN_KETA) VALUES ('0001', 'ZUS', '$', 2)")
             DbFixture.Exec("INSERT INTO D21_HTU_HD (KAISYA_CD, DATA_NO, HDATA_NO, HTU_NO, SIRSK_CD, APPROVAL_FL, HTU_STATE, TUKA_CD) VALUES " &
                            "('0001', 99301, 99301, '1', 'ZT9S1', 4, 2, 'ZUS'), ('0001', 99302, 99302, '2', 'ZT9S2', 4, 2, ''), ('0001', 99303, 99303, '3', 'ZT9S1', 1, 2, 'ZUS')")
-            DbFixture.Exec("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, LINE_NO, DENKU_CD) VALUES ('0001', 99301, 1, '110'), ('0001', 99301, 2, '091'), ('0001', 99302, 1, '110'), ('0001', 99303, 1, '110')")
+            DbFixture.Exec("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, LINE_NO, DENKU_CD) VALUES ('0001', 99301, 1, 1, '110'), ('0001', 99301, 2, 2, '091'), ('0001', 99302, 1, 1, '110'), ('0001', 99303, 1, 1, '110')")
             MDL_DL22_Main.m_Joken.Initialize()
             Assert.Equal(0, MDL_DL22_001.GetData_Denpyo(ds, strMsg))
             Assert.Equal({99301}, MDL_DL22_Main.m_dtDenpyo.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("HDATA_NO"))).ToArray)
