@@ -325,7 +325,7 @@ Public Class RecurringSalesForm
             ResultSpread.Visible = False
 
             'データ取得中の旨を表示する
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"}) '検索中を表示するフォームをオープンする
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -812,7 +812,7 @@ Public Class RecurringSalesForm
             If rt <> 0 Then
                 If rt > 0 Then
                     strErrMsg = "他の端末で 『" & accessHandle & "』 が起動されているため、" & vbNewLine &
-                       "この端末で 『gamenHandle入力』 を起動することはできません。"
+                       "この端末で 『契約入力』 を起動することはできません。"
                 End If
                 Exit Sub
             End If
