@@ -1,4 +1,5 @@
 ''' <summary>LU04 契約明細表 (009): the detail dialog's conditions are kept on OK and come back when it opens again.</summary>
+<Collection("db")>
 Public Class LU04Tests
 
     '詳細設定で入れた条件を m_Joken に持ち、次に開いた詳細設定に戻す（デザイン時の見本の値は出ない）
