@@ -1132,7 +1132,7 @@ Module MDL_LU33_001
     End Function
 
     ''' <summary>
-    ''' Advance-receipt sales sum from R14_URINYUKNMAE. The lower bound is also ST_URZN_YMD, and
+    ''' Advance-receipt sales sum from R14_URINYUKNMAE. The lower bound is ST_MAZN_YMD, the date of the advance balance, and
     ''' only slip kinds with GENKAKE_FL 3 and a nonzero MUKE_FUGO are counted.
     ''' </summary>
     Public Function SubMakeSql_RuiMaeUri(ByVal PI_Kikan As String) As String
@@ -1152,11 +1152,11 @@ Module MDL_LU33_001
         s_Sql.AppendLine(" (TMA.DEN_BNR_CD = '5' OR TMA.DEN_BNR_CD = '9' ) AND ")
 
         If PI_Kikan = "From" Then
-            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_URZN_YMD AND ")
+            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_MAZN_YMD AND ")
             s_Sql.AppendLine("TMA.DEN_YMD < '" & Com06_ForSql(m_Joken.KikanFr, False) & "' AND ")
             s_Sql.AppendLine("TMA.SEQSK_CD = ZAN.SEQSK_CD AND ")
         Else
-            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_URZN_YMD AND ")
+            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_MAZN_YMD AND ")
             s_Sql.AppendLine("TMA.DEN_YMD <= '" & Com06_ForSql(m_Joken.KikanTo, False) & "' AND ")
             s_Sql.AppendLine("TMA.SEQSK_CD = ZAN.SEQSK_CD AND ")
         End If
@@ -1234,11 +1234,11 @@ Module MDL_LU33_001
         s_Sql.AppendLine(" (TMA.DEN_BNR_CD = '6') AND ")
 
         If PI_Kikan = "From" Then
-            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_URZN_YMD AND ")
+            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_MAZN_YMD AND ")
             s_Sql.AppendLine("TMA.DEN_YMD < '" & Com06_ForSql(m_Joken.KikanFr, False) & "' AND ")
             s_Sql.AppendLine("TMA.SEQSK_CD = ZAN.SEQSK_CD AND ")
         Else
-            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_URZN_YMD AND ")
+            s_Sql.AppendLine("TMA.DEN_YMD > ZAN.ST_MAZN_YMD AND ")
             s_Sql.AppendLine("TMA.DEN_YMD <= '" & Com06_ForSql(m_Joken.KikanTo, False) & "' AND ")
             s_Sql.AppendLine("TMA.SEQSK_CD = ZAN.SEQSK_CD AND ")
         End If
