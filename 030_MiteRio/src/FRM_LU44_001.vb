@@ -198,9 +198,6 @@ Public Class FRM_LU44_001
             txtDenYmd_F.Text = strYM & "01"
             txtDenYmd_T.Text = Com06.Com06_99toDD(strYM & "99")
 
-            '各種変数の初期化
-            m_Joken.Initialize()
-
             SubChangeMode(MyMode.Init)
 
             blnInitOK = True
