@@ -423,13 +423,13 @@ Public Class FRM_LU20_001
         Dim txt As String = sender.GetType().Name
 
         Select Case txt
-            Case "Ctl_ColorText"
+            Case "Ctl_GcColorText"
                 If CType(sender, Ctl_GcColorText).DroppedDown = True Then rtn = True
-            Case "Ctl_ColorDate"
+            Case "Ctl_GcColorDate"
                 If CType(sender, Ctl_GcColorDate).DroppedDown = True Then rtn = True
-            Case "Ctl_ColorNum"
+            Case "Ctl_GcColorNum"
                 If CType(sender, Ctl_GcColorNum).DroppedDown = True Then rtn = True
-            Case "Ctl_ColorCombo"
+            Case "Ctl_GcColorCombo"
                 If CType(sender, Ctl_GcColorCombo).DroppedDown = True Then rtn = True
         End Select
 
@@ -1706,7 +1706,7 @@ FinishNoMsg:
                                     .SIME_YMD(1) = nykDenInfo.seqskRec.SIME_YMD1.ToString.PadLeft(2, "0"c)
                                     .KAISYU_CD(1) = nykDenInfo.seqskRec.KAISYU_CD1.Trim()
                                     .SIME_YMD(2) = nykDenInfo.seqskRec.SIME_YMD2.ToString.PadLeft(2, "0"c)
-                                    .KAISYU_CD(2) = nykDenInfo.seqskRec.KAISYU_CD3.Trim()
+                                    .KAISYU_CD(2) = nykDenInfo.seqskRec.KAISYU_CD2.Trim()
                                     .SIME_YMD(3) = nykDenInfo.seqskRec.SIME_YMD3.ToString.PadLeft(2, "0"c)
                                     .KAISYU_CD(3) = nykDenInfo.seqskRec.KAISYU_CD3.Trim()
                                     .KET_MD(0) = nykDenInfo.seqskRec.CHUKET_MD.Trim()

@@ -287,28 +287,28 @@ Module MDL_LU20_001
                 sbSql.AppendLine(" '' AS GRP_CD, ")
                 sbSql.AppendLine(" '' AS GRP_RM, ")
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD1, ")
-                sbSql.AppendLine(" TK.TOKSK_KM AS SEQSK_CD, ")
+                sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD2, ")
             Case TyohyoSyu.SeqskKm_YoteiYmd
                 sbSql.AppendLine(" '' AS GRP_CD, ")
                 sbSql.AppendLine(" '' AS GRP_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD1, ")
-                sbSql.AppendLine(" TK.TOKSK_KM AS SEQSK_CD, ")
+                sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD2, ")
             Case TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
                 sbSql.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ")
                 sbSql.AppendLine(" TN.TAN_RM AS GRP_RM, ")
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD1, ")
-                sbSql.AppendLine(" TK.TOKSK_KM AS SEQSK_CD, ")
+                sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD2, ")
             Case TyohyoSyu.EigTanto_SeqskKm_YoteiYmd
                 sbSql.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ")
                 sbSql.AppendLine(" TN.TAN_RM AS GRP_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD1, ")
-                sbSql.AppendLine(" TK.TOKSK_KM AS SEQSK_CD, ")
+                sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD2, ")
 
@@ -471,52 +471,52 @@ Module MDL_LU20_001
 
             With m_Joken
                 If .YoteiYmdFr <> "" Then
-                    m_JokenSql.Append(" D71.DEN_YMD >= '" & .YoteiYmdFr & "' AND")
+                    sbSql.Append(" D71.DEN_YMD >= '" & .YoteiYmdFr & "' AND")
                 End If
                 If .YoteiYmdTo <> "" Then
-                    m_JokenSql.Append(" D71.DEN_YMD <= '" & .YoteiYmdTo & "' AND")
+                    sbSql.Append(" D71.DEN_YMD <= '" & .YoteiYmdTo & "' AND")
                 End If
                 If .SeqskCdFr <> "" Then
-                    m_JokenSql.Append(" D71.SEQSK_CD >= '" & .SeqskCdFr & "' AND")
+                    sbSql.Append(" D71.SEQSK_CD >= '" & .SeqskCdFr & "' AND")
                 End If
                 If .SeqskCdTo <> "" Then
-                    m_JokenSql.Append(" D71.SEQSK_CD <= '" & .SeqskCdTo & "' AND")
+                    sbSql.Append(" D71.SEQSK_CD <= '" & .SeqskCdTo & "' AND")
                 End If
 
                 '得意先分類コード１
                 If .TokBnrCd1 <> "" Then
-                    m_JokenSql.Append(" M32.TOKSK_BNR_CD1 = '" & .TokBnrCd1 & "' AND")
+                    sbSql.Append(" M32.TOKSK_BNR_CD1 = '" & .TokBnrCd1 & "' AND")
                 End If
 
                 '得意先担当者コード
                 If .TokTanCd <> "" Then
-                    m_JokenSql.Append(" M32.EIG_TNT_CD = '" & .TokTanCd & "' AND")
+                    sbSql.Append(" M32.EIG_TNT_CD = '" & .TokTanCd & "' AND")
                 End If
 
                 '得意先区分１～５
                 If .TokskKbn1 <> "" Then
-                    m_JokenSql.Append(" M32.TOKSK_KBN1 = '" & .TokskKbn1 & "' AND")
+                    sbSql.Append(" M32.TOKSK_KBN1 = '" & .TokskKbn1 & "' AND")
                 End If
                 If .TokskKbn2 <> "" Then
-                    m_JokenSql.Append(" M32.TOKSK_KBN2 = '" & .TokskKbn2 & "' AND")
+                    sbSql.Append(" M32.TOKSK_KBN2 = '" & .TokskKbn2 & "' AND")
                 End If
                 If .TokskKbn3 <> "" Then
-                    m_JokenSql.Append(" M32.TOKSK_KBN3 = '" & .TokskKbn3 & "' AND")
+                    sbSql.Append(" M32.TOKSK_KBN3 = '" & .TokskKbn3 & "' AND")
                 End If
                 If .TokskKbn4 <> "" Then
-                    m_JokenSql.Append(" M32.TOKSK_KBN4 = '" & .TokskKbn4 & "' AND")
+                    sbSql.Append(" M32.TOKSK_KBN4 = '" & .TokskKbn4 & "' AND")
                 End If
                 If .TokskKbn5 <> "" Then
-                    m_JokenSql.Append(" M32.TOKSK_KBN5 = '" & .TokskKbn5 & "' AND")
+                    sbSql.Append(" M32.TOKSK_KBN5 = '" & .TokskKbn5 & "' AND")
                 End If
 
                 '事業所コード
                 If .TokJigyouCd <> "" Then
-                    m_JokenSql.Append(" M32.JIGYOU_CD = '" & .TokJigyouCd & "' AND")
+                    sbSql.Append(" M32.JIGYOU_CD = '" & .TokJigyouCd & "' AND")
                 End If
             End With
 
-            sbSql.AppendLine("D71.KAISYA_CD = '" & gstrKaiCd & "' ")
+            sbSql.AppendLine(" D71.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine(" GROUP BY D71.DEN_YMD, D71.SEQSK_CD, M32.TOKSK_RM ")
 
 

@@ -585,6 +585,8 @@ Public Module FK02
         PO_TokskRec.JIGYOU_CD = CType(PI_dtRow("JIGYOU_CD"), String).Trim
         PO_TokskRec.EIG_TNT_CD = CType(PI_dtRow("EIG_TNT_CD"), String).Trim
         PO_TokskRec.TOKSK_SYUBETU = CType(PI_dtRow("TOKSK_SYUBETU"), String).Trim
+        PO_TokskRec.SIYO_KBN = CType(PI_dtRow("SIYO_KBN"), Integer)
+        PO_TokskRec.SEIQ_KAKUTEI_YMD = CType(PI_dtRow("SEIQ_KAKUTEI_YMD"), String).Trim
 
         '得意先検索の場合
         If PI_Mode = FK02Mode.Toksk Then
@@ -4636,6 +4638,8 @@ Public Module FK02
         Public EIG_TNT_CD As String
 
         Public TOKSK_SYUBETU As String
+        Public SIYO_KBN As Integer                  '使用区分
+        Public SEIQ_KAKUTEI_YMD As String           '請求確定日
 
         Public SEQSK_CD As String
         Public SEQSK_NM1 As String
@@ -4692,6 +4696,8 @@ Public Module FK02
             Me.JIGYOU_CD = ""
             Me.EIG_TNT_CD = ""
             Me.TOKSK_SYUBETU = ""
+            Me.SIYO_KBN = 0
+            Me.SEIQ_KAKUTEI_YMD = ""
 
             Me.SEQSK_CD = ""
             Me.SEQSK_NM1 = ""
