@@ -172,7 +172,8 @@ Module MDL_LU20_002
             sb.AppendLine(" INNER JOIN C06_DENKU AS C06 ON C06.DENKU_CD = R12.DENKU_CD AND C06.KAISYA_CD = R12.KAISYA_CD ")
             sb.AppendLine("WHERE R12.SEQSK_CD = @p0 AND R12.SEIQ_YMD = @p1 AND R12.KAISYA_CD = @p2 ")
 
-            If gcnnMain.ExecuteAdapter(sb.ToString, ds, "", PI_SeqskCd, PI_SimeYmd, gstrKaiCd) <> Com01Def.Com01Err.Ok Then
+            '請求締日は画面の表示形（yyyy/MM/dd）でも受け取る。月末は yyyyMM99 で記録されている
+            If gcnnMain.ExecuteAdapter(sb.ToString, ds, "", PI_SeqskCd, Com06_DDto99(PI_SimeYmd), gstrKaiCd) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "請求データの読み込みに失敗しました。"
                 Exit Try
             End If
