@@ -448,8 +448,9 @@ Partial Public Class FRM_LU54_001
                             GoTo ERR_DISP
                         End If
                     Case radUri.Checked, radSir.Checked
-                        ' Here the trimmed text is compared as it stands, with no padding.
-                        If Me.txtDenNoFr.Text.Trim > Me.txtDenNoTo.Text.Trim Then
+                        ' The digit-only numbers are padded to width 9 like the others, so they
+                        ' compare by numeric size ("9" before "10").
+                        If String.Format("{0, " & 9 & "}", Me.txtDenNoFr.Text.Trim) > String.Format("{0, " & 9 & "}", Me.txtDenNoTo.Text.Trim) Then
                             Me.ActiveControl = Me.txtDenNoTo
                             strMsg = "伝票Noの範囲指定が不正です"
                             GoTo ERR_DISP

@@ -682,9 +682,9 @@ Partial Public Class FRM_LU54_001
         txtDenNoFr.Text = Trim(txtDenNoFr.Text)
 
         'To>Frとなっていたら、To<--Frとする
-        If txtDenNoTo.Text < txtDenNoFr.Text Then
-            ' From is trimmed before the comparison so surrounding spaces do not affect it. The
-            ' comparison is on text: numbers of equal width order as numbers, and an empty To
+        If String.Format("{0, " & 9 & "}", txtDenNoTo.Text.Trim) < String.Format("{0, " & 9 & "}", txtDenNoFr.Text) Then
+            ' From is trimmed before the comparison so surrounding spaces do not affect it. Both
+            ' are padded to width 9, so numbers order by size ("9" before "10"), and an empty To
             ' field is replaced by From.
             txtDenNoTo.Text = txtDenNoFr.Text
         End If

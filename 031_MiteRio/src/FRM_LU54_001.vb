@@ -25,19 +25,19 @@ Partial Public Class FRM_LU54_001
     ''' renamed, change both constants together so the detail program that is launched matches its
     ''' program ID.
     ''' </summary>
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
     Private Const C_HTU_PGID As String = "D21"
-    Private Const C_HTU_EXENAME As String = "SeldaFen_D21.exe"
+    Private Const C_HTU_EXENAME As String = "FkHb_D21.exe"
     Private Const C_SIR_PGID As String = "D31"
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
     Private Const C_NSK_PGID As String = "D41"
-    Private Const C_NSK_EXENAME As String = "SeldaFen_D41.exe"
+    Private Const C_NSK_EXENAME As String = "FkHb_D41.exe"
     Private Const C_KYK_PGID As String = "D45"
-    Private Const C_KYK_EXENAME As String = "SeldaFen_D45.exe"
+    Private Const C_KYK_EXENAME As String = "FkHb_D45.exe"
     Private Const C_PRD_PGID As String = "D61"
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
 
     ' Excel印刷用
     Private Const C_XLS_SHEET_NM_MEI As String = "伝票リレー一覧表"
