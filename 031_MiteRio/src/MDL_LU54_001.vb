@@ -22,34 +22,37 @@ Module MDL_LU54_001
         PI_Prm.Clear()
         PI_Prm.Add(gstrKaiCd)                                   '@p0
 
-        sb.AppendLine("SELECT H.DATA_NO, B.MEI_SEQ, B.LINE_NO, ")
         Select Case m_Joken.Tyohyo
             Case TaisyoSyu.Jyu
                 strDenNo = "H.JYU_NO"
+                sb.AppendLine("SELECT H.DATA_NO, B.JMEI_SEQ AS MEI_SEQ, B.LINE_NO, ")
                 sb.AppendLine(" H.JYU_NO AS DEN_NO, H.DEN_YMD, B.NOUKI_YMD, ISNULL(TK.TOKSK_RM, '') AS TOKSIR_RM, B.HIN_NM1, B.SUR, ")
-                sb.AppendLine(" B.SUR - ISNULL((SELECT SUM(U.SUR) FROM D12_URI_BD AS U WHERE U.KAISYA_CD = B.KAISYA_CD AND U.JDATA_NO = B.DATA_NO AND U.JMEI_SEQ = B.MEI_SEQ), 0) AS ZAN_SUR, ")
-                sb.AppendLine(" B.DATA_NO AS ORD_DATA_NO, B.MEI_SEQ AS ORD_MEI_SEQ, 0 AS PO_DATA_NO, 0 AS PO_MEI_SEQ, 0 AS KYK_DATA_NO ")
-                sb.AppendLine("FROM D06_JYU_HD AS H INNER JOIN D07_JYU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO ")
+                sb.AppendLine(" B.SUR - ISNULL((SELECT SUM(U.SUR) FROM D12_URI_BD AS U WHERE U.KAISYA_CD = B.KAISYA_CD AND U.JDATA_NO = B.JDATA_NO AND U.JMEI_SEQ = B.JMEI_SEQ), 0) AS ZAN_SUR, ")
+                sb.AppendLine(" B.JDATA_NO AS ORD_DATA_NO, B.JMEI_SEQ AS ORD_MEI_SEQ, 0 AS PO_DATA_NO, 0 AS PO_MEI_SEQ, 0 AS KYK_DATA_NO ")
+                sb.AppendLine("FROM D06_JYU_HD AS H INNER JOIN D07_JYU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.JDATA_NO = H.JDATA_NO ")
                 sb.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON TK.KAISYA_CD = H.KAISYA_CD AND TK.TOKSK_CD = H.TOKSK_CD ")
             Case TaisyoSyu.Uri
                 strDenNo = "H.DEN_NO"
+                sb.AppendLine("SELECT H.DATA_NO, B.MEI_SEQ, B.LINE_NO, ")
                 sb.AppendLine(" CAST(H.DEN_NO AS varchar) AS DEN_NO, H.DEN_YMD, '' AS NOUKI_YMD, ISNULL(TK.TOKSK_RM, '') AS TOKSIR_RM, B.HIN_NM1, B.SUR, 0 AS ZAN_SUR, ")
                 sb.AppendLine(" B.JDATA_NO AS ORD_DATA_NO, B.JMEI_SEQ AS ORD_MEI_SEQ, 0 AS PO_DATA_NO, 0 AS PO_MEI_SEQ, H.KYK_DATA_NO ")
                 sb.AppendLine("FROM D11_URI_HD AS H INNER JOIN D12_URI_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO ")
                 sb.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON TK.KAISYA_CD = H.KAISYA_CD AND TK.TOKSK_CD = H.TOKSK_CD ")
             Case TaisyoSyu.Htu
                 strDenNo = "H.HTU_NO"
+                sb.AppendLine("SELECT H.DATA_NO, B.HMEI_SEQ AS MEI_SEQ, B.LINE_NO, ")
                 sb.AppendLine(" H.HTU_NO AS DEN_NO, H.DEN_YMD, B.NOUKI_YMD, ISNULL(SK.SIRSK_RM, '') AS TOKSIR_RM, B.HIN_NM1, B.SUR, ")
-                sb.AppendLine(" B.SUR - ISNULL((SELECT SUM(S.SUR) FROM D32_SIR_BD AS S WHERE S.KAISYA_CD = B.KAISYA_CD AND S.HDATA_NO = B.DATA_NO AND S.HMEI_SEQ = B.MEI_SEQ), 0) AS ZAN_SUR, ")
-                sb.AppendLine(" B.JDATA_NO AS ORD_DATA_NO, B.JMEI_SEQ AS ORD_MEI_SEQ, B.DATA_NO AS PO_DATA_NO, B.MEI_SEQ AS PO_MEI_SEQ, 0 AS KYK_DATA_NO ")
-                sb.AppendLine("FROM D21_HTU_HD AS H INNER JOIN D22_HTU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO ")
+                sb.AppendLine(" B.SUR - ISNULL((SELECT SUM(S.SUR) FROM D32_SIR_BD AS S WHERE S.KAISYA_CD = B.KAISYA_CD AND S.HDATA_NO = B.HDATA_NO AND S.HMEI_SEQ = B.HMEI_SEQ), 0) AS ZAN_SUR, ")
+                sb.AppendLine(" B.JDATA_NO AS ORD_DATA_NO, B.JMEI_SEQ AS ORD_MEI_SEQ, B.HDATA_NO AS PO_DATA_NO, B.HMEI_SEQ AS PO_MEI_SEQ, 0 AS KYK_DATA_NO ")
+                sb.AppendLine("FROM D21_HTU_HD AS H INNER JOIN D22_HTU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.HDATA_NO = H.HDATA_NO ")
                 sb.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON SK.KAISYA_CD = H.KAISYA_CD AND SK.SIRSK_CD = H.SIRSK_CD ")
             Case Else
                 strDenNo = "H.DEN_NO"
+                sb.AppendLine("SELECT H.DATA_NO, B.MEI_SEQ, B.LINE_NO, ")
                 sb.AppendLine(" CAST(H.DEN_NO AS varchar) AS DEN_NO, H.DEN_YMD, '' AS NOUKI_YMD, ISNULL(SK.SIRSK_RM, '') AS TOKSIR_RM, B.HIN_NM1, B.SUR, 0 AS ZAN_SUR, ")
                 sb.AppendLine(" ISNULL(P.JDATA_NO, 0) AS ORD_DATA_NO, ISNULL(P.JMEI_SEQ, 0) AS ORD_MEI_SEQ, B.HDATA_NO AS PO_DATA_NO, B.HMEI_SEQ AS PO_MEI_SEQ, 0 AS KYK_DATA_NO ")
                 sb.AppendLine("FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO ")
-                sb.AppendLine(" LEFT JOIN D22_HTU_BD AS P ON P.KAISYA_CD = B.KAISYA_CD AND P.DATA_NO = B.HDATA_NO AND P.MEI_SEQ = B.HMEI_SEQ ")
+                sb.AppendLine(" LEFT JOIN D22_HTU_BD AS P ON P.KAISYA_CD = B.KAISYA_CD AND P.HDATA_NO = B.HDATA_NO AND P.HMEI_SEQ = B.HMEI_SEQ ")
                 sb.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON SK.KAISYA_CD = H.KAISYA_CD AND SK.SIRSK_CD = H.SIRSK_CD ")
         End Select
 
@@ -133,8 +136,8 @@ Module MDL_LU54_001
     '受注：基準の明細の受注明細
     Public Function GetData_Jyu(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         Return GetRelay("JYU", "4", RelayCols("R.JYU_NO", "ISNULL(TK.TOKSK_RM, '')"),
-                        "INNER JOIN D07_JYU_BD AS RB ON RB.KAISYA_CD = @p0 AND RB.DATA_NO = K.ORD_DATA_NO AND RB.MEI_SEQ = K.ORD_MEI_SEQ " &
-                        "INNER JOIN D06_JYU_HD AS R ON R.KAISYA_CD = RB.KAISYA_CD AND R.DATA_NO = RB.DATA_NO " &
+                        "INNER JOIN D07_JYU_BD AS RB ON RB.KAISYA_CD = @p0 AND RB.JDATA_NO = K.ORD_DATA_NO AND RB.JMEI_SEQ = K.ORD_MEI_SEQ " &
+                        "INNER JOIN D06_JYU_HD AS R ON R.KAISYA_CD = RB.KAISYA_CD AND R.JDATA_NO = RB.JDATA_NO " &
                         "LEFT JOIN M32_TOKSK AS TK ON TK.KAISYA_CD = R.KAISYA_CD AND TK.TOKSK_CD = R.TOKSK_CD ", PO_ds, PO_ErrMsg)
     End Function
 
@@ -150,9 +153,9 @@ Module MDL_LU54_001
     Public Function GetData_Htu(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         Return GetRelay("HTU", "0", RelayCols("R.HTU_NO", "ISNULL(SK.SIRSK_RM, '')"),
                         "INNER JOIN D22_HTU_BD AS RB ON RB.KAISYA_CD = @p0 AND " &
-                        " ((K.PO_DATA_NO <> 0 AND RB.DATA_NO = K.PO_DATA_NO AND RB.MEI_SEQ = K.PO_MEI_SEQ) OR " &
+                        " ((K.PO_DATA_NO <> 0 AND RB.HDATA_NO = K.PO_DATA_NO AND RB.HMEI_SEQ = K.PO_MEI_SEQ) OR " &
                         "  (K.PO_DATA_NO = 0 AND K.ORD_DATA_NO <> 0 AND RB.JDATA_NO = K.ORD_DATA_NO AND RB.JMEI_SEQ = K.ORD_MEI_SEQ)) " &
-                        "INNER JOIN D21_HTU_HD AS R ON R.KAISYA_CD = RB.KAISYA_CD AND R.DATA_NO = RB.DATA_NO " &
+                        "INNER JOIN D21_HTU_HD AS R ON R.KAISYA_CD = RB.KAISYA_CD AND R.HDATA_NO = RB.HDATA_NO " &
                         "LEFT JOIN M42_SIRSK AS SK ON SK.KAISYA_CD = R.KAISYA_CD AND SK.SIRSK_CD = R.SIRSK_CD ", PO_ds, PO_ErrMsg)
     End Function
 
@@ -160,7 +163,7 @@ Module MDL_LU54_001
     Public Function GetData_Sir(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         Return GetRelay("SIR", "1", RelayCols("CAST(R.DEN_NO AS varchar)", "ISNULL(SK.SIRSK_RM, '')"),
                         "INNER JOIN D32_SIR_BD AS RB ON RB.KAISYA_CD = @p0 " &
-                        "LEFT JOIN D22_HTU_BD AS P ON P.KAISYA_CD = RB.KAISYA_CD AND P.DATA_NO = RB.HDATA_NO AND P.MEI_SEQ = RB.HMEI_SEQ " &
+                        "LEFT JOIN D22_HTU_BD AS P ON P.KAISYA_CD = RB.KAISYA_CD AND P.HDATA_NO = RB.HDATA_NO AND P.HMEI_SEQ = RB.HMEI_SEQ " &
                         "INNER JOIN D31_SIR_HD AS R ON R.KAISYA_CD = RB.KAISYA_CD AND R.DATA_NO = RB.DATA_NO " &
                         "LEFT JOIN M42_SIRSK AS SK ON SK.KAISYA_CD = R.KAISYA_CD AND SK.SIRSK_CD = R.SIRSK_CD " &
                         "WHERE (K.PO_DATA_NO <> 0 AND RB.HDATA_NO = K.PO_DATA_NO AND RB.HMEI_SEQ = K.PO_MEI_SEQ) OR " &
@@ -185,7 +188,7 @@ Module MDL_LU54_001
 
     '契約：売上伝票の元の契約（ヘッダーだけ）
     Public Function GetData_Kyk(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
-        Return GetRelay("KYK", "H", "R.KYK_NO AS Relay_DEN_NO, 0 AS Relay_LINE_NO, R.KYK_YMD AS Relay_DEN_YMD, ISNULL(TK.TOKSK_RM, '') AS Relay_TOKSIR_RM, " &
+        Return GetRelay("KYK", "H", "CAST(R.KYK_NO AS varchar) AS Relay_DEN_NO, 0 AS Relay_LINE_NO, R.KYK_YMD AS Relay_DEN_YMD, ISNULL(TK.TOKSK_RM, '') AS Relay_TOKSIR_RM, " &
                         "'' AS Relay_HIN_NM1, 0 AS Relay_TANKA, 0 AS Relay_KIN, 0 AS Relay_SUR ",
                         "INNER JOIN D45_KYK_HD AS R ON R.KAISYA_CD = @p0 AND K.KYK_DATA_NO <> 0 AND R.DATA_NO = K.KYK_DATA_NO " &
                         "LEFT JOIN M32_TOKSK AS TK ON TK.KAISYA_CD = R.KAISYA_CD AND TK.TOKSK_CD = R.TOKSK_CD ", PO_ds, PO_ErrMsg)
