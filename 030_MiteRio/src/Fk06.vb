@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Module Fk06
+Public Module Fk06
 	'   モジュール名    : Fk06
 	'   処理          : Fk06で使用する定数、関数の定義
 	'
