@@ -757,7 +757,7 @@ FinishNoMsg:
                     Dim gokeiStartRow As Integer
 
                     ' Date-first orders hide the second date column and code-first orders hide the
-                    ' first. Kana orders keep the code column but relabel its header.
+                    ' first. Kana orders show the billing code too, in kana order.
                     Select Case m_Joken.Tyohyo
                         Case MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskCd, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskCd
                             .Columns(enmCol.KaisyuYmd2).Visible = False
@@ -765,10 +765,8 @@ FinishNoMsg:
                             .Columns(enmCol.KaisyuYmd1).Visible = False
                         Case MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
                             .Columns(enmCol.KaisyuYmd2).Visible = False
-                            .ColumnHeader.Cells(0, enmCol.SeqskCd).Text = "請求先カナ"
                         Case MDL_LU20_001.TyohyoSyu.SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.EigTanto_SeqskKm_YoteiYmd
                             .Columns(enmCol.KaisyuYmd1).Visible = False
-                            .ColumnHeader.Cells(0, enmCol.SeqskCd).Text = "請求先カナ"
                     End Select
 
                     '入金作成欄の表示／非表示
@@ -1317,7 +1315,7 @@ FinishNoMsg:
                     Select Case m_Joken.Tyohyo
                         Case MDL_LU20_001.TyohyoSyu.SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm, _
                              MDL_LU20_001.TyohyoSyu.EigTanto_SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
-                            .Cell("**請求先コードタイトル", 0, 0).Value = "請求先カナ"
+                            .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
 
                         Case Else
                             .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
@@ -1500,7 +1498,7 @@ FinishNoMsg:
                 Select Case m_Joken.Tyohyo
                     Case MDL_LU20_001.TyohyoSyu.SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm, _
                              MDL_LU20_001.TyohyoSyu.EigTanto_SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
-                        .Cell("**請求先コードタイトル", 0, 0).Value = "請求先カナ"
+                        .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
 
                     Case Else
                         .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"

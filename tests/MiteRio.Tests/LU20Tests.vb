@@ -7,7 +7,7 @@ Public Class LU20Tests
 
     Private Shared Sub WithSchedule(ByVal PI_UrikKin As Decimal, ByVal PI_Test As Action)
         Try
-            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM, SEQSK_CD, OYA_FL, SIME_TYPE, SIME_YMD1) VALUES ('0001', 'T984', '丁', 'T984', 1, 0, 99)")
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM, TOKSK_KM, SEQSK_CD, OYA_FL, SIME_TYPE, SIME_YMD1) VALUES ('0001', 'T984', '丁', 'ﾃｲ', 'T984', 1, 0, 99)")
             DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, URIK_FUGO, MUKE_FUGO) VALUES ('0001', '5Z2', 1, 0), ('0001', 'HZ2', 0, 1)")
             DbFixture.Exec("INSERT INTO R13_KAISYU_YOTEI (KAISYA_CD, SEQSK_CD, SIME_YMD, KAISYU_YMD, KAISYU_KIN, KAISYU_SYU_FL) VALUES ('0001', 'T984', '20261199', '20261220', 1600, 1)")
             DbFixture.Exec("INSERT INTO R12_SEIQ (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, SEIQ_YMD, ZEIOFF, IKKATUZEI) VALUES " &
@@ -26,10 +26,11 @@ Public Class LU20Tests
     End Sub
 
     '検索して全選択し、F5 入金作成（確認は Yes）。メッセージを返す
-    Private Shared Function SearchAndCreate() As List(Of String)
+    Private Shared Function SearchAndCreate(ByVal PI_Tyohyo As MDL_LU20_001.TyohyoSyu) As List(Of String)
         FK01.gstrPgID = "LU20"
         Using closer As New MsgBoxCloser, frm As New FRM_LU20_001
             frm.Show()
+            frm.cboTyohyo.SelectedIndex = PI_Tyohyo
             frm.txtKikanFr.Value = New Date(2026, 12, 1)
             frm.txtKikanTo.Value = New Date(2026, 12, 31)
             frm.txtSimeYmd.Value = New Date(2026, 11, 30)
@@ -44,10 +45,11 @@ Public Class LU20Tests
     End Function
 
     '請求額の売掛分 1000・前受分 600、回収予定 振込 1600：前受の伝区 680 に 600、振込 610 に 1000 の入金伝票
+    '（カナ順の一覧でも請求先コードで作る）
     <Fact>
     Public Sub F5_MakesPaymentSlipWithAdvancePart()
         WithSchedule(1000D, Sub()
-                                Dim texts As List(Of String) = SearchAndCreate()
+                                Dim texts As List(Of String) = SearchAndCreate(MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm)
                                 Assert.Contains(texts, Function(t) t.Contains("1件の入金伝票を作成しました"))
                                 Assert.Equal("20261220|20261299|1600", DbFixture.Scalar("SELECT DEN_YMD || '|' || SIME_YMD || '|' || CAST(TOTAL_KIN AS integer) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T984'"))
                                 Assert.Equal("680:600,610:1000", DbFixture.Scalar("SELECT string_agg(B.DENKU_CD || ':' || CAST(B.KIN AS integer), ',' ORDER BY B.MEI_SEQ) FROM D72_NYUKN_BD AS B " &
@@ -59,7 +61,7 @@ Public Class LU20Tests
     <Fact>
     Public Sub F5_RefusesWhenBillingChanged()
         WithSchedule(1100D, Sub()
-                                Dim texts As List(Of String) = SearchAndCreate()
+                                Dim texts As List(Of String) = SearchAndCreate(MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskCd)
                                 Assert.Contains(texts, Function(t) t.Contains("回収予定額と現在の請求額が異なる"))
                                 Assert.Equal(0L, CLng(DbFixture.Scalar("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T984'")))
                             End Sub)
