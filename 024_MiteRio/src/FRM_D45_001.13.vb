@@ -54,14 +54,14 @@ Partial Public Class FRM_D45_001
             '  原価の自動計算
             '----------------------------
             '原単価
-            WW_GenTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdPos.gColKijunTanka).Dan, m_SpdInfo.Fld(genmSpdPos.gColKijunTanka).Retu)
+            WW_GenTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.YOTEI_GENTANKA).Dan, m_SpdInfo.Fld(fldId.YOTEI_GENTANKA).Retu)
 
             '数量
-            WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdPos.gColGenTanka).Dan, m_SpdInfo.Fld(genmSpdPos.gColGenTanka).Retu)
+            WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.YOTEI_SUR).Dan, m_SpdInfo.Fld(fldId.YOTEI_SUR).Retu)
 
             '原価計算（数量 x 原単価）
             AutoCalc_Genka(WW_GenTanka, WW_Sur, m_Toksk.KNG_HSU_FL, WW_Genka)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdPos.gColGenka).Dan, m_SpdInfo.Fld(genmSpdPos.gColGenka).Retu, WW_Genka, WW_bFlag)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Retu, WW_Genka, WW_bFlag)
 
             '個別値入力時処理（原価変更時）
             If WW_bFlag = True Then
@@ -112,14 +112,14 @@ Partial Public Class FRM_D45_001
             '  売上金額の自動計算
             '----------------------------
             '単価
-            WW_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdPos.gColKijunTanka).Dan, m_SpdInfo.Fld(genmSpdPos.gColKijunTanka).Retu)
+            WW_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.YOTEI_TANKA).Dan, m_SpdInfo.Fld(fldId.YOTEI_TANKA).Retu)
 
             '数量
-            WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdPos.gColKijunKin).Dan, m_SpdInfo.Fld(genmSpdPos.gColKijunKin).Retu)
+            WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.YOTEI_SUR).Dan, m_SpdInfo.Fld(fldId.YOTEI_SUR).Retu)
 
             '金額計算（数量 x 単価）
             AutoCalc_Kin(WW_Tanka, WW_Sur, m_Toksk.KNG_HSU_FL, WW_Kin)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdPos.gColKin).Dan, m_SpdInfo.Fld(genmSpdPos.gColKin).Retu, WW_Kin, WW_bFlag)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.YOTEI_KIN).Dan, m_SpdInfo.Fld(fldId.YOTEI_KIN).Retu, WW_Kin, WW_bFlag)
 
             '個別値入力時処理（売上金額変更時）
             If WW_bFlag = True Then
@@ -245,19 +245,19 @@ Partial Public Class FRM_D45_001
                     '最終行
                     '得意先請求額から、売上金額の合計額をマイナス
                     WW_ZEIOFF = txtKin.Value - WW_KIN_TOTAL
-                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(genmSpdPos.gColKin).Dan, m_SpdInfo.Fld(genmSpdPos.gColKin).Retu, WW_ZEIOFF, True)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_KIN).Dan, m_SpdInfo.Fld(fldId.YOTEI_KIN).Retu, WW_ZEIOFF, True)
                     ' The basis amount is kept equal to the sales remainder on the last line.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(genmSpdPos.gColKijunKin).Dan, m_SpdInfo.Fld(genmSpdPos.gColKijunKin).Retu, WW_ZEIOFF, True)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_KIN).Dan, m_SpdInfo.Fld(fldId.YOTEI_KIN).Retu, WW_ZEIOFF, True)
                     '原価から、原価の合計額をマイナス
                     WW_ZEI = txtGenZeioff.Value - WW_GEN_ZEIOFF_TOTAL
-                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(genmSpdPos.gColGenka).Dan, m_SpdInfo.Fld(genmSpdPos.gColGenka).Retu, WW_ZEI, True)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Retu, WW_ZEI, True)
                     ' Cost and cost unit price both get the cost remainder, so the last line
                     ' always matches the header cost total.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(genmSpdPos.gColGenTanka).Dan, m_SpdInfo.Fld(genmSpdPos.gColGenTanka).Retu, WW_ZEI, True)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_GENTANKA).Dan, m_SpdInfo.Fld(fldId.YOTEI_GENTANKA).Retu, WW_ZEI, True)
                 Else
                     '最終行以外
-                    WW_KIN_TOTAL = WW_KIN_TOTAL + SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(genmSpdPos.gColKin).Dan, m_SpdInfo.Fld(genmSpdPos.gColKin).Retu)
-                    WW_GEN_ZEIOFF_TOTAL = WW_GEN_ZEIOFF_TOTAL + SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(genmSpdPos.gColGenka).Dan, m_SpdInfo.Fld(genmSpdPos.gColGenka).Retu)
+                    WW_KIN_TOTAL = WW_KIN_TOTAL + SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_KIN).Dan, m_SpdInfo.Fld(fldId.YOTEI_KIN).Retu)
+                    WW_GEN_ZEIOFF_TOTAL = WW_GEN_ZEIOFF_TOTAL + SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Retu)
 
                 End If
             Next
@@ -285,7 +285,7 @@ Partial Public Class FRM_D45_001
 
             With m_SpdInfo
 
-                WW_State = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColMeisaiKbn).Dan, .Fld(genmSpdPos.gColMeisaiKbn).Retu)
+                WW_State = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.URI_DATA_NO).Dan, .Fld(fldId.URI_DATA_NO).Retu)
                 ' A nonzero detail flag locks the whole line, including the select and delivery
                 ' cells. Only flag 0 lines get per-field editability below.
                 If WW_State <> 0 Then '対象が明細行の場合
@@ -298,9 +298,9 @@ Partial Public Class FRM_D45_001
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(index).Dan, .Fld(index).Retu, False)
                     Next
 
-                    spd1_Main.Cells(PI_FirstRow + .Fld(genmSpdPos.gColSelected).Dan, .Fld(genmSpdPos.gColSelected).Retu).Locked = True       '選択
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True       '選択
 
-                    spd1_Main.Cells(PI_FirstRow + .Fld(genmSpdPos.gColCaseNouhinKbn).Dan, .Fld(genmSpdPos.gColCaseNouhinKbn).Retu).Locked = True       '納品区分
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.STOP_FL).Dan, .Fld(fldId.STOP_FL).Retu).Locked = True       '納品区分
                 Else
                     ' Quantity, sales amount, cost and line note are always editable. The basis
                     ' price, basis amount, cost unit price and billing type are editable only for
@@ -311,43 +311,43 @@ Partial Public Class FRM_D45_001
                             '通常明細
 
                             '数量
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColSur).Dan, .Fld(genmSpdPos.gColSur).Retu, True)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_SUR).Dan, .Fld(fldId.YOTEI_SUR).Retu, True)
 
                             '基準単価
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColKijunTanka).Dan, .Fld(genmSpdPos.gColKijunTanka).Retu, (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_TANKA).Dan, .Fld(fldId.YOTEI_TANKA).Retu, (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
 
                             '基準金額
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColKijunKin).Dan, .Fld(genmSpdPos.gColKijunKin).Retu, (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu, (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
 
                             '金額
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColKin).Dan, .Fld(genmSpdPos.gColKin).Retu, True)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu, True)
 
                             '原単価
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColGenTanka).Dan, .Fld(genmSpdPos.gColGenTanka).Retu, (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_GENTANKA).Dan, .Fld(fldId.YOTEI_GENTANKA).Retu, (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
 
                             '原価
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColGenka).Dan, .Fld(genmSpdPos.gColGenka).Retu, True)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, .Fld(fldId.YOTEI_GEN_ZEIOFF).Retu, True)
 
                             '残り原価
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColZanGenka_Kin).Dan, .Fld(genmSpdPos.gColZanGenka_Kin).Retu, _
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, _
                                                               ((m_Hin.ZAIKO_YOUHI = 1) AndAlso (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri)))
 
                             '用途
                             'ヘッダー説明に入力できるように修正
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColYouto).Dan, .Fld(genmSpdPos.gColYouto).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
 
                             '明細説明
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColMeisaiBikou).Dan, .Fld(genmSpdPos.gColMeisaiBikou).Retu, True)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, True)
 
                             '請求区分
-                            spd1_Main.Cells(PI_FirstRow + .Fld(genmSpdPos.gColCaseNouhinKbn).Dan, .Fld(genmSpdPos.gColCaseNouhinKbn).Retu).Locked = (m_Target.KYK_URI_TYPE_FL <> 0)
+                            spd1_Main.Cells(PI_FirstRow + .Fld(fldId.STOP_FL).Dan, .Fld(fldId.STOP_FL).Retu).Locked = (m_Target.KYK_URI_TYPE_FL <> 0)
                             ' The Locked value set just above and this editable state both act on
                             ' the same cell, and this call runs last.
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColCaseNouhinKbn).Dan, .Fld(genmSpdPos.gColCaseNouhinKbn).Retu, _
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.STOP_FL).Dan, .Fld(fldId.STOP_FL).Retu, _
                                                           (m_Target.KYK_URI_TYPE_FL = FKDef.genmKykUriTypeFl.TeikiUri))
 
                             '請求締め日
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColSeiqDt_SHIME).Dan, .Fld(genmSpdPos.gColSeiqDt_SHIME).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.URI_DEN_NO).Dan, .Fld(fldId.URI_DEN_NO).Retu, False)
                     End Select
 
 
@@ -406,7 +406,7 @@ Partial Public Class FRM_D45_001
                 ' Covers only whole lines ending at or before row k. Example: RowCount 9, DanSuu
                 ' 3, RowAdd → k = 5, so lines start at rows 0 and 3.
                 For I As Integer = 0 To k - .DanSuu + 1 Step .DanSuu
-                    With .Fld(genmSpdPos.gColSelected)
+                    With .Fld(fldId.DelChk)
                         WW_Sel = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Dan, .Retu)
                         If WW_Sel Then
                             ' Selected lines get a blank header and are skipped in the count. The
@@ -486,17 +486,17 @@ Partial Public Class FRM_D45_001
                 For WW_I = 0 To WW_end - .DanSuu + 1 Step .DanSuu
 
                     '選択行
-                    WW_Selected = SpdComm.GetCellValue_Boolean(spd1_Main, WW_I + .Fld(genmSpdPos.gColSelected).Dan, .Fld(genmSpdPos.gColSelected).Retu)
+                    WW_Selected = SpdComm.GetCellValue_Boolean(spd1_Main, WW_I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     '明細区分
-                    WW_MeisaiKbn = SpdComm.GetCellValue_Boolean(spd1_Main, WW_I + .Fld(genmSpdPos.gColCaseNouhinKbn).Dan, .Fld(genmSpdPos.gColCaseNouhinKbn).Retu)
+                    WW_MeisaiKbn = SpdComm.GetCellValue_Boolean(spd1_Main, WW_I + .Fld(fldId.STOP_FL).Dan, .Fld(fldId.STOP_FL).Retu)
 
                     '選択行，明細区分の行でなければ処理に入る
                     If WW_Selected = False And WW_MeisaiKbn = False Then
                         ' Only lines that are neither selected nor flagged in the delivery column
                         ' are counted.
-                        WW_GenkaValue = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + .Fld(genmSpdPos.gColGenka).Dan, .Fld(genmSpdPos.gColGenka).Retu)        '原価
-                        WW_KinValue = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + .Fld(genmSpdPos.gColKin).Dan, .Fld(genmSpdPos.gColKin).Retu)    '売上金額
+                        WW_GenkaValue = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + .Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, .Fld(fldId.YOTEI_GEN_ZEIOFF).Retu)        '原価
+                        WW_KinValue = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu)    '売上金額
 
                         '行数，売上金額，原価へ加算
                         m_BdTotal.LineCnt = m_BdTotal.LineCnt + 1
@@ -586,11 +586,11 @@ Partial Public Class FRM_D45_001
         ' sales handlers derive from each other.
         With m_SpdInfo
             'ゼロクリア
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColKijunTanka).Dan, .Fld(genmSpdPos.gColKijunTanka).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColKijunKin).Dan, .Fld(genmSpdPos.gColKijunKin).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColKin).Dan, .Fld(genmSpdPos.gColKin).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColGenTanka).Dan, .Fld(genmSpdPos.gColGenTanka).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmSpdPos.gColGenka).Dan, .Fld(genmSpdPos.gColGenka).Retu, 0, False)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_TANKA).Dan, .Fld(fldId.YOTEI_TANKA).Retu, 0, False)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu, 0, False)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu, 0, False)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_GENTANKA).Dan, .Fld(fldId.YOTEI_GENTANKA).Retu, 0, False)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, .Fld(fldId.YOTEI_GEN_ZEIOFF).Retu, 0, False)
         End With
 
     End Sub

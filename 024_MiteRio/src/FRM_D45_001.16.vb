@@ -22,7 +22,6 @@ Partial Public Class FRM_D45_001
 
 #End Region                'メンバー変数定義
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 #Region "プロパティ"
 #End Region                'プロパティ
@@ -524,10 +523,10 @@ Ext:
         Try
 
             Select Case m_BgKousin.Result
-                Case bgKousinResult.Success, bgKousinResult.Warning
+                Case bgKousinResult.Ok, bgKousinResult.Warikomi
 
                     '複写元伝票の削除確認
-                    If m_BgKousin.TaskType = bgKousinType.DataInsert AndAlso m_bCopyAddExMode AndAlso m_BgKousin.Result = bgKousinResult.Success AndAlso
+                    If m_BgKousin.TaskType = bgKousinType.DataInsert AndAlso m_bCopyAddExMode AndAlso m_BgKousin.Result = bgKousinResult.Ok AndAlso
                        MessageBox.Show("複写元の伝票を削除しますか？" & vbCrLf & vbCrLf &
                                        "（｢はい｣を押した場合は、複写元の伝票を削除モードで自動表示" & vbCrLf &
                                        "　しますので、そこで[更新]ボタンを押せば削除されます。）",
@@ -541,14 +540,14 @@ Ext:
                     Select Case m_BgKousin.TaskType
                         Case bgKousinType.DataInsert
                             SubChangeMode(MyMode.Add_1)
-                            If m_BgKousin.Result = bgKousinResult.Success Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 m_KjnDate.DefaultDenYmd = m_KykNew.DEN_YMD
                                 m_Target.DATA_NO = 0
                             End If
                             ' With manual numbering the number box is left as it is and takes the
                             ' focus for the next entry.
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
-                                If m_BgKousin.Result = bgKousinResult.Success Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     With txtKykNo
                                         ' The next number is the saved KYK_NO plus one, so "00123"
                                         ' gives "124" and leading zeros are dropped. A non-numeric
@@ -621,7 +620,7 @@ Ext:
             End If
 
             '伝票番号入力ボックスの自動表示
-            If m_bAutoDenpyoBox AndAlso m_BgKousin.Result = bgKousinResult.Success Then
+            If m_bAutoDenpyoBox AndAlso m_BgKousin.Result = bgKousinResult.Ok Then
                 If m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1 Then
                     txtDenNo_KeyDown(txtKykNo, New KeyEventArgs(Keys.F4))
                 End If
@@ -760,8 +759,8 @@ Ext:
                     If wFRM_D45_002.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                         Call ChangeFromSettei_Hyoji()
                         ' The header is shrunk only when the panel is visible and the mode is not
-                        ' None, Add_1, Edit_1 or Delete_1.
-                        If grpHd.Visible = True AndAlso Me.m_Mode <> MyMode.None AndAlso Me.m_Mode <> MyMode.Add_1 AndAlso Me.m_Mode <> MyMode.Edit_1 AndAlso Me.m_Mode <> MyMode.Delete_1 Then
+                        ' InitErr, Add_1, Edit_1 or Delete_1.
+                        If grpHd.Visible = True AndAlso Me.m_Mode <> MyMode.InitErr AndAlso Me.m_Mode <> MyMode.Add_1 AndAlso Me.m_Mode <> MyMode.Edit_1 AndAlso Me.m_Mode <> MyMode.Delete_1 Then
                             Call ShrinkHeaderPanel(errMsg)
                         End If
 

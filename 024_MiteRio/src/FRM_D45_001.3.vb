@@ -352,7 +352,7 @@ Partial Public Class FRM_D45_001
     '***********************************************************************************
     Private Sub txtDenNo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtKykNo.KeyDown
 
-        Dim RtnDataStr As New List(Of FK03Kyk.gtypFK03Kyk)
+        Dim RtnDataStr As New List(Of ContractSearch.ContractRecord)
 
         Dim fn_str As String = ""
         Try
@@ -531,10 +531,10 @@ Partial Public Class FRM_D45_001
     ''' first returned row is used. In Add_2 only the contract number is filled in.
     ''' </summary>
     Private Function SansyoSet_ByDenNo() As Integer   '参照
-        Dim RtnDatas As New List(Of FK03Kyk.gtypFK03Kyk)
+        Dim RtnDatas As New List(Of ContractSearch.ContractRecord)
         Dim nRtn As Integer = -255
 
-        nRtn = FK03Kyk.ShowSansyo(Me, RtnDatas, FK03Kyk.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse, FK03Kyk.genmFK03KykInitialCond_KykSumi.OutOfUse, FK03Kyk.genmFK03KykInitialCond_LogData.OutOfUse)
+        nRtn = ContractSearch.ShowSansyo(Me, RtnDatas, ContractSearch.genmFK03KykInitialCond_KykUriTypeFl.OutOfUse, ContractSearch.genmFK03KykInitialCond_KykSumi.OutOfUse, ContractSearch.genmFK03KykInitialCond_LogData.OutOfUse)
 
         SansyoSet_ByDenNo = nRtn
 

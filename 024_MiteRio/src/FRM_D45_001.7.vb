@@ -61,7 +61,7 @@ Partial Public Class FRM_D45_001
                 Dim FldIdx As Integer
                 ' Visible fields are laid out one column each, in fldId order, up to Dummy. Every
                 ' case below must advance intCol, or the next field lands in the same column.
-                For FldIdx = 0 To fldId.Dummy - 1
+                For FldIdx = 0 To fldId.Count_Dsp - 1
                     With m_SpdInfo.Fld(FldIdx)
                         ' 項目インデックス初期化
                         .Initialize()
@@ -81,13 +81,13 @@ Partial Public Class FRM_D45_001
                         ' An enum member below Dummy that has no case here sets the error message
                         ' and leaves through the GoTo with -255.
                         Select Case FldIdx
-                            Case fldId.Mark
+                            Case fldId.DelChk
                                 ' チェックボックス
                                 .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 intCol += 1
-                            Case fldId.Yotei_URI_YMD
+                            Case fldId.URI_YMD
                                 ' 見積日付
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
@@ -122,12 +122,12 @@ Partial Public Class FRM_D45_001
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 intCol += 1
-                            Case fldId.SOUKO_NM
+                            Case fldId.SOUKO_RM
                                 ' 倉庫名
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 intCol += 1
-                            Case fldId.BIKO_CD
+                            Case fldId.BIKOU
                                 ' 備考
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
@@ -139,7 +139,7 @@ Partial Public Class FRM_D45_001
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
                                 intCol += 1
-                            Case fldId.SEQ
+                            Case fldId.URI_DEN_NO
                                 ' SEQ
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
@@ -164,7 +164,7 @@ Partial Public Class FRM_D45_001
                 ' Hidden fields follow the visible columns and never count toward ColCnt_Dsp. With
                 ' 12 single-column visible fields, Dummy and Dummy2 land at columns 12 and 13, and
                 ' ColCnt_All becomes 14.
-                For FldIdx = fldId.Dummy To fldId.Dummy2
+                For FldIdx = fldId.MEI_SEQ To fldId.URI_DATA_NO
                     With m_SpdInfo.Fld(FldIdx)
                         ' 項目インデックス初期化
                         .Initialize()
@@ -182,11 +182,11 @@ Partial Public Class FRM_D45_001
                         .Dan = intRow
 
                         Select Case FldIdx
-                            Case fldId.Dummy
+                            Case fldId.MEI_SEQ
                                 ' Dummy
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case fldId.Dummy2
+                            Case fldId.URI_DATA_NO
                                 ' Dummy2
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
@@ -440,7 +440,7 @@ SetSpdInfo_EndPath:
                         ' have run. It allocates Fld and resets every IsSkip to False, which would
                         ' undo these settings if it were called afterwards.
                         Case "URI_YMD"
-                            m_SpdInfo.Fld(fldId.Yotei_URI_YMD).IsSkip = True
+                            m_SpdInfo.Fld(fldId.URI_YMD).IsSkip = True
 
                         Case "YOTEI_SUR"
                             m_SpdInfo.Fld(fldId.Yotei_SUR).IsSkip = True
@@ -461,7 +461,7 @@ SetSpdInfo_EndPath:
                             m_SpdInfo.Fld(fldId.SOUKO_CD).IsSkip = True
 
                         Case "BIKOU"
-                            m_SpdInfo.Fld(fldId.BIKO_CD).IsSkip = True
+                            m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
 
                         Case "STOP_FL"
                             m_SpdInfo.Fld(fldId.STOP_FL).IsSkip = True

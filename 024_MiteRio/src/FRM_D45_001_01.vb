@@ -29,13 +29,13 @@ Partial Public Class FRM_D45_001
             isEditable = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
             Select Case liFldIdx
-                Case FLD_YMD_For_Spd
+                Case fldId.URI_YMD
                     '日付エディター
                     If isEditable Then
                         m_curEditor = txtEditorYmd
                     End If
 
-                Case FLD_SURYO_For_Spd
+                Case fldId.YOTEI_SUR
                     '数量エディター
                     '数量エディターを更新（小数桁数を再設定）
                     If isEditable Then
@@ -53,7 +53,7 @@ Partial Public Class FRM_D45_001
                     End If
 
 
-                Case FLD_TANKA_For_Spd
+                Case fldId.YOTEI_TANKA
                     '単価エディター
                     '単価エディターを更新（小数桁数を再設定）
                     If isEditable Then
@@ -67,7 +67,7 @@ Partial Public Class FRM_D45_001
                         txtEditorNum.ReadOnly = False
                         m_curEditor = txtEditorNum
                     End If
-                Case FLD_KIN_For_Spd
+                Case fldId.YOTEI_KIN
                     '金額エディター
                     '金額エディターを更新（小数桁数を再設定）
                     If isEditable Then
@@ -81,7 +81,7 @@ Partial Public Class FRM_D45_001
                         txtEditorNum.ReadOnly = False
                         m_curEditor = txtEditorNum
                     End If
-                Case FLD_GENERAL_TANKA_For_Spd
+                Case fldId.YOTEI_GENTANKA
                     '約単価エディター
                     If isEditable Then
                         txtEditorNum.orgMinValue = -999999999D
@@ -92,7 +92,7 @@ Partial Public Class FRM_D45_001
                         txtEditorNum.ReadOnly = False
                         m_curEditor = txtEditorNum
                     End If
-                Case FLD_GENKA_For_Spd
+                Case fldId.YOTEI_GEN_ZEIOFF
                     '原価エディター
                     If isEditable Then
                         txtEditorNum.orgMinValue = -99999999999D
@@ -103,7 +103,7 @@ Partial Public Class FRM_D45_001
                         txtEditorNum.ReadOnly = False
                         m_curEditor = txtEditorNum
                     End If
-                Case FLD_SOUKO_CD_For_Spd
+                Case fldId.SOUKO_CD
                     '倉庫エディター
                     If isEditable Then
                         With txtEditorStr_Cd
@@ -399,8 +399,8 @@ Partial Public Class FRM_D45_001
             If blChange = False Then Exit Try
 
             Select Case liFldIdx
-                Case FLD_YMD_For_Spd
-                    With m_SpdInfo.Fld(FLD_YMD_For_Spd)
+                Case fldId.URI_YMD
+                    With m_SpdInfo.Fld(fldId.URI_YMD)
                         '日付データ
                         Call SpdComm.SetCellValue_Date(spd1_Main, liDan + .Dan, .Retu, lsVal, blYoteiCalc)
                         '最終行で日付を設定した場合は、行を追加する
@@ -411,9 +411,9 @@ Partial Public Class FRM_D45_001
                             If liDan = spd1_Main.RowCount - 1 AndAlso m_GamenKyoka.RowAdd Then
 
                                 If m_GamenKyoka.RowDel Then
-                                    spd1_Main.Cells(liDan + m_SpdInfo.Fld(FLD_DEL_MARK_For_Spd).Dan, m_SpdInfo.Fld(FLD_DEL_MARK_For_Spd).Retu).Locked = False
+                                    spd1_Main.Cells(liDan + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = False
                                     '行削除区分を編集可にする
-                                    Call SpdComm.SetCellState_Editable(spd1_Main, liDan + m_SpdInfo.Fld(FLD_DEL_MARK_For_Spd).Dan, m_SpdInfo.Fld(FLD_DEL_MARK_For_Spd).Retu, True)
+                                    Call SpdComm.SetCellState_Editable(spd1_Main, liDan + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, True)
 
                                 End If
 
@@ -424,40 +424,40 @@ Partial Public Class FRM_D45_001
                             End If
                         End If
                     End With
-                Case FLD_SURYO_For_Spd
-                    With m_SpdInfo.Fld(FLD_SURYO_For_Spd)
+                Case fldId.YOTEI_SUR
+                    With m_SpdInfo.Fld(fldId.YOTEI_SUR)
                         '数量
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, liDan + .Dan, .Retu, decVal, blYoteiCalc)
                         If blYoteiCalc Then
                             Call SpdInput_On_Sur_Bd(liDan)
                         End If
                     End With
-                Case FLD_TANKA_For_Spd
-                    With m_SpdInfo.Fld(FLD_TANKA_For_Spd)
+                Case fldId.YOTEI_TANKA
+                    With m_SpdInfo.Fld(fldId.YOTEI_TANKA)
                         '単価
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, liDan + .Dan, .Retu, decVal, blYoteiCalc)
                         If blYoteiCalc Then
                             Call SpdInput_On_Tanka(liDan)
                         End If
                     End With
-                Case FLD_KIN_For_Spd
-                    With m_SpdInfo.Fld(FLD_KIN_For_Spd)
+                Case fldId.YOTEI_KIN
+                    With m_SpdInfo.Fld(fldId.YOTEI_KIN)
                         '金額
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, liDan + .Dan, .Retu, decVal, blYoteiCalc)
                         If blYoteiCalc Then
                             Call SpdInput_On_Kin(liDan)
                         End If
                     End With
-                Case FLD_GENERAL_TANKA_For_Spd
-                    With m_SpdInfo.Fld(FLD_GENERAL_TANKA_For_Spd)
+                Case fldId.YOTEI_GENTANKA
+                    With m_SpdInfo.Fld(fldId.YOTEI_GENTANKA)
                         '約単価
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, liDan + .Dan, .Retu, decVal, blYoteiCalc)
                         If blYoteiCalc Then
                             Call SpdInput_On_GenTanka(liDan)
                         End If
                     End With
-                Case FLD_GENKA_For_Spd
-                    With m_SpdInfo.Fld(FLD_GENKA_For_Spd)
+                Case fldId.YOTEI_GEN_ZEIOFF
+                    With m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF)
                         '原価
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, liDan + .Dan, .Retu, decVal, blYoteiCalc)
 
@@ -465,17 +465,17 @@ Partial Public Class FRM_D45_001
                             Call SpdInput_On_Genka(liDan)
                         End If
                     End With
-                Case FLD_SOUKO_CD_For_Spd
+                Case fldId.SOUKO_CD
                     ' The cell receives SOUKO_CD from the lookup result rather than the typed
                     ' text. The warehouse name is filled from the same result only when the code
                     ' cell reported a change.
                     Call FK02.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim(), False, FK02.FK02Siyokbn.SiyoAll, "")
 
-                    With m_SpdInfo.Fld(FLD_SOUKO_CD_For_Spd)
+                    With m_SpdInfo.Fld(fldId.SOUKO_CD)
 
                         Call SpdComm.SetCellValue_String(spd1_Main, liDan + .Dan, .Retu, FK02.gusrFK02_Souko.SOUKO_CD, blYoteiCalc)
                         If blYoteiCalc Then
-                            With m_SpdInfo.Fld(FLD_SOUKO_RM_For_Spd)
+                            With m_SpdInfo.Fld(fldId.SOUKO_RM)
                                 ' The literal False drops the change flag of this write, so only
                                 ' the code write decides whether the update button is enabled.
                                 Call SpdComm.SetCellValue_String(spd1_Main, liDan + .Dan, .Retu, FK02.gusrFK02_Souko.SOUKO_RM, False)

@@ -10,7 +10,7 @@ Imports System.Runtime.InteropServices
 ''' This module fills Ctl_GcColorCombo lists from master tables. Each fill function returns 0 on
 ''' success, 15 when the master has no rows, and -255 on failure, with the text in PO_ErrMsg.
 ''' </summary>
-Module FK04
+Public Module FK04
 	''' <summary>
 	''' This name is used as the message box caption for the warnings raised in this module.
 	''' </summary>
