@@ -308,7 +308,7 @@ Public Class CLS_D45_Kyk
                 sb.AppendLine(" H.MDATA_NO = " & .MDataNo & " AND ")
             End If
             If .MitNo <> "" Then
-                sb.AppendLine(" H.MIT_NO >= '" & Com06_ForSql(.MitNo.Trim.PadLeft(9), False) & "' AND ")
+                sb.AppendLine(" H.MIT_NO = '" & Com06_ForSql(.MitNo.Trim.PadLeft(9), False) & "' AND ")
             End If
             If .SeqskCd <> "" Then
                 sb.AppendLine(" H.SEQSK_CD = '" & Com06_ForSql(.SeqskCd, False) & "' AND ")
@@ -1933,7 +1933,7 @@ Public Class CLS_D45_Kyk
             Next
 
             sb.AppendLine(" " & CStr(LineCnt) & ", ")
-            sb.AppendLine(" 'F71', ")
+            sb.AppendLine(" '" & Com06_ForSql(FK01.gstrPgID, False) & "', ")
             sb.AppendLine(" N'" & FK01.gstrTanmatuName & "', ")
             sb.AppendLine(" '" & PI_MntYmd & "', ")
             sb.AppendLine(" '" & PI_MntYmd & "', ")
@@ -2086,7 +2086,7 @@ Public Class CLS_D45_Kyk
 
             sb.AppendLine(" LINE_CNT = " & CStr(LineCnt) & ", ")
 
-            sb.AppendLine(" MNT_PG_ID = 'F71', ")
+            sb.AppendLine(" MNT_PG_ID = '" & Com06_ForSql(FK01.gstrPgID, False) & "', ")
             sb.AppendLine(" MNT_PC_NM = N'" & FK01.gstrTanmatuName & "', ")
             sb.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
             sb.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")
@@ -2665,7 +2665,7 @@ Public Class CLS_D45_Kyk
             sb.AppendLine(" H.IMPORT_FL, ")
             sb.AppendLine(" H.LINE_CNT, ")
 
-            sb.AppendLine(" 'F71', ")
+            sb.AppendLine(" '" & Com06_ForSql(FK01.gstrPgID, False) & "', ")
             sb.AppendLine(" '" & gstrTanmatuName & "', ")
 
             sb.AppendLine(" '" & CStr(CInt(PI_LogKbn)) & "', ")

@@ -268,7 +268,8 @@ Public Module FK03MitMei2
             For i As Integer = 0 To dstSh.Tables(0).Rows.Count - 1
                 '構造体に格納
                 SetToStruct(dstSh.Tables(0).Rows(i),
-                            m_SansyoInfo.SelData)
+                            PO_SelData)
+                intRtn = 0
             Next
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)

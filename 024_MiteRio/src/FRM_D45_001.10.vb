@@ -35,7 +35,7 @@ Partial Public Class FRM_D45_001
         Me.txtSur.Value = PI_kykHd.SUR
         Me.txtSur.Modified = False
         Me.cboTaniNm.Text = PI_kykHd.TANI_NM
-        Me.txtKikaku.Modified = False
+        Me.cboTaniNm.Modified = False
         Me.txtTanka.Value = PI_kykHd.TANKA
         Me.txtTanka.Modified = False
 
@@ -241,7 +241,7 @@ Partial Public Class FRM_D45_001
 			Call m_KykOld.Initialize()
 
 			Call SetHdDateDisplayFormat(m_Toksk.SIME_TYPE)
-			iRtn = FK02_Search_Hin(m_KykNew.HIN_CD, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+			iRtn = FK02_Search_Hin(m_KykNew.HIN_CD, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 			Me.m_Hin = gusrFK02_Hin
 			' This first call shows the cloned header. The customer, staff and date fields are
 			' overwritten below and shown again by the second call. Both calls copy staff into
@@ -377,7 +377,7 @@ Partial Public Class FRM_D45_001
 			Call Ser_GamenKyoka_ByMode(PI_Mode)
 
 			Call SetHdDateDisplayFormat(m_Toksk.SIME_TYPE)
-			iRtn = FK02_Search_Hin(m_KykNew.HIN_CD, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+			iRtn = FK02_Search_Hin(m_KykNew.HIN_CD, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 			Me.m_Hin = gusrFK02_Hin
 
 			Call SetHd_FromStruct(m_KykNew, True)

@@ -75,7 +75,7 @@ Partial Public Class FRM_D45_001
                 Exit Try
             End If
 
-            intRet = FK02.FK02_Search_Hin(txtHinCd.Text.Trim(), False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+            intRet = FK02.FK02_Search_Hin(txtHinCd.Text.Trim(), False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
             If intRet <> 0 Then
                 PO_FocusCtl = txtHinCd
                 If intRet = 15 Then

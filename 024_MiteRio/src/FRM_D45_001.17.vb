@@ -517,11 +517,8 @@ Partial Public Class FRM_D45_001
 
             Else
                 Call DenNo_Clear()
-                ' Error number 15 clears the slip without a message box. Any other nonzero number
-                ' shows WK_ERR_STR.
-                If WK_ERR_NUM <> 15 Then
-                    MessageBox.Show(WK_ERR_STR, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                End If
+                ' Error number 15 clears the slip without a message (GetDenpyoLst leaves
+                ' WK_ERR_STR empty). Any other error's WK_ERR_STR is shown once, by Finally.
             End If
             Me.txtKykNo.Modified = False
             Me.lblDenNo_Title.Text = "契約No"

@@ -63,6 +63,8 @@ Partial Public Class FRM_D45_001
     Public Sub New()
 
         InitializeComponent()
+        '基底画面に文言の無いファンクションキー（ShowSetumei の【取消】【新規】【削除】）
+        btnF6.Text = "取消" : btnF7.Text = "新規" : btnF9.Text = "削除"
 
         Dim sErr As String = ""
         Try

@@ -640,9 +640,9 @@ Partial Public Class FRM_D45_001
                 'F4ダイアログを表示
                 e.Handled = True
                 If txtMitNo.Text.Trim = "" Then
-                    RtnCode = FK03MitMei2.ShowSansyo(Me, MieMeiDatas, txtMitNo.Text.Trim, False)
+                    RtnCode = FK03MitMei2.ShowSansyo(Me, MieMeiDatas, "", False)
                 Else
-                    RtnCode = FK03MitMei2.ShowSansyo(Me, MieMeiDatas, "", True)
+                    RtnCode = FK03MitMei2.ShowSansyo(Me, MieMeiDatas, txtMitNo.Text.Trim, True)
                 End If
 
                 FK01.FK01_FncToTopGamen(Me.Handle, "")

@@ -373,7 +373,7 @@ Partial Public Class FRM_D45_001
                 'KEY項目チェック
                 If FK02.FK02_Search_Hin(txtHinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, _
                                         wJoken.TokskCd, "", _
-                                        wJoken.JigyouCd, 0, 0, 0, wJoken.SyokeihiCheckOn, wJoken.SyokeihiLockOn) _
+                                        wJoken.JigyouCd, 0, 0, 0, "", wJoken.SyokeihiCheckOn, wJoken.SyokeihiLockOn) _
                          = 0 Then
 
                     '表示部入力制御：品名コード_入力時イベントをコールする
@@ -397,7 +397,7 @@ Partial Public Class FRM_D45_001
                         wJoken.Initialize(m_Tanto.JIGYOU_CD, txtTokskCd.Text)
                         If FK02.FK02_Search_Hin(txtHinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, _
                                                 wJoken.TokskCd, "", _
-                                                wJoken.JigyouCd, 0, 0, 0, wJoken.SyokeihiCheckOn, wJoken.SyokeihiLockOn) _
+                                                wJoken.JigyouCd, 0, 0, 0, "", wJoken.SyokeihiCheckOn, wJoken.SyokeihiLockOn) _
                            = 0 Then
 
                             '表示部入力制御：品名コード_入力時イベントをコールする
@@ -434,9 +434,9 @@ Partial Public Class FRM_D45_001
                 ' Add mode searches only with SiyoOn. Other modes use SiyoAll, so an existing slip
                 ' can still load an item outside the SiyoOn search.
                 If Me.m_Mode = MyMode.Add_1 Then
-                    FK02_Search_Hin(txtHinCd.Text, False, FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, 0, 0)
+                    FK02_Search_Hin(txtHinCd.Text, False, FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0)
                 Else
-                    FK02_Search_Hin(txtHinCd.Text, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+                    FK02_Search_Hin(txtHinCd.Text, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
                 End If
                 'コード入力時処理
                 Call HdInput_On_HinCd_Input(FK02.gusrFK02_Hin)

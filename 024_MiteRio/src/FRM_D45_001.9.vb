@@ -511,7 +511,7 @@ Partial Public Class FRM_D45_001
             '日付エリアの表示形式を調整
             Call SetHdDateDisplayFormat(m_Toksk.SIME_TYPE)
 
-            FK02.FK02_Search_Hin(m_KykNew.HIN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+            FK02.FK02_Search_Hin(m_KykNew.HIN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
             ' m_Hin is filled from the product code stored on the contract before the header and
             ' grid are set.
             m_Hin = FK02.gusrFK02_Hin
