@@ -42,11 +42,11 @@ Public Class FRM_FK03_MIT_MEI_2
         '条件
         Dim pnlJoken As New Panel With {.Dock = DockStyle.Top, .Height = 60}
         AddRow(pnlJoken, 5, "見積No", txtMitNo, 90, "見積日", txtMitYmd_Fr, 110)
-        pnlJoken.Controls.Add(New Label With {.Text = "～", .AutoSize = False, .Bounds = New Rectangle(385, 8, 18, 18)})
-        txtMitYmd_To.SetBounds(405, 5, 110, 21)
+        pnlJoken.Controls.Add(New Label With {.Text = "～", .AutoSize = False, .Bounds = New Rectangle(465, 8, 18, 18)})
+        txtMitYmd_To.SetBounds(485, 5, 110, 21)
         pnlJoken.Controls.Add(txtMitYmd_To)
         AddRow(pnlJoken, 32, "得意先", txtTokskCd, 100, "品名", txtHinNm_Like, 200)
-        lblTokskRm.SetBounds(185, 32, 90, 21)
+        lblTokskRm.SetBounds(185, 32, 110, 21)
         lblTokskRm.BorderStyle = BorderStyle.FixedSingle
         pnlJoken.Controls.Add(lblTokskRm)
         txtMitNo.MaxLength = 9
@@ -104,8 +104,8 @@ Public Class FRM_FK03_MIT_MEI_2
                        ByVal PI_Title2 As String, ByVal PI_Ctl2 As Control, ByVal PI_Width2 As Integer)
         PI_Pnl.Controls.Add(New Label With {.Text = PI_Title1, .AutoSize = False, .Bounds = New Rectangle(10, PI_Top + 3, 70, 18)})
         PI_Ctl1.SetBounds(80, PI_Top, PI_Width1, 21)
-        PI_Pnl.Controls.Add(New Label With {.Text = PI_Title2, .AutoSize = False, .Bounds = New Rectangle(220, PI_Top + 3, 50, 18)})
-        PI_Ctl2.SetBounds(272, PI_Top, PI_Width2, 21)
+        PI_Pnl.Controls.Add(New Label With {.Text = PI_Title2, .AutoSize = False, .Bounds = New Rectangle(300, PI_Top + 3, 50, 18)})
+        PI_Ctl2.SetBounds(352, PI_Top, PI_Width2, 21)
         PI_Pnl.Controls.AddRange(New Control() {PI_Ctl1, PI_Ctl2})
     End Sub
 
@@ -147,6 +147,8 @@ Public Class FRM_FK03_MIT_MEI_2
                 If Not FK03MitMei2.m_SansyoInfo.LetFormClose Then
                     e.Cancel = True
                     Me.Hide()
+                    'mono は隠した（閉じていない）ダイアログの ShowDialog を終えても呼出し元を使用不可のまま残す
+                    If Me.Owner IsNot Nothing Then Me.Owner.Enabled = True
                 End If
         End Select
     End Sub
