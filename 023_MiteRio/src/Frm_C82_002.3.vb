@@ -10,29 +10,6 @@ Partial Public Class FRM_C82_002
     Inherits System.Windows.Forms.Form
 
     '**********************************************************************************
-    '補足説明(定数)
-    '**********************************************************************************
-    '■■口座使用
-    '■■売上分割
-    '■■加工費仕訳
-    '■■口座使用
-    Private Const C_BUN_KMK_SETUMEI_KOZA_FL As String = "口座の種類によって勘定科目を別々に設定する場合のみ、チェックをONにします"
-    ''' <summary>
-    ''' These help texts are stored per side in m_BunKmkSetumei by SetBunKmkVisible. Text 1 belongs
-    ''' to split code 1 and text 2 to split code 2.
-    ''' </summary>
-    Private Const C_BUN_KMK_SETUMEI_KOZA_KMK1 As String = "口座が当座預金の場合の勘定奉行の科目を入力して下さい"
-    Private Const C_BUN_KMK_SETUMEI_KOZA_KMK2 As String = "口座が普通預金の場合の勘定奉行の科目を入力して下さい"
-    '■■売上分割
-    Private Const C_BUN_KMK_SETUMEI_URI_FL As String = "売上区分によって勘定科目を別々に設定する場合のみ、チェックをONにします"
-    Private Const C_BUN_KMK_SETUMEI_URI_KMK1 As String = "売上区分Ａに仕訳される場合の勘定奉行の科目を入力して下さい"
-    Private Const C_BUN_KMK_SETUMEI_URI_KMK2 As String = "売上区分Ｂに仕訳される場合の勘定奉行の科目を入力して下さい"
-    '■■加工費仕訳
-    Private Const C_BUN_KMK_SETUMEI_SIR_FL As String = "仕入伝票と加工伝票の勘定科目を別々に設定する場合のみ、チェックをONにします"
-    Private Const C_BUN_KMK_SETUMEI_SIR_KMK1 As String = "仕入伝票(加工伝票区分＝仕入)の場合の勘定奉行の科目を入力して下さい"
-    Private Const C_BUN_KMK_SETUMEI_SIR_KMK2 As String = "加工伝票(加工伝票区分＝加工)の場合の勘定奉行の科目を入力して下さい"
-
-    '**********************************************************************************
     '変数定義部
     '**********************************************************************************
 
@@ -45,6 +22,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariBmnCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariBmnCd, C_CD_BMN)
         End Select
     End Sub
 
@@ -75,6 +54,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiBmnCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiBmnCd, C_CD_BMN)
         End Select
     End Sub
 
@@ -86,6 +67,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariKmkCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariKmkCd, C_CD_KMK)
         End Select
     End Sub
 
@@ -97,6 +80,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiKmkCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiKmkCd, C_CD_KMK)
         End Select
     End Sub
 
@@ -133,6 +118,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariHjoCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariHjoCd, C_CD_HJO)
         End Select
     End Sub
 
@@ -169,6 +156,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiHjoCd, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiHjoCd, C_CD_HJO)
         End Select
     End Sub
 
@@ -201,6 +190,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariBunKmkCd1, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariBunKmkCd1, C_CD_KMK)
         End Select
     End Sub
 
@@ -212,6 +203,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKariBunKmkCd2, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKariBunKmkCd2, C_CD_KMK)
         End Select
     End Sub
 
@@ -243,6 +236,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiBunKmkCd1, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiBunKmkCd1, C_CD_KMK)
         End Select
     End Sub
 
@@ -254,6 +249,8 @@ Partial Public Class FRM_C82_002
             Case Keys.Enter
                 e.Handled = True
                 Me.SelectNextControl(Me.txtKasiBunKmkCd2, True, True, True, True)
+            Case Keys.F4, Keys.Space
+                Call ShowCdSansyo(Me.txtKasiBunKmkCd2, C_CD_KMK)
         End Select
     End Sub
     '**********************************************************************************
