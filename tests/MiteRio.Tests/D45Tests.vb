@@ -14,12 +14,17 @@ Public Class D45Tests
     Private ReadOnly m_PgId As String = FK01.gstrPgID
     Private ReadOnly m_Kyoka As Integer = FK01.glngKyokaKbn
 
+    '画面の Load が書く担当者の画面設定（C15_UNYO、PG D45）がテストの前から有ったか
+    Private ReadOnly m_HadSettei As Boolean
+
     Public Sub New(ByVal fx As DbFixture)
+        m_HadSettei = DbFixture.Scalar("SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'D45'") IsNot Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         FK01.gstrPgID = m_PgId
         FK01.glngKyokaKbn = m_Kyoka
+        If Not m_HadSettei Then DbFixture.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'D45'")
     End Sub
 
     '得意先 ZK45（月締め・伝票毎外税）、複写先 ZK46、商品 ZK45H（売価 1,200・原価 500）
