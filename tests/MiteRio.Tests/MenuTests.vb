@@ -19,20 +19,20 @@ Public Class MenuTests
     Public Sub Load_ShowsOnlyTheProgramsTheStaffMayUse()
         Dim strInpMan As String = FK01.gstrInpMan
         Try
-            DbFixture.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, PG_ID, TAN_CD, KYOKA_KBN) VALUES ('0001', 'D06', '', 1), ('0001', 'D71', '', 1), ('0001', 'D71', 'ZT01', 0)")
+            DbFixture.Exec("INSERT INTO M30_KENGEN (KAISYA_CD, PG_ID, TAN_CD, KYOKA_KBN) VALUES ('0001', 'D16', '', 1), ('0001', 'DL11', '', 1), ('0001', 'DL11', 'ZT01', 0)")
             FK01.gstrInpMan = "ZT01"
             Using frm As New frmSysMenu
                 frm.Show()
                 System.Windows.Forms.Application.DoEvents()
                 Assert.False(FindButton(frm, "D01").Visible)
-                Assert.True(FindButton(frm, "D06").Visible AndAlso FindButton(frm, "D06").Enabled)
-                Assert.True(FindButton(frm, "D71").Visible)
-                Assert.False(FindButton(frm, "D71").Enabled)
+                Assert.True(FindButton(frm, "D16").Visible AndAlso FindButton(frm, "D16").Enabled)
+                Assert.True(FindButton(frm, "DL11").Visible)
+                Assert.False(FindButton(frm, "DL11").Enabled)
                 Assert.False(FindButton(frm, "DL18").Enabled)
             End Using
         Finally
             FK01.gstrInpMan = strInpMan
-            DbFixture.Exec("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND PG_ID IN ('D06', 'D71')")
+            DbFixture.Exec("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND PG_ID IN ('D16', 'DL11')")
             DbFixture.Exec("DELETE FROM C16_OPE_LOG WHERE INPMAN = 'ZT01'")
         End Try
     End Sub
