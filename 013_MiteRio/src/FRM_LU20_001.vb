@@ -423,13 +423,13 @@ Public Class FRM_LU20_001
         Dim txt As String = sender.GetType().Name
 
         Select Case txt
-            Case "Ctl_ColorText"
+            Case "Ctl_GcColorText"
                 If CType(sender, Ctl_GcColorText).DroppedDown = True Then rtn = True
-            Case "Ctl_ColorDate"
+            Case "Ctl_GcColorDate"
                 If CType(sender, Ctl_GcColorDate).DroppedDown = True Then rtn = True
-            Case "Ctl_ColorNum"
+            Case "Ctl_GcColorNum"
                 If CType(sender, Ctl_GcColorNum).DroppedDown = True Then rtn = True
-            Case "Ctl_ColorCombo"
+            Case "Ctl_GcColorCombo"
                 If CType(sender, Ctl_GcColorCombo).DroppedDown = True Then rtn = True
         End Select
 
@@ -757,7 +757,7 @@ FinishNoMsg:
                     Dim gokeiStartRow As Integer
 
                     ' Date-first orders hide the second date column and code-first orders hide the
-                    ' first. Kana orders keep the code column but relabel its header.
+                    ' first. Kana orders show the billing code too, in kana order.
                     Select Case m_Joken.Tyohyo
                         Case MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskCd, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskCd
                             .Columns(enmCol.KaisyuYmd2).Visible = False
@@ -765,10 +765,8 @@ FinishNoMsg:
                             .Columns(enmCol.KaisyuYmd1).Visible = False
                         Case MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
                             .Columns(enmCol.KaisyuYmd2).Visible = False
-                            .ColumnHeader.Cells(0, enmCol.SeqskCd).Text = "請求先カナ"
                         Case MDL_LU20_001.TyohyoSyu.SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.EigTanto_SeqskKm_YoteiYmd
                             .Columns(enmCol.KaisyuYmd1).Visible = False
-                            .ColumnHeader.Cells(0, enmCol.SeqskCd).Text = "請求先カナ"
                     End Select
 
                     '入金作成欄の表示／非表示
@@ -1317,7 +1315,7 @@ FinishNoMsg:
                     Select Case m_Joken.Tyohyo
                         Case MDL_LU20_001.TyohyoSyu.SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm, _
                              MDL_LU20_001.TyohyoSyu.EigTanto_SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
-                            .Cell("**請求先コードタイトル", 0, 0).Value = "請求先カナ"
+                            .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
 
                         Case Else
                             .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
@@ -1500,7 +1498,7 @@ FinishNoMsg:
                 Select Case m_Joken.Tyohyo
                     Case MDL_LU20_001.TyohyoSyu.SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.YoteiYmd_SeqskKm, _
                              MDL_LU20_001.TyohyoSyu.EigTanto_SeqskKm_YoteiYmd, MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
-                        .Cell("**請求先コードタイトル", 0, 0).Value = "請求先カナ"
+                        .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
 
                     Case Else
                         .Cell("**請求先コードタイトル", 0, 0).Value = "請求先コード"
@@ -1706,7 +1704,7 @@ FinishNoMsg:
                                     .SIME_YMD(1) = nykDenInfo.seqskRec.SIME_YMD1.ToString.PadLeft(2, "0"c)
                                     .KAISYU_CD(1) = nykDenInfo.seqskRec.KAISYU_CD1.Trim()
                                     .SIME_YMD(2) = nykDenInfo.seqskRec.SIME_YMD2.ToString.PadLeft(2, "0"c)
-                                    .KAISYU_CD(2) = nykDenInfo.seqskRec.KAISYU_CD3.Trim()
+                                    .KAISYU_CD(2) = nykDenInfo.seqskRec.KAISYU_CD2.Trim()
                                     .SIME_YMD(3) = nykDenInfo.seqskRec.SIME_YMD3.ToString.PadLeft(2, "0"c)
                                     .KAISYU_CD(3) = nykDenInfo.seqskRec.KAISYU_CD3.Trim()
                                     .KET_MD(0) = nykDenInfo.seqskRec.CHUKET_MD.Trim()
