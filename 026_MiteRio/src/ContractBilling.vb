@@ -355,7 +355,7 @@ Friend Module ContractBilling
                     End If
                     If hinInfo.HIN_CD.Trim <> CStr(.Item("HIN_CD")).Trim Then
                         '商品の情報が必要な場合、取得
-                        lngSts = FK02_Search_Hin(CStr(.Item("HIN_CD")).Trim, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, 0, 0)
+                        lngSts = FK02_Search_Hin(CStr(.Item("HIN_CD")).Trim, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
                         If lngSts <> 0 Then
                             PO_ErrMsg = "商品情報が取得できませんでした。商品ｺｰﾄﾞ=" & CStr(.Item("HIN_CD"))
                             Exit Try
@@ -647,6 +647,7 @@ Friend Module ContractBilling
                 PO_uriHd.GENKAKE_FL = genmGenKakeFl.Mae                  '現金売上
             End If
             PO_uriHd.TAX_PROC_FL = PI_kykHd.TAX_PROC_FL                 '消費税処理区分をコピー
+            PO_uriHd.TAX_HSU_FL = PI_kykHd.TAX_HSU_FL                   '消費税端数処理区分（得意先）をコピー（MakeUriBd の行別消費税が使う）
             PO_uriHd.JDATA_NO = 0
             PO_uriHd.JYU_NO = ""
             PO_uriHd.TOKSK_TNO = PI_kykHd.TOKSK_TNO

@@ -368,6 +368,11 @@ Public Class RecurringSalesForm
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message + vbNewLine + vbNewLine + st.GetMethod.ReflectedType.ToString + vbNewLine + st.GetMethod.Name
         Finally
+            '検索中の表示を閉じる
+            If m_frmSyori IsNot Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
             '画面のコントロールを制御
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -1,4 +1,4 @@
-''' <summary>F35 定期売上作成 (026): the contract lines due in the month and not yet billed, and the advance slips' tax.</summary>
+''' <summary>F35 定期売上作成 (026): the contract lines due in the month and not yet billed, F5's sales slip, and the advance slips' tax.</summary>
 <Collection("db")>
 Public Class F35Tests
 
@@ -26,6 +26,52 @@ Public Class F35Tests
             DbFixture.Exec("DELETE FROM D46_KYK_BD WHERE DATA_NO = 9031")
             DbFixture.Exec("DELETE FROM D11_URI_HD WHERE DATA_NO = 9831")
             DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'T8031'")
+        End Try
+    End Sub
+
+    '定期売上の計上月を検索して F5 作成：契約の明細から掛売上の伝票（商品行と消費税行）ができる
+    <Fact>
+    Public Sub SearchAndF5_WritesTheCreditSlipOfTheDueLine()
+        Dim strPgId As String = FK01.gstrPgID
+        Dim saiban() As Object = {DbFixture.Scalar("SELECT DATA_NO FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'"),
+                                  DbFixture.Scalar("SELECT NEN_NO FROM C04_SAIBANKO WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5' AND SETL_YMD = '20270399'")}
+        Try
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, SIME_YMD1, TAX_PROC_FL, TAX_HSU_FL, SIYO_KBN, EIG_TNT_CD) " &
+                           "VALUES ('0001', 'T8032', '定期商事', '定期', 'T8032', 1, 20, 1, 2, 1, '9999')")
+            DbFixture.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'T8032H', '保守', 'A1', 1)")
+            DbFixture.Exec("INSERT INTO D45_KYK_HD (KAISYA_CD, DATA_NO, KYK_NO, KYK_YMD, SEQSK_CD, TOKSK_CD, HIN_CD, HIN_NM1, KAZEI_CD, TAX_PROC_FL, KAISU, KYK_URI_TYPE_FL) " &
+                           "VALUES ('0001', 9032, '   800032', '20261101', 'T8032', 'T8032', 'T8032H', '保守', 'A1', 1, 1, 0)")
+            DbFixture.Exec("INSERT INTO D46_KYK_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, URI_YMD, YOTEI_SUR, YOTEI_TANKA, YOTEI_KIN) VALUES ('0001', 9032, 1, 1, '20261205', 1, 10005, 10005)")
+            FK01.gstrPgID = "F35"
+            Using closer As New MsgBoxCloser, frm As New RecurringSalesForm
+                frm.Show()
+                frm.txtKeijoYm.Text = "202612"
+                frm.txtTokskCd.Text = "T8032"
+                MsgBoxCloser.CallPrivate(frm, "btnSearch_Click", Nothing, EventArgs.Empty)
+                MsgBoxCloser.CallPrivate(frm, "SubF5Syori")
+                Assert.StartsWith("対象の売上伝票を作成しました", closer.Texts.Last)
+            End Using
+            '請求先の締日（20日）の掛売上、消費税は得意先の端数処理（10,005 の 10% = 1,000.5 → 1,001）で消費税行に
+            Dim ds As New DataSet
+            FK01.gcnnMain.ExecuteAdapter("SELECT H.GENKAKE_FL, H.SIME_YMD, B.DENKU_CD, B.KIN, B.ZEI, B.IKKATUZEI FROM D11_URI_HD AS H INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO " &
+                                         "WHERE H.KYK_DATA_NO = 9032 AND H.KYK_MEI_SEQ = 1 ORDER BY B.MEI_SEQ", ds, "")
+            Assert.Equal({"1 20261220 510 10005 1001 0", "1 20261220 961 0 0 1001"},
+                         ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v).Trim))).ToArray)
+        Finally
+            FK01.gstrPgID = strPgId
+            DbFixture.Exec("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'F35' AND TANID = 'PC01'")
+            For Each strTbl As String In {"R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "R13_KAISYU_YOTEI"}
+                DbFixture.Exec("DELETE FROM " & strTbl & " WHERE SEQSK_CD = 'T8032'")
+            Next
+            For Each strTbl As String In {"D12_URI_BD", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "R31_SOUKO_HIN", "D11_URI_HD"}
+                DbFixture.Exec("DELETE FROM " & strTbl & " WHERE DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE KYK_DATA_NO = 9032)")
+            Next
+            DbFixture.Exec("DELETE FROM D45_KYK_HD WHERE DATA_NO = 9032")
+            DbFixture.Exec("DELETE FROM D46_KYK_BD WHERE DATA_NO = 9032")
+            DbFixture.Exec("DELETE FROM M52_HIN WHERE HIN_CD = 'T8032H'")
+            DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'T8032'")
+            DbFixture.Exec("UPDATE C03_SAIBANOYA SET DATA_NO = @p0 WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'", saiban(0))
+            DbFixture.Exec("UPDATE C04_SAIBANKO SET NEN_NO = @p0 WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5' AND SETL_YMD = '20270399'", saiban(1))
         End Try
     End Sub
 
