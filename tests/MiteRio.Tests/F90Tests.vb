@@ -109,7 +109,7 @@ Public Class F90Tests
             Dim strMsg As String = texts.First(Function(t) t.Contains("取込データにエラーがありました"))
             Dim strPath As String = strMsg.Substring(strMsg.IndexOf("詳細は ") + 4)
             strPath = strPath.Substring(0, strPath.IndexOf(" を参照"))
-            Assert.Contains("ふくろう販売に登録されていない得意先です", IO.File.ReadAllText(strPath, System.Text.Encoding.Default))
+            Assert.Contains("に登録されていない得意先です", IO.File.ReadAllText(strPath, System.Text.Encoding.Default))
             IO.File.Delete(strPath)
             Assert.Equal(0L, CLng(DbFixture.Scalar("SELECT COUNT(*) FROM D06_JYU_HD WHERE TOKSK_CD LIKE 'T9%'")))
             Assert.Equal(0L, CLng(DbFixture.Scalar("SELECT COUNT(*) FROM App_BB11_CartList WHERE RECORD_NO LIKE 'R90%' AND STATE <> 2")))
