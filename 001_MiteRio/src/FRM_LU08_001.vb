@@ -104,6 +104,12 @@ Public Class FRM_LU08_001
         FK04.FK04_GetComboSelectIndex(cboJigyou, m_Joken.JigyouCd, True, -1, 0)
     End Sub
 
+    Private Sub FRM_LU08_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+    End Sub
+
     Private Sub AddLabel(ByVal PI_Parent As Control, ByVal PI_Title As String, ByVal PI_X As Integer, ByVal PI_Y As Integer)
         Dim lbl As New Label With {.Text = PI_Title, .AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft}
         lbl.SetBounds(PI_X, PI_Y, If(PI_Title.Length <= 2, 24, 130), 24)

@@ -33,6 +33,12 @@ Public Class ContractReportForm
         m_Joken.Initialize()
     End Sub
 
+    Private Sub ContractReportForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+    End Sub
+
     '---------------------------------------------------------------------------------
     ' 詳細設定：抜粋条件を入れてもらい、OK なら持つ
     '---------------------------------------------------------------------------------

@@ -39,6 +39,8 @@ Module MDL_DL11_Main
             If frm.DialogResult = DialogResult.Abort Then
                 frm.Dispose()
             Else
+                'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+                Call FK01_UpdateActivePG(gstrPgID, frm.Handle, strErrMsg)
                 Application.Run(frm)
             End If
 

@@ -63,6 +63,8 @@ Public Class FRM_DL18_001
     End Sub
 
     Private Sub FRM_DL18_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, "")
         '共有設定を読む
         m_Joken.Initialize()
         chkInjiNykMei.Checked = m_Joken.injiNykMei

@@ -100,6 +100,8 @@ Public Class FRM_DL22_001
     End Function
 
     Private Sub FRM_DL22_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, "")
         '共有設定を読む
         m_Joken.Initialize()
         With m_Joken

@@ -166,6 +166,8 @@ namespace MiteRio
 		public FRM_C15_001()
 		{
 			InitializeComponent();
+			// プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+			this.Load += (s, e) => { IntPtr h = this.Handle; string msg = ""; FK01.FK01_UpdateActivePG(FK01.gstrPgID, ref h, ref msg); };
 
 			// 会計連動ソフト（FKDef.genmKaikeiSoft）
 			foreach (string strNm in new string[] { "なし", "弥生", "奉行i", "大臣" })

@@ -34,6 +34,12 @@ Public Class FRM_C30_001
         Next
     End Sub
 
+    Private Sub FRM_C30_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+    End Sub
+
     '実行
     Protected Overrides Sub SubF5Syori()
 

@@ -113,6 +113,12 @@ Public Class FRM_D16_001
         If FK01.gstrAddParam IsNot Nothing AndAlso FK01.gstrAddParam.Length > 1 Then txtNykDataNo.Text = FK01.gstrAddParam(1)
     End Sub
 
+    Private Sub FRM_D16_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+    End Sub
+
     Private Function AddText(ByVal PI_Parent As Control, ByVal PI_Title As String, ByVal PI_X As Integer, ByVal PI_Y As Integer, ByVal PI_Width As Integer) As TextBox
         Dim lbl As New Label With {.Text = PI_Title, .AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft}
         lbl.SetBounds(PI_X, PI_Y, If(PI_Title.Length <= 2, 24, 150), 24)

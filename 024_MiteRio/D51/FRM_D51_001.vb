@@ -78,6 +78,12 @@ Public Class FRM_D51_001
         Next
     End Sub
 
+    Private Sub FRM_D51_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+    End Sub
+
     Private Shared Function NewGrid(ByVal PI_Dock As DockStyle) As DataGridView
         Return New DataGridView With {.Dock = PI_Dock, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
                                       .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.CellSelect}

@@ -76,6 +76,12 @@ Public Class FRM_D73_001
         Next
     End Sub
 
+    Private Sub FRM_D73_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg)
+    End Sub
+
     Private Sub AddCol(ByVal PI_Name As String, ByVal PI_Title As String, ByVal PI_Width As Integer, Optional ByVal PI_Kin As Boolean = False)
         Dim col As New DataGridViewTextBoxColumn With {.Name = PI_Name, .DataPropertyName = PI_Name, .HeaderText = PI_Title, .Width = PI_Width, .ReadOnly = True}
         If PI_Kin Then

@@ -141,6 +141,8 @@ Public Class FRM_LU33_001
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
+        'プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+        Call FK01_UpdateActivePG(gstrPgID, Me.Handle, "")
         AddHandler cboTyohyo.SelectedIndexChanged, AddressOf cboTyohyo_SelectedIndexChanged
     End Sub
 

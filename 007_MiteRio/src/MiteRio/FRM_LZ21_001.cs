@@ -29,6 +29,8 @@ namespace MiteRio
             this.ClientSize = new Size(1000, 640);
             this.StartPosition = FormStartPosition.CenterScreen;
             this.btnF5.Text = "集計";
+            // プログラムの起動場所をアクティブにする（メニューが画面を前に出すときに使う）
+            this.Load += (s, e) => { IntPtr h = this.Handle; string msg = ""; FK01.FK01_UpdateActivePG(FK01.gstrPgID, ref h, ref msg); };
 
             AddLabel("期間", 10, 12);
             txtKikanFr.SetBounds(90, 10, 110, 22);
