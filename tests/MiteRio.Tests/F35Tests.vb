@@ -46,6 +46,7 @@ Public Class F35Tests
             Using closer As New MsgBoxCloser, frm As New RecurringSalesForm
                 frm.Show()
                 frm.txtKeijoYm.Text = "202612"
+                frm.radKykUriType_TeikiUri.Checked = True
                 frm.txtTokskCd.Text = "T8032"
                 MsgBoxCloser.CallPrivate(frm, "btnSearch_Click", Nothing, EventArgs.Empty)
                 MsgBoxCloser.CallPrivate(frm, "SubF5Syori")
