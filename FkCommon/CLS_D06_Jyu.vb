@@ -161,18 +161,29 @@ Public Class CLS_D06_Jyu
                 End If
             End If
 
+            '行数（税の行No から後の消費税行は数えない）と取引金額合計（CLS_D11_Uri と同じく 内税金額 + 一括税）
+            Dim intLineCnt As Integer = 0
+            Dim decTotalKin As Decimal = 0
+            For Each bd As gtypJyuBd In PI_Hd.Bd
+                If bd.DelChk Then Continue For
+                decTotalKin += bd.ZEIOFF + bd.IKKATUZEI
+                If bd.LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then intLineCnt += 1
+            Next
+
             Dim dtmSvr As Date = CDate(PI_SvrTime)
             With PI_Hd
+                '請求先は得意先マスタの請求先コード
                 intRet = m_cnn.RunSql("INSERT INTO D06_JYU_HD (KAISYA_CD, DATA_NO, JDATA_NO, JYU_NO, DEN_YMD, SETL_YMD, NOUKI_YMD, JYU_STATE," &
                     " NOUNYU_NM1, NOUNYU_NM2, GOTANTOU, POST_NO, ADR1, ADR2, TELNO, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_TNO," &
                     " GENKAKE_FL, TAX_PROC_FL, TAX_HSU_FL, KNG_HSU_FL, TAN_CD, BUKA_CD, JIGYOU_CD, VESSEL_NAME_TITLE, CHECK_FL, DENHA_FL," &
-                    " APPROVAL_FL, APPROVER_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES (" &
+                    " APPROVAL_FL, APPROVER_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER, SEQSK_CD, LINE_CNT, TOTAL_KIN) VALUES (" &
                     "@p0, @p1, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16, @p17," &
-                    " @p18, @p19, @p20, @p21, @p22, @p23, @p24, @p25, @p26, @p27, @p28, @p29, @p30, @p30, @p31, 1)", 0,
+                    " @p18, @p19, @p20, @p21, @p22, @p23, @p24, @p25, @p26, @p27, @p28, @p29, @p30, @p30, @p31, 1," &
+                    " ISNULL((SELECT SEQSK_CD FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p14), ''), @p32, @p33)", 0,
                     .KAISYA_CD, .JDATA_NO, .JYU_NO, .DEN_YMD, .SETL_YMD, .NOUKI_YMD, CInt(.JYU_STATE),
                     .NOUNYU_NM1, .NOUNYU_NM2, .GOTANTOU, .POST_NO, .ADR1, .ADR2, .TELNO, .TOKSK_CD, .TOKSK_NM1, .TOKSK_NM2, .TOKSK_TNO,
                     CInt(.GENKAKE_FL), CInt(.TAX_PROC_FL), CInt(.TAX_HSU_FL), CInt(.KNG_HSU_FL), .TAN_CD, .BUKA_CD, .JIGYOU_CD,
-                    .VESSEL_NAME_TITLE, .CHECK_FL, .DENHA_FL, CInt(.APPROVAL_FL), .APPROVER_CD, dtmSvr, .INPMAN)
+                    .VESSEL_NAME_TITLE, .CHECK_FL, .DENHA_FL, CInt(.APPROVAL_FL), .APPROVER_CD, dtmSvr, .INPMAN, intLineCnt, decTotalKin)
                 If intRet <> Com01Def.Com01Err.Ok Then Return SqlResult(intRet, "受注ヘッダ", PO_ErrMsg)
 
                 For Each bd As gtypJyuBd In .Bd

@@ -14,7 +14,7 @@ Public Class F90Tests
 
     'マスタとカート（受注A: 2 行、受注B: 1 行）を作り、一覧を表示して、PI_HoldHtuNo の行を 保留 にして F5 で取り込む
     Private Function RunImport(ByVal PI_TokskCd As String, ByVal PI_SoryoHinCd As String, ByVal PI_HoldHtuNo As String) As List(Of String)
-        DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, GENKAKE_FL, TAX_PROC_FL) VALUES ('0001', 'T901', 'テスト商事', 'テスト', 'T901', '9999', 1, 1)")
+        DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, EIG_TNT_CD, GENKAKE_FL, TAX_PROC_FL) VALUES ('0001', 'T901', 'テスト商事', 'テスト', 'T9SQ', '9999', 1, 1)")
         DbFixture.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, LEAD_TIME, GENKA_HOU, HGEN_TNK_NUKI) VALUES ('0001', 'Z901', 'ペン', '本', 2, 0, 60), ('0001', 'Z9SR', '送料', '式', 0, 0, 0)")
         DbFixture.Exec("INSERT INTO M01_KAZEI_HD (KAZEI, KAZEI_RM, ZEIBUN) VALUES ('Z1', '課税10%', 1)")
         DbFixture.Exec("INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU, ZEIRIT) VALUES ('Z1', '20191001', 10)")
@@ -60,6 +60,7 @@ Public Class F90Tests
     End Function
 
     '受注A だけが 1 枚の受注伝票（商品 2 行・送料 1 行・伝票外税の消費税行）になり、そのカート行は取込済、保留の受注B は残る
+    'ヘッダには受注照会が読む請求先・行数（消費税行を除く）・取引金額合計が入る
     <Fact>
     Public Sub Import_MakesOneOrder_AndKeepsTheHeldOneBack()
         Dim c() As Object = Counters()
@@ -68,13 +69,15 @@ Public Class F90Tests
             Assert.Contains(texts, Function(t) t.Contains("1件の受注伝票を作成しました"))
 
             Dim ds As New DataSet
-            FK01.gcnnMain.ExecuteAdapter("SELECT B.DENKU_CD, B.HIN_CD, B.KIN, B.ZEI, B.IKKATUZEI, B.B_RECORD_NO, H.TOKSK_TNO, H.APPROVAL_FL FROM D06_JYU_HD AS H" &
+            FK01.gcnnMain.ExecuteAdapter("SELECT B.DENKU_CD, B.HIN_CD, B.KIN, B.ZEI, B.IKKATUZEI, B.B_RECORD_NO, H.TOKSK_TNO, H.APPROVAL_FL," &
+                                         " H.SEQSK_CD, H.LINE_CNT, H.TOTAL_KIN FROM D06_JYU_HD AS H" &
                                          " INNER JOIN D07_JYU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.JDATA_NO = H.JDATA_NO" &
                                          " WHERE H.KAISYA_CD = '0001' AND H.TOKSK_CD = 'T901' ORDER BY B.JMEI_SEQ", ds, "")
             Dim rows = ds.Tables(0).Rows
             Assert.Equal(4, rows.Count)
             Assert.Equal(m_HtuA.Substring(10), CStr(rows(0)("TOKSK_TNO")))
             Assert.Equal(CInt(FKDef.genmApprovalFl.EndApprove), CInt(rows(0)("APPROVAL_FL")))
+            Assert.Equal({"T9SQ", "3", "2750"}, {CStr(rows(0)("SEQSK_CD")), CStr(rows(0)("LINE_CNT")), CDec(rows(0)("TOTAL_KIN")).ToString("0")})
             Assert.Equal("R902", CStr(rows(1)("B_RECORD_NO")))
             Assert.Equal("Z9SR", CStr(rows(2)("HIN_CD")))
             Assert.Equal(500D, CDec(rows(2)("KIN")))
