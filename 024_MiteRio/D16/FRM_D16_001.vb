@@ -229,6 +229,13 @@ Public Class FRM_D16_001
         RefreshKesiTotal()
     End Sub
 
+    '数値にならない今回消込は表が受け付けない（DataError）：更新のときと同じ数値のメッセージを出し、入力を取り消す
+    '（編集中のまま残すと表示の読み直しのあと表のクリックで落ちる）
+    Private Sub grd_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles grd.DataError
+        MessageBox.Show("今回消込には数値を入力して下さい。（" & (e.RowIndex + 1) & "行目）", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        grd.CancelEdit()
+    End Sub
+
     '---------------------------------------------------------------------------------
     ' F10 更新：入力した今回消込を消込データに書く
     '---------------------------------------------------------------------------------

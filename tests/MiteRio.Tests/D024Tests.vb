@@ -99,6 +99,34 @@ Public Class D024Tests
         End Try
     End Sub
 
+    '画面: 今回消込に数値でない入力は画面の数値のメッセージになり、そのまま F5 表示で読み直しても次の表のクリックで落ちない
+    <Fact>
+    Public Sub D16_Screen_NonNumericEntryGetsTheMessage_AndF5Reloads()
+        Dim strParam() As String = FK01.gstrAddParam
+        Try
+            InsertD16Rows("ZT1")
+            MiteRio.MDL_D16_001.m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
+            FK01.gstrAddParam = {"", "99601"}
+            Using closer As New MsgBoxCloser, frm As New MiteRio.FRM_D16_001
+                frm.Show()
+                System.Windows.Forms.Application.DoEvents()
+                Dim grd = CType(frm.GetType.GetProperty("grd", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), System.Windows.Forms.DataGridView)
+                Assert.Equal(3, grd.Rows.Count)
+                grd.CurrentCell = grd.Rows(0).Cells("KON_KESI")
+                grd.BeginEdit(True)
+                grd.EditingControl.Text = "abc"
+                grd.EndEdit()
+                Assert.Contains(closer.Texts, Function(t) t.Contains("今回消込には数値を入力して下さい。（1行目）"))
+                CType(frm.Controls.Find("btnF5", True)(0), System.Windows.Forms.Button).PerformClick()
+                grd.CurrentCell = grd.Rows(1).Cells("KON_KESI")
+                Assert.Equal(3, grd.Rows.Count)
+            End Using
+        Finally
+            FK01.gstrAddParam = strParam
+            DeleteD16Rows()
+        End Try
+    End Sub
+
     '-------------------------------------------------------------------------------------------------
     ' D51 棚卸
     '-------------------------------------------------------------------------------------------------
