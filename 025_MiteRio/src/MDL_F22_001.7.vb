@@ -293,8 +293,8 @@ Partial Module MDL_F22_001
             'リターンコードクリア
             PO_ErrMsg = ""
 
-            ' Same case split as the sales pass. Any other value updates nothing and returns 0.
-            Select Case g_nUriTenkiKbn
+            ' The purchase posting unit picks the case. Any other value updates nothing and returns 0.
+            Select Case g_nSirTenkiKbn
                 ' Purchase rows mirror sales. The debit takes the net amount with its tax in
                 ' KARI_ZEI, and the credit takes the full amount with zero credit tax. ZEIOFF 1000
                 ' and ZEI 100 give KARI_GAK 1000, KARI_ZEI 100 and KASI_GAK 1100.

@@ -104,6 +104,20 @@ Public Class SiwakeTests
         Assert.Equal(15, SiwakeProc(Nothing, "2026/07/01 09:05:00", strMsg))
     End Sub
 
+    '売上 出力なし・仕入 伝票転記: 仕入は仕入の転記種類で書かれ、書いた仕入だけが転記済になる（出力しない売上は未転記のまま）
+    <Fact>
+    Public Sub SiwakeProc_PurchasePassFollowsThePurchaseSetting()
+        InsertUri(99121, 1000, 0)
+        DbFixture.Exec("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, SIRSK_CD, BUKA_CD, TAX_PROC_FL, KEIJO_FL) VALUES ('0001', 99122, '20260612', 99122, 'ZS01', 'ZB1', 1, 1)")
+        DbFixture.Exec("INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, KIN, ZEIOFF, ZEI) VALUES ('0001', 99122, 1, 'Z11', 5000, 5000, 500)")
+        g_nUriTenkiKbn = genmTenkiKbn.None : g_nShaTenkiKbn = genmTenkiKbn.None
+
+        Dim f()() As String = LinesOf(RunSiwake(), "99122")
+        Assert.Equal({"510", "5000", "500", "300", "5500"}, {f(0)(5), f(0)(7), f(0)(8), f(0)(13), f(0)(15)})
+        Assert.Equal(1, CInt(DbFixture.Scalar("SELECT TENSO_FL FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 99122")))
+        Assert.Equal(0, CInt(DbFixture.Scalar("SELECT TENSO_FL FROM D11_URI_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 99121")))
+    End Sub
+
     '摘要: 科目設定に摘要が無ければ摘要設定に従う（データNo: 得意先・奉行補助・伝票No・データNo、摘要: 伝票の摘要1＋摘要2）
     <Fact>
     Public Sub SiwakeProc_TekiyouFollowsTheSetting()
