@@ -60,7 +60,13 @@ Module MDL_Main
             m_VerChkFileNm = ReadVerChkFileNm()
             m_selfUserId = gcnnMain.DatabaseNm
 
+            '端末管理（C01_TANMATU）にこの端末を稼動中として記録する
+            If FncEntry_C01_TANMATU(strErrMsg) <> 0 Then Exit Try
+
             Application.Run(New frmSysMenu)
+
+            '端末管理のこの端末の行を戻す
+            Call FncClear_C01_TANMATU(gstrTanmatu, "")
 
             FK01_Finalize()
 

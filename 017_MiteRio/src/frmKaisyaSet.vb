@@ -44,6 +44,8 @@ Public Class frmKaisyaSet
             End If
 
             If SetKaisya(m_lstKaisya(lstKaisya.SelectedIndex), strMsg) <> 0 Then Exit Try
+            '端末管理（C01_TANMATU）の会社も切り替える
+            Call FncEntry_C01_TANMATU(strMsg)
 
             Me.DialogResult = DialogResult.OK
             Me.Close()

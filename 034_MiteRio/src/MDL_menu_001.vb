@@ -137,7 +137,7 @@ Public Module MDL_Menu_001
     '*
     '*    作成日付  : H20.02.12
     '============================================================================
-    Private Function FncClear_C01_TANMATU(ByVal PI_RisId As String, _
+    Public Function FncClear_C01_TANMATU(ByVal PI_RisId As String, _
                                       ByRef PO_ErrMsg As String) As Integer
 
         Const FncNm As String = "FncClear_C01_TANMATU"
@@ -251,6 +251,28 @@ Public Module MDL_Menu_001
 
 PROC_EXIT:
         Return (intRtn)
+
+    End Function
+
+    '==========================================================================
+    '   関 数 名  :  FncEntry_C01_TANMATU
+    '   機能説明  :  端末マスタのこの端末の行を稼動中にする（会社・担当者・PC名）
+    '   備    考  :  メニューの起動時と会社選択の後。終了時は FncClear_C01_TANMATU で戻す
+    '
+    '   引    数  :   ARG1  -  IN/OUT  -  String : エラーメッセージ
+    '
+    '   復 帰 値  :   0:正常      0以外:エラー
+    '==========================================================================
+    Public Function FncEntry_C01_TANMATU(ByRef PO_ErrMsg As String) As Integer
+
+        PO_ErrMsg = ""
+        If FK01.gcnnMain.RunSql("UPDATE C01_TANMATU SET ACTKBN = 1, NETBIOS = @p0, KAISYA_CD = @p1, INPMAN = @p2, MNT_YMD = GETDATE() " &
+                                "WHERE RTRIM(RISID) = @p3", 0,
+                                Trim(FK01.gstrTanmatuName), FK01.gstrKaiCd, Trim(FK01.gstrInpMan), Trim(FK01.gstrTanmatu)) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "端末マスタの更新に失敗しました。"
+            Return -255
+        End If
+        Return 0
 
     End Function
 

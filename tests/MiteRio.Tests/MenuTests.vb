@@ -1,4 +1,4 @@
-''' <summary>The main menu (017 frmSysMenu): rights filtering at start and the approval notices.</summary>
+''' <summary>The main menu (017 frmSysMenu): rights filtering at start, the approval notices, the terminal's row and test-data delete.</summary>
 <Collection("db")>
 Public Class MenuTests
 
@@ -64,6 +64,53 @@ Public Class MenuTests
             FK01.gunyURI_APPROVAL_DENPYO = enmUri
             DbFixture.Exec("DELETE FROM D11_URI_HD WHERE DATA_NO BETWEEN 90001 AND 90005")
             DbFixture.Exec("DELETE FROM M29_TANTO WHERE KAISYA_CD = '0001' AND TAN_CD IN ('ZT01', 'ZT03')")
+        End Try
+    End Sub
+
+    'メニューを起動すると、端末管理（C01_TANMATU）のその端末の行が稼動中になり、会社・担当者・PC名が入る
+    <Fact>
+    Public Sub Main_RecordsTheTerminalAsActive()
+        Try
+            DbFixture.Exec("INSERT INTO C01_TANMATU (RISID) VALUES ('ZT19')")
+            Dim psi As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName,
+                                            """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FkHb_Menu.exe") & """ 0001 9999 ZT19 PC01") With {.UseShellExecute = False}
+            Using prc As Process = Process.Start(psi)
+                Dim strRow As String = ""
+                For intWait As Integer = 1 To 300
+                    strRow = CStr(DbFixture.Scalar("SELECT ACTKBN || ',' || KAISYA_CD || ',' || INPMAN || ',' || NETBIOS FROM C01_TANMATU WHERE RISID = 'ZT19'"))
+                    If strRow.StartsWith("1") OrElse prc.HasExited Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                If Not prc.HasExited Then prc.Kill()
+                Assert.Equal("1,0001,9999,PC01", strRow)
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM C01_TANMATU WHERE RISID = 'ZT19'")
+        End Try
+    End Sub
+
+    '会社選択で会社を切り替えると、端末管理の行の会社も切り替わる
+    <Fact>
+    Public Sub KaisyaSet_SwitchesTheTerminalsCompany()
+        Try
+            DbFixture.Exec("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM) VALUES ('ZK19', 'テスト会社')")
+            DbFixture.Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) SELECT 'ZK19', PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'KESSAN_MD'")
+            DbFixture.Exec("INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, FROM_YMD, TO_YMD) SELECT 'ZK19', SETL_YMD, FROM_YMD, TO_YMD FROM C02_HANB_NDO WHERE KAISYA_CD = '0001'")
+            For Each strKaiCd As String In {"ZK19", "0001"}
+                Using frm As New frmKaisyaSet, msg As New MsgBoxCloser
+                    Dim lst As System.Windows.Forms.ListBox = CType(frm.Controls.Find("lstKaisya", True)(0), System.Windows.Forms.ListBox)
+                    lst.SelectedIndex = lst.FindString(strKaiCd)
+                    MsgBoxCloser.CallPrivate(frm, "btnOK_Click", Nothing, EventArgs.Empty)
+                    Assert.Empty(msg.Texts)
+                End Using
+                Assert.Equal(strKaiCd, FK01.gstrKaiCd)
+                Assert.Equal(strKaiCd & ",1", CStr(DbFixture.Scalar("SELECT KAISYA_CD || ',' || ACTKBN FROM C01_TANMATU WHERE RISID = 'PC01'")))
+            Next
+        Finally
+            DbFixture.Exec("UPDATE C01_TANMATU SET ACTKBN = 0, NETBIOS = ' ', KAISYA_CD = ' ', INPMAN = ' ' WHERE RISID = 'PC01'")
+            DbFixture.Exec("DELETE FROM C02_HANB_NDO WHERE KAISYA_CD = 'ZK19'")
+            DbFixture.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = 'ZK19'")
+            DbFixture.Exec("DELETE FROM M02_KAISYA WHERE KAISYA_CD = 'ZK19'")
         End Try
     End Sub
 
