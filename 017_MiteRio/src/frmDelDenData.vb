@@ -1,6 +1,7 @@
 '*******************************************************************************
 '** 機能       : テストデータ削除（メインメニュー 処理会社 → テストデータ削除。担当者 9999 のみ）
-'**              処理中の会社の伝票データ（伝票・伝票履歴のテーブル Dnn_*/DRnn_*）を全て削除する。
+'**              処理中の会社の伝票データ（伝票・伝票履歴のテーブル Dnn_*/DRnn_*、伝票から作る台帳・予定の
+'**              テーブル Rnn_*）を全て削除する。マスタは残す。
 '**              会社データ削除と共通の、会社コードを持つテーブルの取得と削除もここに置く。
 '*******************************************************************************
 Public Class frmDelDenData
@@ -84,7 +85,7 @@ Public Class frmDelDenData
     End Sub
 
     '''=========================================================================
-    '''<summary>会社コード（KAISYA_CD）を持つテーブルの一覧（PI_DenOnly=True の時は伝票のテーブル D* だけ）</summary>
+    '''<summary>会社コード（KAISYA_CD）を持つテーブルの一覧（PI_DenOnly=True の時は伝票のテーブル D* と台帳・予定 R* だけ）</summary>
     '''<returns>0=正常終了、0以外=異常終了</returns>
     '''=========================================================================
     Friend Shared Function GetKaisyaTables(ByVal PI_DenOnly As Boolean, ByRef PO_Tables As List(Of String), ByRef PO_ErrMsg As String) As Integer
@@ -102,7 +103,7 @@ Public Class frmDelDenData
         End If
         For Each dr As DataRow In ds.Tables(0).Rows
             Dim strTable As String = UCase(CStr(dr("TBL")))
-            If Not PI_DenOnly OrElse strTable.StartsWith("D") Then PO_Tables.Add(strTable)
+            If Not PI_DenOnly OrElse strTable.StartsWith("D") OrElse strTable.StartsWith("R") Then PO_Tables.Add(strTable)
         Next
         Return 0
 

@@ -114,4 +114,25 @@ Public Class MenuTests
         End Try
     End Sub
 
+    'テストデータ削除（処理中の会社）: 伝票とともに、伝票から作った台帳・予定（R*）の行も消え、マスタは残る
+    <Fact>
+    Public Sub DelDenData_DeletesTheLedgerRowsWithTheSlips()
+        Try
+            DbFixture.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO) VALUES ('ZK19', 1)")
+            DbFixture.Exec("INSERT INTO R11_URINYUKN (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD) VALUES ('ZK19', '5', 1, '10')")
+            DbFixture.Exec("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM) VALUES ('ZK19', 'ZT01', 'テスト')")
+            FK01.gstrKaiCd = "ZK19"
+            Using frm As New frmDelDenData, msg As New MsgBoxCloser
+                MsgBoxCloser.CallPrivate(frm, "btnDelete_Click", Nothing, EventArgs.Empty)
+            End Using
+            Assert.Equal("0,0,1", CStr(DbFixture.Scalar("SELECT (SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'ZK19') || ',' || " &
+                                                     "(SELECT COUNT(*) FROM R11_URINYUKN WHERE KAISYA_CD = 'ZK19') || ',' || (SELECT COUNT(*) FROM M29_TANTO WHERE KAISYA_CD = 'ZK19')")))
+        Finally
+            FK01.gstrKaiCd = "0001"
+            For Each strTable As String In {"D11_URI_HD", "R11_URINYUKN", "M29_TANTO", "C16_OPE_LOG"}
+                DbFixture.Exec("DELETE FROM " & strTable & " WHERE KAISYA_CD = 'ZK19'")
+            Next
+        End Try
+    End Sub
+
 End Class
