@@ -469,17 +469,18 @@ Partial Public Class frmSysMenu
             '行高さ計算
             Dim BangoFontHeight As Integer
             Dim BangoFontHeight1 As Double
-            ' 16 / 32 = 0.5, Ceiling gives 1, plus 1 gives 2, times 6 gives a 12 px label height.
+            ' 16 / 32 = 0.5, Ceiling gives 1, plus 1 gives 2, times 6 gives a 12 px label height,
+            ' or one line of the panel's font where that is taller (mono draws no text in less).
             BangoFontHeight1 = BangoHeight / 32
             BangoFontHeight = Math.Ceiling((BangoFontHeight1)) + 1
-            Dim BangoFontHeight2 As Integer = (BangoFontHeight) * 6
+            Dim BangoFontHeight2 As Integer = Math.Max((BangoFontHeight) * 6, pnlInfoMain.Font.Height)
             ApproveLinkLabel(0).Size = New System.Drawing.Size(207, BangoFontHeight2)
             ApproveLinkLabel(0).Location = PO_xy
             pnlInfoMain.Controls.Add(ApproveLinkLabel(0))
             ply = ApproveLinkLabel(0).Size
             PO_xy = ApproveLinkLabel(0).Location
-            ' The next label goes 12 + 10 = 22 px lower. From the timer's start of (4, 8), labels
-            ' sit at y = 8, 30, 52, and so on.
+            ' The next label goes its height + 10 px lower. With 12 px labels and the timer's start
+            ' of (4, 8), labels sit at y = 8, 30, 52, and so on.
             PO_xy = New Point(4, PO_xy.Y + ply.Height + 10)
 
             AddHandler ApproveLinkLabel(0).Click, AddressOf ApproveLinkLabel_Click
@@ -529,7 +530,7 @@ Partial Public Class frmSysMenu
                 Dim RowHeight1 As Double
                 RowHeight1 = Height / 32
                 RowHeight = Math.Ceiling((RowHeight1)) + 1
-                Dim RokugatuPage_rowheight2 As Integer = (RowHeight) * 6
+                Dim RokugatuPage_rowheight2 As Integer = Math.Max((RowHeight) * 6, pnlInfoMain.Font.Height)
                 ApproveLinkLabel(i + 1).Size = New System.Drawing.Size(207, RokugatuPage_rowheight2)
                 ApproveLinkLabel(i + 1).Location = PO_xy
                 pnlInfoMain.Controls.Add(ApproveLinkLabel(i + 1))
