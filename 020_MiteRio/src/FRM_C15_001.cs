@@ -170,11 +170,11 @@ namespace MiteRio
 			this.Load += (s, e) => { IntPtr h = this.Handle; string msg = ""; FK01.FK01_UpdateActivePG(FK01.gstrPgID, ref h, ref msg); };
 
 			// 会計連動ソフト（FKDef.genmKaikeiSoft）
-			foreach (string strNm in new string[] { "なし", "弥生", "奉行i", "大臣" })
+			foreach (string strNm in new string[] { "なし", "弥生", "勘定奉行", "奉行i", "大臣" })
 			{
 				this.cboKAIKEI_SOFT.Items.Add(new GrapeCity.Win.Editors.ListItem(new GrapeCity.Win.Editors.SubItem(strNm)));
 			}
-			m_cboVals.Add(this.cboKAIKEI_SOFT, new int[] { (int)FKDef.genmKaikeiSoft.Nasi, (int)FKDef.genmKaikeiSoft.Yayoi, (int)FKDef.genmKaikeiSoft.Bugyo_i, (int)FKDef.genmKaikeiSoft.Daijin });
+			m_cboVals.Add(this.cboKAIKEI_SOFT, new int[] { (int)FKDef.genmKaikeiSoft.Nasi, (int)FKDef.genmKaikeiSoft.Yayoi, (int)FKDef.genmKaikeiSoft.Bugyo, (int)FKDef.genmKaikeiSoft.Bugyo_i, (int)FKDef.genmKaikeiSoft.Daijin });
 			AddKey(this.cboKAIKEI_SOFT, "KAIKEI_SOFT");
 			// しない(0)／する(1)
 			AddKey(this.cboSIWAKE_BMN, "SIWAKE_BMN");

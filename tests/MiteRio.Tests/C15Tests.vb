@@ -72,4 +72,19 @@ Public Class C15Tests
         End Try
     End Sub
 
+    '会計連動ソフトは FKDef.genmKaikeiSoft の全ての値を選べる: 保存された 2 は勘定奉行と出る
+    <Fact>
+    Public Sub Hyoji_ShowsTheStoredBugyo()
+        Dim strMsg As String = ""
+        Try
+            DbFixture.Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES ('0001', '', '', 'KAIKEI_SOFT', '2')")
+            Using frm As New FRM_C15_001
+                Assert.Equal("勘定奉行", CType(Member(frm, "cboKAIKEI_SOFT"), Ctl_GcColorCombo).Text)
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = '' AND UNYO_KEY = 'KAIKEI_SOFT'")
+            FK01.FK01_GetUnyoInfoComm(strMsg)
+        End Try
+    End Sub
+
 End Class
