@@ -90,10 +90,10 @@ Partial Public Class frmSysMenu
                             InfoLinkLabel.LinkBehavior = LinkBehavior.NeverUnderline
                         End If
                         ' One text line per 30 of SearchByte's value for field 4, plus two lines
-                        ' for the title and field 3, at 12 px each (or one line of the panel's
+                        ' for the title and field 3, at 12 px each (or one drawn line of the panel's
                         ' font where that is taller). For example, a value of 70 gives
                         ' ceil(2.33)=3, plus 2 is 5, times 12 is 60 px.
-                        Dim iHeight As Integer = CInt(Math.Ceiling(SearchByte(str(4)) / 30) + 2) * Math.Max(12, pnlInfoMain.Font.Height)
+                        Dim iHeight As Integer = CInt(Math.Ceiling(SearchByte(str(4)) / 30) + 2) * Math.Max(12, TextRenderer.MeasureText("■", pnlInfoMain.Font).Height)
                         InfoLinkLabel.Size = New Size(185, iHeight)
                         InfoLinkLabel.Location = minPt
 

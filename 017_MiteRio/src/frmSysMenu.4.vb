@@ -470,10 +470,10 @@ Partial Public Class frmSysMenu
             Dim BangoFontHeight As Integer
             Dim BangoFontHeight1 As Double
             ' 16 / 32 = 0.5, Ceiling gives 1, plus 1 gives 2, times 6 gives a 12 px label height,
-            ' or one line of the panel's font where that is taller (mono draws no text in less).
+            ' or one drawn line of the panel's font where taller (mono draws no text in less).
             BangoFontHeight1 = BangoHeight / 32
             BangoFontHeight = Math.Ceiling((BangoFontHeight1)) + 1
-            Dim BangoFontHeight2 As Integer = Math.Max((BangoFontHeight) * 6, pnlInfoMain.Font.Height)
+            Dim BangoFontHeight2 As Integer = Math.Max((BangoFontHeight) * 6, TextRenderer.MeasureText("■", pnlInfoMain.Font).Height)
             ApproveLinkLabel(0).Size = New System.Drawing.Size(207, BangoFontHeight2)
             ApproveLinkLabel(0).Location = PO_xy
             pnlInfoMain.Controls.Add(ApproveLinkLabel(0))
@@ -530,7 +530,7 @@ Partial Public Class frmSysMenu
                 Dim RowHeight1 As Double
                 RowHeight1 = Height / 32
                 RowHeight = Math.Ceiling((RowHeight1)) + 1
-                Dim RokugatuPage_rowheight2 As Integer = Math.Max((RowHeight) * 6, pnlInfoMain.Font.Height)
+                Dim RokugatuPage_rowheight2 As Integer = Math.Max((RowHeight) * 6, TextRenderer.MeasureText("■", pnlInfoMain.Font).Height)
                 ApproveLinkLabel(i + 1).Size = New System.Drawing.Size(207, RokugatuPage_rowheight2)
                 ApproveLinkLabel(i + 1).Location = PO_xy
                 pnlInfoMain.Controls.Add(ApproveLinkLabel(i + 1))
