@@ -8,7 +8,7 @@ Public Class DL18Tests
     '請求先 ZT901（得意先 ZT902 も ZT901 に請求）の 2026/04 締: 売上・契約（税は別行）・入金と請求残高
     Private Shared Sub InsertSlips()
         DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, SEQSK_CD) VALUES ('0001', 'ZT901', '請求先', 'ZT901'), ('0001', 'ZT902', '支店', 'ZT901')")
-        DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, GENKAKE_FL) VALUES ('0001', 'Z10', '掛売', 1), ('0001', '590', '摘要', 0), ('0001', '591', '除外', 1), ('0001', 'Z60', '入金', 1)")
+        DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, GENKAKE_FL) VALUES ('0001', 'Z10', '掛売', 1), ('0001', 'Z60', '入金', 1)")
         DbFixture.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, SEQSK_CD, DEN_YMD, DEN_NO, TOKSK_CD, KEIJO_FL, SIME_YMD) VALUES ('0001', 99001, 'ZT901', '20260410', 5001, 'ZT902', 1, '20260499')")
         DbFixture.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, KIN) VALUES ('0001', 99001, 1, 1, 'Z10', 2000), ('0001', 99001, 2, 2, '590', 0), ('0001', 99001, 3, 3, '591', 500)")
         DbFixture.Exec("INSERT INTO D45_KYK_HD (KAISYA_CD, DATA_NO, KYK_NO, KYK_YMD, SEQSK_CD, TOKSK_CD, DENKU_CD, KIN, IKKATUZEI, TAX_PROC_FL, KYK_URI_TYPE_FL, SIME_YMD) VALUES ('0001', 99101, 7001, '20260401', 'ZT901', 'ZT901', 'Z10', 30000, 3000, 1, 1, '20260499')")
@@ -22,7 +22,7 @@ Public Class DL18Tests
 
     Private Shared Sub DeleteSlips()
         DbFixture.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD LIKE 'ZT9%'")
-        DbFixture.Exec("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('Z10', '590', '591', 'Z60')")
+        DbFixture.Exec("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('Z10', 'Z60')")
         DbFixture.Exec("DELETE FROM D11_URI_HD WHERE DATA_NO = 99001")
         DbFixture.Exec("DELETE FROM D12_URI_BD WHERE DATA_NO = 99001")
         DbFixture.Exec("DELETE FROM D45_KYK_HD WHERE DATA_NO = 99101")

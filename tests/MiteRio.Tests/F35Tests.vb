@@ -29,7 +29,8 @@ Public Class F35Tests
         End Try
     End Sub
 
-    '定期売上の計上月を検索して F5 作成：契約の明細から掛売上の伝票（商品行と消費税行）ができる
+    '定期売上の計上月を検索して F5 作成：契約の明細から掛売上の伝票（商品行と消費税行）ができ、
+    '在庫管理の商品は倉庫の受払に出庫（-3）、売掛と請求の累計に伝区ごとの行（初期データの伝区の符号で）が入る
     <Fact>
     Public Sub SearchAndF5_WritesTheCreditSlipOfTheDueLine()
         Dim strPgId As String = FK01.gstrPgID
@@ -38,10 +39,10 @@ Public Class F35Tests
         Try
             DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, SIME_YMD1, TAX_PROC_FL, TAX_HSU_FL, SIYO_KBN, EIG_TNT_CD) " &
                            "VALUES ('0001', 'T8032', '定期商事', '定期', 'T8032', 1, 20, 1, 2, 1, '9999')")
-            DbFixture.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'T8032H', '保守', 'A1', 1)")
+            DbFixture.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, KAZEI_URICD, SIYO_KBN, ZAIKO_YOUHI) VALUES ('0001', 'T8032H', '保守', 'A1', 1, 1)")
             DbFixture.Exec("INSERT INTO D45_KYK_HD (KAISYA_CD, DATA_NO, KYK_NO, KYK_YMD, SEQSK_CD, TOKSK_CD, HIN_CD, HIN_NM1, KAZEI_CD, TAX_PROC_FL, KAISU, KYK_URI_TYPE_FL) " &
                            "VALUES ('0001', 9032, '   800032', '20261101', 'T8032', 'T8032', 'T8032H', '保守', 'A1', 1, 1, 0)")
-            DbFixture.Exec("INSERT INTO D46_KYK_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, URI_YMD, YOTEI_SUR, YOTEI_TANKA, YOTEI_KIN) VALUES ('0001', 9032, 1, 1, '20261205', 1, 10005, 10005)")
+            DbFixture.Exec("INSERT INTO D46_KYK_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, URI_YMD, SOUKO_CD, YOTEI_SUR, YOTEI_TANKA, YOTEI_KIN) VALUES ('0001', 9032, 1, 1, '20261205', 'S832', 3, 3335, 10005)")
             FK01.gstrPgID = "F35"
             Using closer As New MsgBoxCloser, frm As New RecurringSalesForm
                 frm.Show()
@@ -58,6 +59,10 @@ Public Class F35Tests
                                          "WHERE H.KYK_DATA_NO = 9032 AND H.KYK_MEI_SEQ = 1 ORDER BY B.MEI_SEQ", ds, "")
             Assert.Equal({"1 20261220 510 10005 1001 0", "1 20261220 961 0 0 1001"},
                          ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v).Trim))).ToArray)
+            Assert.Equal("S832:510:-3", DbFixture.Scalar("SELECT R.SOUKO_CD || ':' || R.DENKU_CD || ':' || CAST(R.SUR AS integer) FROM R31_SOUKO_HIN AS R INNER JOIN D11_URI_HD AS H ON H.DATA_NO = R.DATA_NO WHERE H.KYK_DATA_NO = 9032"))
+            For Each strTbl As String In {"R11_URINYUKN", "R12_SEIQ"}
+                Assert.Equal("510:10005,961:1001", DbFixture.Scalar("SELECT string_agg(DENKU_CD || ':' || CAST(ZEIOFF + IKKATUZEI AS integer), ',' ORDER BY DENKU_CD) FROM " & strTbl & " WHERE SEQSK_CD = 'T8032'"))
+            Next
         Finally
             FK01.gstrPgID = strPgId
             DbFixture.Exec("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'F35' AND TANID = 'PC01'")
@@ -69,6 +74,7 @@ Public Class F35Tests
             Next
             DbFixture.Exec("DELETE FROM D45_KYK_HD WHERE DATA_NO = 9032")
             DbFixture.Exec("DELETE FROM D46_KYK_BD WHERE DATA_NO = 9032")
+            DbFixture.Exec("DELETE FROM M53_SOUKO_HIN WHERE HIN_CD = 'T8032H'")
             DbFixture.Exec("DELETE FROM M52_HIN WHERE HIN_CD = 'T8032H'")
             DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'T8032'")
             DbFixture.Exec("UPDATE C03_SAIBANOYA SET DATA_NO = @p0 WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'", saiban(0))

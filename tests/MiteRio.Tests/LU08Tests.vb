@@ -38,7 +38,6 @@ Public Class LU08Tests
     Private Shared Sub WithSlips(ByVal PI_Test As Action)
         Try
             DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM) VALUES ('0001', 'T981', '甲'), ('0001', 'T982', '乙')")
-            DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, INPMAN) VALUES ('0001', '612', 'LU08T'), ('0001', '610', 'LU08T') ON CONFLICT DO NOTHING")
             DbFixture.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, KEIJO_FL, TOKSK_CD) VALUES ('0001', 998101, '20260105', 1, 'T981'), " &
                            "('0001', 998102, '20260107', 1, 'T982'), ('0001', 998103, '20260107', 0, 'T982')")
             DbFixture.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, ZEIOFF, IKKATUZEI) VALUES " &
@@ -51,7 +50,6 @@ Public Class LU08Tests
             DbFixture.Exec("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 998101")
             DbFixture.Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 998101 AND 998103")
             DbFixture.Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = '0001' AND DATA_NO BETWEEN 998101 AND 998103")
-            DbFixture.Exec("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND INPMAN = 'LU08T'")
             DbFixture.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD IN ('T981', 'T982')")
             DbFixture.Exec("DELETE FROM WLU08_URI_NIKKEI WHERE TANID = 'PC01'")
         End Try

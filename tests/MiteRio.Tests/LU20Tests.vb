@@ -8,10 +8,9 @@ Public Class LU20Tests
     Private Shared Sub WithSchedule(ByVal PI_UrikKin As Decimal, ByVal PI_Test As Action)
         Try
             DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM, TOKSK_KM, SEQSK_CD, OYA_FL, SIME_TYPE, SIME_YMD1) VALUES ('0001', 'T984', '丁', 'ﾃｲ', 'T984', 1, 0, 99)")
-            DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, URIK_FUGO, MUKE_FUGO) VALUES ('0001', '5Z2', 1, 0), ('0001', 'HZ2', 0, 1)")
             DbFixture.Exec("INSERT INTO R13_KAISYU_YOTEI (KAISYA_CD, SEQSK_CD, SIME_YMD, KAISYU_YMD, KAISYU_KIN, KAISYU_SYU_FL) VALUES ('0001', 'T984', '20261199', '20261220', 1600, 1)")
             DbFixture.Exec("INSERT INTO R12_SEIQ (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, SEIQ_YMD, ZEIOFF, IKKATUZEI) VALUES " &
-                           "('0001', '5', 998401, '5Z2', 'T984', '20261199', @p0, 0), ('0001', 'H', 998402, 'HZ2', 'T984', '20261199', 600, 0)", PI_UrikKin)
+                           "('0001', '5', 998401, '510', 'T984', '20261199', @p0, 0), ('0001', 'H', 998402, 'H21', 'T984', '20261199', 600, 0)", PI_UrikKin)
             PI_Test()
         Finally
             DbFixture.Exec("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO IN (SELECT DATA_NO FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T984')")
@@ -19,7 +18,6 @@ Public Class LU20Tests
             For Each strTbl As String In {"R11_URINYUKN", "R12_SEIQ", "R14_URINYUKNMAE", "R13_KAISYU_YOTEI"}
                 DbFixture.Exec("DELETE FROM " & strTbl & " WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T984'")
             Next
-            DbFixture.Exec("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('5Z2', 'HZ2')")
             DbFixture.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T984'")
             DbFixture.Exec("DELETE FROM C16_OPE_LOG WHERE PG_ID = 'LU20'")
         End Try

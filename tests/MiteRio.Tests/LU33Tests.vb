@@ -13,7 +13,6 @@ Public Class LU33Tests
         DbFixture.Exec("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 998301")
         DbFixture.Exec("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T983'")
         DbFixture.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T983'")
-        DbFixture.Exec("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('5Z1', '6Z1', '6Z8')")
     End Sub
 
     '売掛金元帳：前月繰越、月ごとの売上・消込・入金と残高、月末の未落手形、計の行に期末残高
@@ -21,11 +20,10 @@ Public Class LU33Tests
     Public Sub F5_ReceivablesLedgerPerMonth()
         Try
             DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM) VALUES ('0001', 'T983', '丙')")
-            DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, GENKAKE_FL, URIK_FUGO) VALUES ('0001', '5Z1', 1, 1), ('0001', '6Z1', 1, -1)")
             DbFixture.Exec("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN) VALUES ('0001', 'T983', '20251231', 5000)")
             DbFixture.Exec("INSERT INTO R11_URINYUKN (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, TOKSK_CD, DEN_YMD, KEIJO_FL, ZEIOFF, ZEI, IKKATUZEI) VALUES " &
-                           "('0001', '5', 998301, '5Z1', 'T983', 'T983', '20260110', 1, 2000, 0, 0), ('0001', '6', 998302, '6Z1', 'T983', 'T983', '20260120', 1, -1500, 0, 0)," &
-                           "('0001', '5', 998303, '5Z1', 'T983', 'T983', '20260205', 1, 1000, 100, 100), ('0001', '6', 998304, '6Z1', 'T983', 'T983', '20260310', 1, -300, 0, 0)")
+                           "('0001', '5', 998301, '510', 'T983', 'T983', '20260110', 1, 2000, 0, 0), ('0001', '6', 998302, '610', 'T983', 'T983', '20260120', 1, -1500, 0, 0)," &
+                           "('0001', '5', 998303, '510', 'T983', 'T983', '20260205', 1, 1000, 100, 100), ('0001', '6', 998304, '610', 'T983', 'T983', '20260310', 1, -300, 0, 0)")
             DbFixture.Exec("INSERT INTO D16_URI_KESI (KAISYA_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, NYUKN_DATA_NO, KESI_KIN) VALUES ('0001', '5', 998303, 1, 998304, 300)")
             DbFixture.Exec("INSERT INTO D71_NYUKN_HD (KAISYA_CD, DATA_NO, DEN_YMD, SEQSK_CD) VALUES ('0001', 998301, '20260215', 'T983')")
             DbFixture.Exec("INSERT INTO D72_NYUKN_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, KIN, TEG_YMD_HEN) VALUES ('0001', 998301, 1, '614', 500, '20260331')")
@@ -55,11 +53,10 @@ Public Class LU33Tests
     Public Sub GetUriZandaka_AdvanceWindowOnAdvanceBalanceDate()
         Try
             DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM) VALUES ('0001', 'T983', '丙')")
-            DbFixture.Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, GENKAKE_FL, MUKE_FUGO) VALUES ('0001', '5Z1', 3, 1), ('0001', '6Z8', 3, -1)")
             DbFixture.Exec("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_MAZN_YMD, ST_MAZN_KIN) VALUES ('0001', 'T983', '20251130', '20251231', 1000)")
             DbFixture.Exec("INSERT INTO R14_URINYUKNMAE (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, DEN_YMD, KEIJO_FL, ZEIOFF, ZEI, IKKATUZEI) VALUES " &
-                           "('0001', '5', 998311, '5Z1', 'T983', '20251215', 1, 700, 0, 0), ('0001', '5', 998312, '5Z1', 'T983', '20260110', 1, 400, 0, 0)," &
-                           "('0001', '6', 998313, '6Z8', 'T983', '20260210', 1, -200, 0, 0)")
+                           "('0001', '5', 998311, '530', 'T983', '20251215', 1, -700, 0, 0), ('0001', '5', 998312, '530', 'T983', '20260110', 1, -400, 0, 0)," &
+                           "('0001', '6', 998313, '680', 'T983', '20260210', 1, 200, 0, 0)")
             MDL_LU33_Main.m_Joken.Initialize()
             MDL_LU33_Main.m_Joken.Tyohyo = MDL_LU33_001.TyohyoSyu.SeqMae
             MDL_LU33_Main.m_Joken.KikanFr = "20260201"
@@ -70,8 +67,8 @@ Public Class LU33Tests
             MDL_LU33_Main.m_Joken.JigyouCd = ""
             Dim ds As New DataSet, strMsg As String = ""
             Assert.True(MDL_LU33_001.GetUriZandaka(ds, strMsg) = 0, strMsg)
-            Assert.Equal(1400D, CDec(ds.Tables(0).Rows(0)("START_ZAN")))
-            Assert.Equal(1200D, CDec(ds.Tables(0).Rows(0)("END_ZAN")))
+            Assert.Equal(600D, CDec(ds.Tables(0).Rows(0)("START_ZAN")))
+            Assert.Equal(800D, CDec(ds.Tables(0).Rows(0)("END_ZAN")))
         Finally
             Cleanup()
         End Try
