@@ -191,8 +191,10 @@ Namespace FarPoint.Win.Spread
         Friend Sub SetAxisCount(area As Area, isRow As Boolean, value As Integer)
             value = Math.Max(0, value)
             If isRow Then
+                Dim old As Integer = area.Rows.Count
                 area.Rows.Count = value
                 If area.Rows Is RowAxis Then
+                    If value < old Then m_selection.ShiftRows(value, value - old)
                     DataArea.Store.TruncateRows(value)
                     m_rowHeader.m_area.Store.TruncateRows(value)
                 Else

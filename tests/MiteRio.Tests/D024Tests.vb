@@ -1,7 +1,7 @@
 ''' <summary>
 ''' 024's modules as their screens call them: D16 売上消込 (reading a payment and its customer's open
 ''' sales, writing the clearing), D51 棚卸 (the stock-count work table and the counts), D73 FB入金
-''' インポート (reading FB files, matching payers and expected amounts).
+''' インポート (reading FB files, matching payers and expected amounts), and D71's 売上伝票指定 screen.
 ''' </summary>
 <Collection("db")>
 Public Class D024Tests
@@ -243,6 +243,62 @@ Public Class D024Tests
             If IO.Directory.Exists(strDir) Then IO.Directory.Delete(strDir, True)
             DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'ZT21'")
             DbFixture.Exec("DELETE FROM M24_KOZA WHERE KOZA_CD = 'ZK1'")
+        End Try
+    End Sub
+
+    '-------------------------------------------------------------------------------------------------
+    ' D71 入金入力－売上伝票指定（FRM_D71_002）
+    '-------------------------------------------------------------------------------------------------
+    '起動（FkHb_D71_002 の MDL_Main、プロジェクト内のモジュール）が入れる請求先・通貨を入れて画面を開き、検索の終わりを待つ
+    Private Shared Function OpenD71_002(ByVal PI_SeqskCd As String, ByVal PI_Mdl As Type) As MiteRio.FRM_D71_002
+        Dim strMsg As String = ""
+        Dim clsToksk As New CLS_M32_Toksk(FK01.gcnnMain)
+        Assert.Equal(0, clsToksk.GetOneToksk(PI_SeqskCd, strMsg, MstDef.defFindSiyoKbn.All))
+        Dim sel As ValueType = CType(PI_Mdl.GetField("g_UriDenSelect").GetValue(Nothing), ValueType)    'Object の変数では構造体が複写される
+        For Each strFld As String In {"SimeYmd_Fr", "SimeYmd_To", "UriYmd_Fr", "UriYmd_To", "UriTanCd"}
+            sel.GetType.GetField(strFld).SetValue(sel, "")
+        Next
+        sel.GetType.GetField("Seqsk").SetValue(sel, clsToksk.myData)
+        sel.GetType.GetField("TUKA_CD").SetValue(sel, "JPY")
+        sel.GetType.GetField("SelLst").SetValue(sel, Activator.CreateInstance(GetType(List(Of )).MakeGenericType(PI_Mdl.GetNestedType("typUriDen"))))
+        PI_Mdl.GetField("g_UriDenSelect").SetValue(Nothing, sel)
+        PI_Mdl.GetField("g_TukaLst").SetValue(Nothing, New List(Of MDL_FK25.gtypFK25Tuka) From {New MDL_FK25.gtypFK25Tuka With {.TUKA_CD = "JPY"}})
+        Dim frm As New MiteRio.FRM_D71_002(0)
+        frm.Show()
+        Dim dtmEnd As Date = Now.AddSeconds(30)
+        Do While Not frm.Enabled AndAlso Now < dtmEnd
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return frm
+    End Function
+
+    '選べる伝票の無い請求先でも開いて OK でき、伝票 2 件の請求先では開いた時に何も選ばれていない（合計 0）
+    <Fact>
+    Public Sub D71_002_OpensWithNothingSelected_AndOkWorksWithNoSlips()
+        Dim mdl As Type = GetType(MiteRio.FRM_D71_002).Assembly.GetType("MiteRio.MDL_Main")
+        Try
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, SEQSK_CD, OYA_FL) VALUES ('0001', 'ZT31', 'テスト', 'ZT31', 1), ('0001', 'ZT32', 'テスト', 'ZT32', 1)")
+            DbFixture.Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, SEQSK_CD, TOKSK_CD, GENKAKE_FL, TUKA_CD, CNTER) VALUES " &
+                           "('0001', 99131, 531, '20261201', '20261299', 'ZT32', 'ZT32', 1, 'JPY', 1), ('0001', 99132, 532, '20261205', '20261299', 'ZT32', 'ZT32', 1, 'JPY', 1)")
+            DbFixture.Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, ZEIOFF, IKKATUZEI, GAI_KIN) VALUES ('0001', 99131, 1, 1, 1000, 100, 0), ('0001', 99132, 1, 1, 3000, 300, 0)")
+            Using closer As New MsgBoxCloser
+                Using frm As MiteRio.FRM_D71_002 = OpenD71_002("ZT31", mdl)
+                    CType(frm.Controls.Find("btnOk", True)(0), System.Windows.Forms.Button).PerformClick()
+                End Using
+                Dim sel As Object = mdl.GetField("g_UriDenSelect").GetValue(Nothing)
+                Assert.True(CBool(sel.GetType.GetField("IsOkClick").GetValue(sel)))
+
+                Using frm As MiteRio.FRM_D71_002 = OpenD71_002("ZT32", mdl)
+                    Assert.Equal(2, CType(frm.Controls.Find("spd1", True)(0), FarPoint.Win.Spread.FpSpread).ActiveSheet.RowCount)
+                    Assert.Equal("0", frm.Controls.Find("lblUriGokei_Yen", True)(0).Text)
+                End Using
+                Assert.Empty(closer.Texts)
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM D12_URI_BD WHERE DATA_NO IN (99131, 99132)")
+            DbFixture.Exec("DELETE FROM D11_URI_HD WHERE DATA_NO IN (99131, 99132)")
+            DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD IN ('ZT31', 'ZT32')")
         End Try
     End Sub
 
