@@ -37,6 +37,7 @@ Namespace GrapeCity.Win.Editors
         Private ReadOnly m_DropDown As New DropDownSettings()
         Private ReadOnly m_Spin As New SpinSettings()
         Private m_Pane As DropDownPane
+        Private m_HighlightOnMouseUp As Boolean
 
         ''' <summary>Raised before the user changes the text; Result is the text as it would be.</summary>
         Public Event TextChanging As EventHandler(Of TextChangingEventArgs)
@@ -483,9 +484,18 @@ Namespace GrapeCity.Win.Editors
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
             MyBase.OnEnter(e)
             If HighlightText Then SelectAll()
+            ' A click that gives the focus puts the caret where it points after this; the text is selected again when it ends.
+            m_HighlightOnMouseUp = HighlightText AndAlso Control.MouseButtons <> MouseButtons.None
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If m_HighlightOnMouseUp AndAlso SelectionLength = 0 Then SelectAll()
+            m_HighlightOnMouseUp = False
         End Sub
 
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            m_HighlightOnMouseUp = False
             CloseDropDown()
             MyBase.OnLeave(e)
         End Sub
@@ -587,11 +597,19 @@ Namespace GrapeCity.Win.Editors
 
         ''' <summary>Keeps the text clear of the side buttons.</summary>
         Friend Sub LayoutSideButtons()
-            If Not IsHandleCreated OrElse Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse Type.GetType("Mono.Runtime") IsNot Nothing Then Return
-            Dim w As Integer = 0
-            For Each c As Control In Controls
-                If TypeOf c Is SideButtonFace AndAlso c.Visible Then w += c.Width
-            Next
+            Dim w As Integer = m_SideButtons.Where(Function(b) b.Visible <> ButtonVisibility.NotShown).Count() * SideButtonFace.FaceWidth
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                ' mono's TextBox ignores EM_SETMARGINS; its document ends right-aligned text at its own right margin
+                ' (set by the border style), which is widened by the buttons.
+                Const flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                Dim doc As Object = GetType(TextBoxBase).GetField("document", flags).GetValue(Me)
+                doc.GetType().GetMethod("UpdateMargins", flags).Invoke(doc, Nothing)
+                Dim margin As Reflection.FieldInfo = doc.GetType().GetField("right_margin", flags)
+                margin.SetValue(doc, CInt(margin.GetValue(doc)) + w)
+                GetType(TextBoxBase).GetMethod("CalculateDocument", flags).Invoke(Me, Nothing)
+                Return
+            End If
+            If Not IsHandleCreated OrElse Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return
             SendMessage(Handle, EM_SETMARGINS, New IntPtr(EC_RIGHTMARGIN), New IntPtr(w << 16))
         End Sub
 
