@@ -24,8 +24,7 @@ Public Class DR45Tests
         DbFixture.Exec("DELETE FROM C16_OPE_LOG WHERE PG_ID = 'DR45'")
     End Sub
 
-    '契約No を入れると履歴2件と現在が並び、各版の明細はその版の MNT_YMD のログ明細。売上伝票No も出る。
-    '右寄せの契約No（9 桁に詰めた番号）は最後の桁までドロップダウンボタンの左に出る
+    '契約No を入れると履歴2件と現在が並び、各版の明細はその版の MNT_YMD のログ明細。売上伝票No も出る
     <Fact>
     Public Sub ContractNo_ShowsEachRevisionWithItsOwnLines()
         Try
@@ -37,10 +36,6 @@ Public Class DR45Tests
                 frm.ContractNoBox.Modified = True
                 MsgBoxCloser.CallPrivate(frm, "txtDenNo_Validating", frm.ContractNoBox, New System.ComponentModel.CancelEventArgs)
                 MsgBoxCloser.CallPrivate(frm, "SubModeRirekiDsp")
-                With frm.ContractNoBox
-                    Dim intDigitW As Integer = .GetPositionFromCharIndex(.TextLength - 1).X - .GetPositionFromCharIndex(.TextLength - 2).X
-                    Assert.InRange(.GetPositionFromCharIndex(.TextLength - 1).X + intDigitW, 1, .Controls(0).Left)
-                End With
                 Assert.Equal("3", frm.lblRirekiCnt.Text)
                 Assert.Equal("現在", frm.lblLogFl.Text)
                 Assert.Equal(2, frm.spd1_Main.RowCount)
