@@ -100,10 +100,10 @@ Namespace GrapeCity.Win.Editors
             End Get
         End Property
 
-        ''' <summary>The text; setting it sets Value from it (Nothing when it holds no number).</summary>
+        ''' <summary>The text by the input fields (as typed while editing); setting it sets Value from it (Nothing when it holds no number).</summary>
         Public Overrides Property Text() As String
             Get
-                Return MyBase.Text
+                Return If(m_Editing, MyBase.Text, FormatFields(m_Value))
             End Get
             Set(ByVal s As String)
                 Value = ParseNumber(s)
@@ -118,6 +118,12 @@ Namespace GrapeCity.Win.Editors
         Protected Function FormatDisplay(ByVal v As Decimal?) As String
             If Not v.HasValue Then Return ""
             If m_DisplayFields.Count > 0 Then Return m_DisplayFields.Format(v.Value)
+            Return FormatFields(v)
+        End Function
+
+        ''' <summary>The text of a value by the input fields.</summary>
+        Protected Function FormatFields(ByVal v As Decimal?) As String
+            If Not v.HasValue Then Return ""
             Dim ip As NumberIntegerPartField = m_Fields.IntegerPart
             Dim dp As NumberDecimalPartField = m_Fields.DecimalPart
             Dim s As String = FormatInput(v)

@@ -162,11 +162,11 @@ Public Class LookupTests
         End Try
     End Sub
 
-    '受注検索の SQL: 削除ログは含めるときだけ、無い得意先名では出ない
+    '受注検索の SQL: 削除ログは含めるときだけ、無い得意先名では出ない。伝票金額（桁区切りで表示）で絞れる
     <Fact>
     Public Sub FK03Jyu_SearchSql()
         Try
-            DbFixture.Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, DATA_NO, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_NM1) VALUES ('0001', 99001, 99001, '    99001', '" & s_Ymd & "', 'ZT受注先')")
+            DbFixture.Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, DATA_NO, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_NM1, TOTAL_KIN) VALUES ('0001', 99001, 99001, '    99001', '" & s_Ymd & "', 'ZT受注先', 2750)")
             DbFixture.Exec("INSERT INTO DR06_JYU_HD_LOG (KAISYA_CD, JDATA_NO, MNT_YMD, LOG_FL, JYU_NO, DEN_YMD, TOKSK_NM1) VALUES ('0001', 99002, now(), 4, '    99002', '" & s_Ymd & "', 'ZT受注先')")
             Dim cond As New FK03Jyu.gtypFK03JyuInitialCond With {.Default_JyuState = FK03Jyu.genmFK03JyuStateBit.Any, .Default_SyukkaFl = FK03Jyu.genmFK03InitialCond_SyukkaFl.Any,
                                                                 .Default_LogData = FK03Jyu.genmFK03JyuInitialCond_LogData.Include}
@@ -175,6 +175,12 @@ Public Class LookupTests
                 Assert.Equal({"99001", "99002"}, Found(frm, "JYU_NO"))
                 CType(Member(frm, "radLogData_Declude"), System.Windows.Forms.RadioButton).Checked = True
                 Assert.Equal({"99001"}, Found(frm, "JYU_NO"))
+                CallPrivate(frm, "SetNrmCtlProperty")
+                CType(Member(frm, "txtDenpyoKin_Fr"), Ctl_GcColorNum).Value = 2000
+                CType(Member(frm, "txtDenpyoKin_To"), Ctl_GcColorNum).Value = 3000
+                Assert.Equal({"99001"}, Found(frm, "JYU_NO"))
+                CType(Member(frm, "txtDenpyoKin_Fr"), Ctl_GcColorNum).Value = 2800
+                Assert.Empty(Found(frm, "JYU_NO"))
                 CType(Member(frm, "txtTokskNm_Like"), System.Windows.Forms.Control).Text = "ZT無い"
                 Assert.Empty(Found(frm, "JYU_NO"))
             End Using
