@@ -17,6 +17,8 @@ Namespace GrapeCity.Win.Editors
         ''' <summary>The value when the editor received the focus, for putting back an invalid entry.</summary>
         Private m_EnterValue As Decimal?
         Private m_Editing As Boolean
+        ''' <summary>True while RefreshText puts the text to draw: the TextBox compares it with Text first and skips an equal one.</summary>
+        Private m_Refreshing As Boolean
 
         Public Event ValueChanged As EventHandler
 
@@ -103,7 +105,7 @@ Namespace GrapeCity.Win.Editors
         ''' <summary>The text by the input fields (as typed while editing); setting it sets Value from it (Nothing when it holds no number).</summary>
         Public Overrides Property Text() As String
             Get
-                Return If(m_Editing, MyBase.Text, FormatFields(m_Value))
+                Return If(m_Editing OrElse m_Refreshing, MyBase.Text, FormatFields(m_Value))
             End Get
             Set(ByVal s As String)
                 Value = ParseNumber(s)
@@ -158,7 +160,18 @@ Namespace GrapeCity.Win.Editors
 
         Private Sub RefreshText()
             Dim s As String = If(m_Editing, FormatInput(m_Value), FormatDisplay(m_Value))
-            If MyBase.Text <> s Then SetTextCore(s)
+            If MyBase.Text = s Then Return
+            m_Refreshing = True
+            Try
+                SetTextCore(s)
+            Finally
+                m_Refreshing = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            m_Refreshing = False
+            MyBase.OnTextChanged(e)
         End Sub
 
         Private Sub SetValueCore(ByVal v As Decimal?, ByVal refresh As Boolean)

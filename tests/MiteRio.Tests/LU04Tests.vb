@@ -11,6 +11,8 @@ Public Class LU04Tests
             frm.txtKykNoFr.Text = "100"
             frm.txtTokskTno.Text = "PO-1"
             frm.chkKykUriTypeFl_MaeSeiq.Checked = True
+            frm.txtSurFr.Value = 7
+            frm.txtSurTo.Value = 12
             ReportConditionModule.GetJoken(frm, j)
         End Using
         Using frm As New ItemOutputSearchForm
@@ -19,6 +21,10 @@ Public Class LU04Tests
             Assert.Equal("PO-1", frm.txtTokskTno.Text)
             Assert.True(frm.chkKykUriTypeFl_MaeSeiq.Checked)
             Assert.False(frm.chkKykUriTypeFl_TeikiUri.Checked)
+            '数量は戻した値が、単価は 0 が枠に見える（Lines は枠の描く文字）
+            Assert.Equal({"7"}, frm.txtSurFr.Lines)
+            Assert.Equal({"12"}, frm.txtSurTo.Lines)
+            Assert.Equal({"0"}, frm.txtTankaFr.Lines)
         End Using
     End Sub
 
