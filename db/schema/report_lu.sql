@@ -1,5 +1,5 @@
 -- ==========================================================================================
---   Reports of issue 9: LU08 売上入金日計表, LU20 回収予定表, LU33 月次元帳, LU44 取引日計表,
+--   Reports: LU08 売上入金日計表, LU20 回収予定表, LU33 月次元帳, LU44 取引日計表,
 --   LU54 伝票リレー一覧. The work table LU08 writes and the columns of the slips, ledgers and
 --   masters the reports read (and LU20's payment slips write). Written merge-safe: key columns in
 --   CREATE TABLE IF NOT EXISTS, every other column by ALTER TABLE ... ADD COLUMN IF NOT EXISTS.

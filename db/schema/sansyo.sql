@@ -1,5 +1,5 @@
 -- ==========================================================================================
---   伝票検索・契約検索・事業所／回収方法マスタ（issue 4: FkCommon の FK03Htu/Jyu/Sir/Uri と
+--   伝票検索・契約検索・事業所／回収方法マスタ（FkCommon の FK03Htu/Jyu/Sir/Uri と
 --   FRM_FK03_*、ContractSearch と FRM_FK03_KYK、CLS_M20_Jigyou、CLS_M23_Kaisyu）。
 --   The slip headers, bodies and their DRnn logs with the columns the lookups' SQL reads; the
 --   logs hold one row per change (LOG_FL 4 = deleted slip). D01/D06/D11/D21/D31 come from
