@@ -124,7 +124,7 @@ Partial Module MDL_F22_001
             strSQL += "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays intact.
             strSQL += "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL += "   BSM.TENKI_KBN = " & 3 & ") "
+            strSQL += "   BSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
             strSQL += "WHERE "
             strSQL += " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ' Rows whose tax handling is DenSoto or DenMeisaiSoto and whose ZEIDEN_FL is ZeiLine are left
@@ -133,9 +133,9 @@ Partial Module MDL_F22_001
             ' 赤伝 takes every row except DATA_KBN 0 with sums negated; 逆伝 takes only DATA_KBN 0
             ' rows with sums as stored.
             If PI_IsAkaTenki = True Then
-                strSQL += " SW.DATA_KBN <> " & 0 & " "
+                strSQL += " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL += " SW.DATA_KBN = " & 0 & " "
+                strSQL += " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             strSQL += "GROUP BY "
             strSQL += " SW.TOKSK_CD, "

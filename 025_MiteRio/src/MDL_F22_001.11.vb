@@ -119,15 +119,15 @@ Partial Module MDL_F22_001
             '部門V7 07.10.15 ADD E N D -------------------------
             strSQL += "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             strSQL += "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL += "   BSM.TENKI_KBN = " & 4 & ") "
+            strSQL += "   BSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") "
             strSQL += "WHERE "
             strSQL += " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ' Detail tax rows whose tax flag is DenSoto or DenMeisaiSoto are left out of the totals.
             strSQL += " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                strSQL += " SW.DATA_KBN <> " & 0 & " "
+                strSQL += " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL += " SW.DATA_KBN = " & 0 & " "
+                strSQL += " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             strSQL += "GROUP BY "
             ' GROUP BY must list the same non-aggregated columns as the SELECT. The department is

@@ -92,13 +92,13 @@ Partial Module MDL_F22_001
             strSql = strSql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays inside the SQL literal.
             strSql = strSql & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSql = strSql & "   BSM.TENKI_KBN = " & 1 & ") "
+            strSql = strSql & "   BSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
 
             strSql = strSql & "WHERE "
             If PI_IsAkaTenki = True Then    'チェックON:赤字を含める
-                strSql = strSql & " SW.DATA_KBN <> " & 0 & " "
+                strSql = strSql & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSql = strSql & " SW.DATA_KBN = " & 0 & " "
+                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             strSql = strSql & "GROUP BY "

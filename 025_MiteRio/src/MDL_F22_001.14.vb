@@ -138,16 +138,16 @@ Partial Module MDL_F22_001
             SqlStr = SqlStr & " INNER JOIN C82_BUGYO AS BSM ON "
             SqlStr = SqlStr & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             SqlStr = SqlStr & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            SqlStr = SqlStr & "   BSM.TENKI_KBN = " & 3 & ") "
+            SqlStr = SqlStr & "   BSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
 
             '-----条件
             SqlStr = SqlStr & "WHERE "
             ' DATA_KBN 0 selects the ordinary rows and any other value selects the reversal rows.
             ' The two calls never read the same work rows.
             If PI_IsAkaTenki Then
-                SqlStr = SqlStr & " SW.DATA_KBN <> " & 0 & " "
+                SqlStr = SqlStr & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                SqlStr = SqlStr & " SW.DATA_KBN = " & 0 & " "
+                SqlStr = SqlStr & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             '-----グルーピング

@@ -128,16 +128,16 @@ Partial Module MDL_F22_001
 			sql = sql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
 			' Doubling single quotes keeps the company code inside the SQL string literal.
 			sql = sql & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-			sql = sql & "   BSM.TENKI_KBN = " & 1 & ") "
+			sql = sql & "   BSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
 
 			sql = sql & "WHERE "
 			sql = sql & " SW.KEIJO_FL = " & 1 & " AND "
 			' Rows whose TAX_PROC_FL is 1 or 3 and whose ZEIDEN_FL is 1 are never exported.
 			sql = sql & " NOT (SW.TAX_PROC_FL IN ( " & 1 & ", " & 3 & ") AND SW.ZEIDEN_FL = " & 1 & ") AND "
 			If PI_IsAkaTenki Then
-				sql = sql & " SW.DATA_KBN <> " & 0 & " "
+				sql = sql & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
 			Else
-				sql = sql & " SW.DATA_KBN = " & 0 & " "
+				sql = sql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 			End If
 
 			sql = sql & "GROUP BY "

@@ -92,7 +92,7 @@ Partial Module MDL_F22_001
             ' Single quotes in the company code are doubled so the value can sit inside the SQL
             ' string literal.
             wSQL += "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            wSQL += "   BSM.TENKI_KBN = " & 2 & ") "
+            wSQL += "   BSM.TENKI_KBN = " & genmTenkiKbn.DayGrp & ") "
             wSQL += "WHERE "
             ' Only posted rows are read, and tax slips already created by consumption tax or
             ' combined-method processing are excluded.
@@ -103,9 +103,9 @@ Partial Module MDL_F22_001
             '赤黒データ区分
             If (PI_IsAkaTenki = True) Then
                 ' Any DATA_KBN other than 0 counts as red.
-                wSQL += " SW.DATA_KBN <> " & 0 & " "                          '赤データのみ抽出
+                wSQL += " SW.DATA_KBN <> " & enmDataKbn.Real & " "                          '赤データのみ抽出
             Else
-                wSQL += " SW.DATA_KBN = " & 0 & " "                           '黒データのみ抽出
+                wSQL += " SW.DATA_KBN = " & enmDataKbn.Real & " "                           '黒データのみ抽出
             End If
             wSQL += "GROUP BY "
             wSQL += " SW.DEN_YMD, "

@@ -119,7 +119,7 @@ Partial Module MDL_F22_001
             sSQL = sSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so the value stays one string literal.
             sSQL = sSQL & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sSQL = sSQL & "   BSM.TENKI_KBN = " & 3 & ") "
+            sSQL = sSQL & "   BSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
             sSQL = sSQL & "WHERE "
             sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ' Rows whose tax is handled per tax voucher are skipped when TAX_PROC_FL is DenSoto or
@@ -129,9 +129,9 @@ Partial Module MDL_F22_001
             ' A reversal takes every data kind except the one the normal pass takes, so the two
             ' passes never read the same rows.
             If PI_IsAkaTenki = True Then
-                sSQL = sSQL & " SW.DATA_KBN <> " & 0 & " "
+                sSQL = sSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSQL = sSQL & " SW.DATA_KBN = " & 0 & " "
+                sSQL = sSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             sSQL = sSQL & "GROUP BY "

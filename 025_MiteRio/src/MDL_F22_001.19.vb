@@ -106,7 +106,7 @@ Partial Module MDL_F22_001
             sSql = sSql & " INNER JOIN C82_BUGYO AS BSM ON "
             sSql = sSql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             sSql = sSql & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sSql = sSql & "   BSM.TENKI_KBN = " & 4 & ") "
+            sSql = sSql & "   BSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") "
 
             sSql = sSql & "WHERE "
             sSql = sSql & " SW.KEIJO_FL = " & 1 & " AND "
@@ -116,9 +116,9 @@ Partial Module MDL_F22_001
                                  "SW.ZEIDEN_FL = " & 1 & ") AND "
 
             If PI_IsAkaTenki = True Then
-                sSql = sSql & " SW.DATA_KBN <> " & 0 & " "
+                sSql = sSql & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSql = sSql & " SW.DATA_KBN = " & 0 & " "
+                sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             sSql = sSql & "GROUP BY "
             If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then

@@ -93,7 +93,7 @@ Module MDL_F22_001
             strSQL = strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes are doubled so the company code stays inside the SQL literal.
             strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL = strSQL & "   BSM.TENKI_KBN = " & 2 & ") "
+            strSQL = strSQL & "   BSM.TENKI_KBN = " & genmTenkiKbn.DayGrp & ") "
             strSQL = strSQL & "WHERE "
             ' Reversing entries come only from rows with DATA_KBN other than 0, and normal entries
             ' only from DATA_KBN = 0. The two runs never read the same rows.

@@ -124,15 +124,15 @@ Partial Module MDL_F22_001
             strSQL &= "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays inside the SQL literal.
             strSQL &= "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            strSQL &= "   BSM.TENKI_KBN = " & 3 & ") "
+            strSQL &= "   BSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
 
             strSQL &= "WHERE "
             ' Reversal calls read only rows with a nonzero DATA_KBN and negate their sums. Normal
             ' calls read only DATA_KBN = 0, so both calls are needed to cover all rows.
             If PI_IsAkaTenki = True Then
-                strSQL &= " SW.DATA_KBN <> " & 0 & " "
+                strSQL &= " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL &= " SW.DATA_KBN = " & 0 & " "
+                strSQL &= " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             ' Every column selected without an aggregate must be listed here. Add to both lists
             ' together.

@@ -91,14 +91,14 @@ Partial Module MDL_F22_001
             ' Single quotes in the company code are doubled so the value stays one SQL string
             ' literal.
             sql = sql & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sql = sql & "   BSM.TENKI_KBN = " & 4 & ") "
+            sql = sql & "   BSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") "
             sql = sql & "WHERE "
             ' Red reversal reads every data kind except 0, and the normal run reads only
             ' 0, so the two runs never read the same rows.
             If (PI_IsAkaTenki = True) Then
-                sql = sql & " SW.DATA_KBN <> " & 0 & " "
+                sql = sql & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sql = sql & " SW.DATA_KBN = " & 0 & " "
+                sql = sql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             sql = sql & "GROUP BY "
             If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then

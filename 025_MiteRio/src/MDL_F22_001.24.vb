@@ -324,7 +324,7 @@ Partial Module MDL_F22_001
             strSql += "   UH.DATA_NO = SW.DATA_NO AND "
             strSql += "   UH.MNT_YMD = SW.MNT_YMD) "
             strSql += "WHERE"
-            strSql += " SW.DATA_KBN = " & 0 & " AND "
+            strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
             ' Work rows in state 0 or 2 have their headers set to 1. The Off variant covers state
             ' 2 with KEIJO_FL 0 and sets those back to 0.
             strSql += " SW.TENSO_FL IN (" & 0 & ", " & 2 & ") AND "
@@ -458,7 +458,7 @@ Partial Module MDL_F22_001
             strSql += "   UH.DATA_NO = SW.DATA_NO AND "
             strSql += "   UH.MNT_YMD = SW.MNT_YMD) "
             strSql += "WHERE"
-            strSql += " SW.DATA_KBN = " & 0 & " AND "
+            strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
             ' Only state 2 with KEIJO_FL 0 is reset here. Rows with KEIJO_FL 1 are handled by
             ' Update_D11_URI_HD_All instead.
             strSql += " SW.TENSO_FL = " & 2 & " AND "
@@ -524,7 +524,7 @@ Partial Module MDL_F22_001
             strSql += "   NH.DATA_NO = SW.DATA_NO AND "
             strSql += "   NH.MNT_YMD = SW.MNT_YMD) "
             strSql += "WHERE"
-            strSql += " SW.DATA_KBN = " & 0 & " AND "
+            strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
             ' Unlike sales and purchases, receipts have no KEIJO_FL condition, so every work row
             ' in state 0 or 2 flags its header.
             strSql += " SW.TENSO_FL IN (" & 0 & ", " & 2 & ") AND "
@@ -650,7 +650,7 @@ Partial Module MDL_F22_001
             strSql += "   SH.DATA_NO = SW.DATA_NO AND "
             strSql += "   SH.MNT_YMD = SW.MNT_YMD) "
             strSql += "WHERE"
-            strSql += " SW.DATA_KBN = " & 0 & " AND "
+            strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
             strSql += " SW.TENSO_FL IN (" & 0 & ", " & 2 & ") AND "
             strSql += " SW.KEIJO_FL = " & 1 & " AND "
             strSql += " SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "

@@ -223,7 +223,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "WHERE"
             ' Restricted to live data (DATA_KBN 0), to TENSO_FL 2, and to KEIJO_FL
             ' Mi.
-            strSQL = strSQL & " SW.DATA_KBN = " & 0 & " AND "
+            strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
             strSQL = strSQL & " SW.TENSO_FL = " & 2 & " AND "
             strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
@@ -289,7 +289,7 @@ Partial Module MDL_F22_001
             strSQL = strSQL & "   SH.DATA_NO = SW.DATA_NO AND "
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
             strSQL = strSQL & "WHERE"
-            strSQL = strSQL & " SW.DATA_KBN = " & 0 & " AND "
+            strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
             strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & 2 & ") AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 

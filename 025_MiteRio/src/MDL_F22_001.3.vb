@@ -294,7 +294,7 @@ Partial Module MDL_F22_001
                 strSql += "WHERE "
                 strSql += " SW.LOG_FL = " & 0 & " AND "                                             '処理区分
                 strSql += " SW.TENSO_FL = " & 2 & " AND "                                           '転送FL
-                strSql += " SW.DATA_KBN = " & 0 & " "                                               'データ区分
+                strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " "                                               'データ区分
 
                 ds2 = New DataSet
 
@@ -515,7 +515,7 @@ Partial Module MDL_F22_001
                 strSql += "WHERE "
                 strSql += " SW.LOG_FL = " & 0 & " AND "                                             '処理区分
                 strSql += " SW.TENSO_FL = " & 2 & " AND "                                           '転送FL
-                strSql += " SW.DATA_KBN = " & 0 & " "                                               'データ区分
+                strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " "                                               'データ区分
 
                 ds2 = New DataSet
 
@@ -722,7 +722,7 @@ Partial Module MDL_F22_001
                 strSql += "WHERE "
                 strSql += " SW.LOG_FL = " & 0 & " AND "                                             '処理区分
                 strSql += " SW.TENSO_FL = " & 2 & " AND "                                           '転送FL
-                strSql += " SW.DATA_KBN = " & 0 & " "                                               'データ区分
+                strSql += " SW.DATA_KBN = " & enmDataKbn.Real & " "                                               'データ区分
 
                 ds2 = New DataSet
 

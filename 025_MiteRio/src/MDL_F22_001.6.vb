@@ -221,7 +221,7 @@ Partial Module MDL_F22_001
 			strSQL &= "SELECT "
 			' Current rows always get data kind 0 and log flag 0, unlike the reversal rows built
 			' from the logs.
-			strSQL &= " " & 0 & " AS DATA_KBN, "
+			strSQL &= " " & enmDataKbn.Real & " AS DATA_KBN, "
 			strSQL &= " SH.DATA_NO, "
 			strSQL &= " SB.MEI_SEQ,"
 			strSQL &= " SH.DEN_YMD, "

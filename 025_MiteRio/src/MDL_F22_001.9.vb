@@ -126,7 +126,7 @@ Partial Module MDL_F22_001
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' literal.
             strWork = strWork & "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strWork = strWork & "   BSM.TENKI_KBN = " & 2 & ") "
+            strWork = strWork & "   BSM.TENKI_KBN = " & genmTenkiKbn.DayGrp & ") "
             strWork = strWork & "WHERE "
             strWork = strWork & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             ' Excludes rows whose TAX_PROC_FL is DenSoto or DenMeisaiSoto when ZEIDEN_FL is
@@ -136,9 +136,9 @@ Partial Module MDL_F22_001
                                 FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND " & _
                                 "SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki Then
-                strWork = strWork & " SW.DATA_KBN <> " & 0 & " "
+                strWork = strWork & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strWork = strWork & " SW.DATA_KBN = " & 0 & " "
+                strWork = strWork & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             ' Every non-summed column of the inner select must appear here, so the department is
