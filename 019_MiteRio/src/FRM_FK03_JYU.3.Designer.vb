@@ -1,4 +1,0 @@
-Partial Class FRM_FK03_JYU
-    Inherits System.Windows.Forms.Form
-
-End Class
