@@ -136,7 +136,7 @@ Module MDL_Main
     '''=========================================================================
     '''<summary>起動したプログラムが画面のハンドルを起動PGテーブルに書いたか調べる</summary>
     '''<returns>0=書いた、15=まだ（HWND=0 または行なし）、0未満=エラー</returns>
-    '''<remarks>034 の frmSysMenu.2.vb の ReadPgHandle（017 はモジュールから呼ぶ）</remarks>
+    '''<remarks>034 の frmSysMenu.ProgramLaunch.vb の ReadPgHandle（017 はモジュールから呼ぶ）</remarks>
     '''=========================================================================
     Public Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
 

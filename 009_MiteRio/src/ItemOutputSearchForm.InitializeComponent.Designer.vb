@@ -18,7 +18,7 @@ Partial Class ItemOutputSearchForm
     Private components As System.ComponentModel.IContainer
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
-    '（InitializeComponentPart2～4 は ItemOutputSearchForm.Designer.vb / .2 / .3 にある）
+    '（InitializeComponentPart2～4 は ItemOutputSearchForm.Designer.vb / .FilterTabs.Designer.vb / .ReportSettings.Designer.vb にある）
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
