@@ -246,8 +246,6 @@ Partial Public Class FRM_D45_001
                     '得意先請求額から、売上金額の合計額をマイナス
                     WW_ZEIOFF = txtKin.Value - WW_KIN_TOTAL
                     SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_KIN).Dan, m_SpdInfo.Fld(fldId.YOTEI_KIN).Retu, WW_ZEIOFF, True)
-                    ' The basis amount is kept equal to the sales remainder on the last line.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_KIN).Dan, m_SpdInfo.Fld(fldId.YOTEI_KIN).Retu, WW_ZEIOFF, True)
                     '原価から、原価の合計額をマイナス
                     WW_ZEI = txtGenZeioff.Value - WW_GEN_ZEIOFF_TOTAL
                     SpdComm.SetCellValue_Decimal(spd1_Main, WW_I + m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.YOTEI_GEN_ZEIOFF).Retu, WW_ZEI, True)
@@ -582,12 +580,11 @@ Partial Public Class FRM_D45_001
     '----------------------------------------------------------------------
 
     Private Sub ZeroClearWhenOverFlow(ByVal PI_FirstRow As Integer)
-        ' Sets all five price and amount cells of the line to 0, the same set that the cost and
+        ' Sets all four price and amount cells of the line to 0, the same set that the cost and
         ' sales handlers derive from each other.
         With m_SpdInfo
             'ゼロクリア
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_TANKA).Dan, .Fld(fldId.YOTEI_TANKA).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu, 0, False)
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu, 0, False)
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_GENTANKA).Dan, .Fld(fldId.YOTEI_GENTANKA).Retu, 0, False)
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, .Fld(fldId.YOTEI_GEN_ZEIOFF).Retu, 0, False)
