@@ -92,6 +92,7 @@ Partial Public Class RegularSalesScheduleForm
                         Case C_DSN_COLS
 
                         Case Else
+                            PO_ErrMsg = ""
                             Exit Sub
 
                     End Select
