@@ -139,6 +139,8 @@ Public Class SalesPlanDetailForm
         Try
             With MDL_LU25_Main.m_Joken
                 chkIncludeStop.Checked = .IncludeStop
+                chkKykUriFl_TeikiUri.Checked = .KYK_URI_TYPE_teikiUri
+                chkKykUriFl_MaeSeiq.Checked = .KYK_URI_TYPE_maeSeiq
                 txtSoukoCd.Text = .SoukoCd
                 txtSoukoCd.CdCheck()
             End With
