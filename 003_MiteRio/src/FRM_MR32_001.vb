@@ -647,6 +647,8 @@ Public Class FRM_MR32_001
                 Dim wkSelRows As DataRow() = m_dtSub.Select("CNTER = " & CStr(CInt(wkrowM("NEW_CNTER"))))
                 If wkSelRows.Length > 0 Then
                     wkRowS = wkSelRows(0)
+                Else
+                    spd1_Sheet1.Columns(enmCol.AftVal).Visible = False
                 End If
             End If
 
@@ -725,7 +727,7 @@ Public Class FRM_MR32_001
             ' 12".
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
 
-            If CInt(wkrowM.Item("LOG_FL")) = MstDef.defLogFl.UpdBefore Then
+            If CInt(wkrowM.Item("LOG_FL")) = MstDef.defLogFl.UpdBefore AndAlso wkRowS IsNot Nothing Then
                 lblInpman.Text = wkRowS.Item("INP_NM").ToString
                 ' Invariant format info keeps "/" and ":" as literal separators whatever the
                 ' current culture.
