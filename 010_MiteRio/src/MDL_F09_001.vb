@@ -671,6 +671,8 @@ Module MDL_F09_001
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
+        Finally
+            message.Dispose()
         End Try
 
     End Function
@@ -685,7 +687,7 @@ Module MDL_F09_001
 
             ' A new client is created per message using the SMTP settings checked at the start of
             ' the run.
-            Dim client As New Net.Mail.SmtpClient(gunySMTP_SERVER, gunyMAIL_PORT) 'SMTPサーバとポート番号の設定
+            Using client As New Net.Mail.SmtpClient(gunySMTP_SERVER, gunyMAIL_PORT) 'SMTPサーバとポート番号の設定
             ' ★★★設定要SMTP-AUTHを使用して、ServerやISP経由でメール送信するために必須★★★
             client.UseDefaultCredentials = False
             ' タイムアウトを200秒に設定
@@ -698,6 +700,7 @@ Module MDL_F09_001
             client.Credentials = cred
             'SMTPサーバーにメールを送信
             client.Send(PI_message)
+            End Using
 
             Return 0
 
