@@ -37,6 +37,8 @@ Public Class FRM_DL11_002
             txtJyuNoFr_Validated(Nothing, Nothing)
             txtJyuNoTo_Validated(Nothing, Nothing)
 
+            If ErrCheck(strMsg) < 0 Then Exit Sub
+
             ' m_Joken is overwritten before the printers are saved. A failure after this point
             ' leaves the new conditions in memory even though the dialog does not close.
             If SetJoken(strMsg) < 0 Then Exit Sub
