@@ -37,6 +37,9 @@ Partial Public Class frmSysMenu
             Dim minPt As New Point(4, 8)
             ' Clears the previous notices so a refresh after a company switch does not stack
             ' duplicates.
+            Do While pnlInfoMain.Controls.Count > 0
+                pnlInfoMain.Controls(0).Dispose()
+            Loop
             pnlInfoMain.Controls.Clear()
 
             ' VB gives And priority over Or, so this reads as "option is Nasi, or all five
@@ -482,7 +485,7 @@ Partial Public Class frmSysMenu
             ret = FK01_FncCheckHyojiPG("", frmHandle, ErrMsg)
             ' A negative result is a check error. 15 means at least one screen is still open; the
             ' empty ID checks every screen.
-            If ret < 0 Then : MessageBox.Show(ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub : End If
+            If ret < 0 Then : MessageBox.Show(ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error) : ErrMsg = "" : Exit Sub : End If
             If ret = 15 Then
                 MessageBox.Show("表示中の画面があります。" & vbCrLf & "先に全ての画面を閉じてください。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub : End If
