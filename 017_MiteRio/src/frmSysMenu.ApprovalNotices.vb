@@ -41,6 +41,7 @@ Partial Public Class frmSysMenu
         Dim strParam As String
         Dim lngHwnd As IntPtr
         Dim strPgNm As String
+        Dim blnStartFlg As Boolean = False
         Dim blnAnotherUser As Boolean
         Dim strMsg As String = ""
         Try
@@ -165,6 +166,7 @@ Partial Public Class frmSysMenu
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            blnStartFlg = True
 
             bgWorker.RunWorkerAsync()
 
@@ -199,8 +201,12 @@ Partial Public Class frmSysMenu
             ''マウスカーソルを砂時計からデフォルトに戻す
             Me.Enabled = True
             Me.Cursor = Cursors.Default
+            Ani_ProgressRev1.EndDsp()
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+            If blnStartFlg = False And Trim(mstrPgid) <> "" Then
+                FK01.FK01_FncClear_PGID(mstrPgid, strMsg)
             End If
         End Try
     End Sub
@@ -244,6 +250,9 @@ Partial Public Class frmSysMenu
             ' so they do not pile up in pnlInfoMain.
             For i As Integer = 0 To 5
                 pnlInfoMain.Controls.Remove(ApproveLinkLabel(i))
+                If ApproveLinkLabel(i) IsNot Nothing Then
+                    ApproveLinkLabel(i).Dispose()
+                End If
             Next i
             Dim tmpPOPoint As Point = New Point(4, 8)
             Dim tmpPOIsApprover As Boolean = True
