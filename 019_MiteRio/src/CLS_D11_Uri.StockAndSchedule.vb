@@ -128,10 +128,9 @@ Partial Public Class CLS_D11_Uri
             sbSQL.AppendLine("   WHEN '' THEN D11.DEN_YMD ")
             sbSQL.AppendLine("   ELSE D11.HAIT_YMD ")
             sbSQL.AppendLine("  END) AS INOUT_YMD, ")                         '出入荷日
-            ' The class code written here is the first character of the line's slip type.
-            ' Delete_R31_SOUKO_HIN removes only class '5' rows, so rows written with any other
-            ' leading character are not cleared by that delete.
-            sbSQL.AppendLine(" LEFT(D12.DENKU_CD, 1) AS DEN_BNR_CD, ")        '伝票分類コード
+            ' Every row of a sale is written with class '5', the class that
+            ' Delete_R31_SOUKO_HIN removes before the rows are rebuilt.
+            sbSQL.AppendLine(" '5' AS DEN_BNR_CD, ")                          '伝票分類コード
             sbSQL.AppendLine(" D11.DATA_NO, ")                                'データ№
             sbSQL.AppendLine(" D12.DENKU_CD, ")                               '伝票区分
             ' The quantity, weight and amount are multiplied by both signs of the slip type, so
@@ -258,8 +257,8 @@ Partial Public Class CLS_D11_Uri
             strSQL = strSQL & "DELETE FROM R31_SOUKO_HIN "
             strSQL = strSQL & "WHERE "
 
-            ' Only class '5' rows for this sale are removed. Rows that Insert_R31_SOUKO_HIN wrote
-            ' with another leading slip-type character stay in the ledger.
+            ' Only class '5' rows for this sale are removed. Insert_R31_SOUKO_HIN writes every
+            ' row of a sale with this class.
             strSQL = strSQL & " DEN_BNR_CD = '5' AND "
             strSQL = strSQL & " DATA_NO = " & PI_DataNo & " AND "
             strSQL = strSQL & " KAISYA_CD = '" & SqlText(PI_KaisyaCd) & "' "
