@@ -773,6 +773,8 @@ Public Class CLS_M23_Kaisyu
             W_SQL.AppendLine("WHERE ")
             W_SQL.AppendLine(" KAISYU_CD = '" & Replace(PI_Cd, "'", "''") & "' AND ")
             W_SQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
+            ' Row 0 is the lowest LINE_NO, the same line that comes first in a list read for the code.
+            W_SQL.AppendLine(" ORDER BY LINE_NO ")
 
             W_Ds = New DataSet
             W_Err = m_Com01.ExecuteAdapter(W_SQL.ToString, W_Ds, "")        ''データアダプタ実行
