@@ -655,7 +655,7 @@ Public Module FK03Htu
         sbSql.AppendLine(" HHL.JDATA_NO, ")
         sbSql.AppendLine(" HHL.JYU_NO, ")
         sbSql.AppendLine(" HHL.PDATA_NO, ")
-        sbSql.AppendLine(" IsNull(HH.DEN_NO, 0) AS PDEN_NO, ")   '2020/01/29 追加
+        sbSql.AppendLine(" IsNull(HHL.PDEN_NO, 0) AS PDEN_NO, ")   '2020/01/29 追加
         sbSql.AppendLine(" HHL.SETL_YMD, ")
         sbSql.AppendLine(" HHL.DEN_YMD, ")
         sbSql.AppendLine(" HHL.NOUKI_YMD, ")
@@ -766,6 +766,7 @@ Public Module FK03Htu
         PO_Struct.JDATA_NO = CType(PI_dr("JDATA_NO"), Integer)
         PO_Struct.JYU_NO = CType(PI_dr("JYU_NO"), String).Trim
         PO_Struct.PDATA_NO = CType(PI_dr("PDATA_NO"), Integer)
+        PO_Struct.PDEN_NO = CInt(Val(PI_dr("PDEN_NO")))
         PO_Struct.SETL_YMD = CType(PI_dr("SETL_YMD"), String).Trim
         PO_Struct.DEN_YMD = CType(PI_dr("DEN_YMD"), String).Trim
         PO_Struct.NOUKI_YMD = CType(PI_dr("NOUKI_YMD"), String).Trim
