@@ -451,7 +451,7 @@ Partial Public Class FRM_FK03_HTU
                 End If
 
             Case System.Windows.Forms.Keys.F10  ' 伝票表示
-                If Me.btnDenpyo.Enabled = True Then
+                If Me.btnDenpyo.Enabled = True AndAlso m_InitialCond.CanUseDenpyoHyouji Then
                     e.Handled = True
                     Me.btnDenpyo.Focus()
                     Call DenpyoHyouji()
