@@ -368,9 +368,9 @@ Partial Public Class FRM_FK03_URI
             Case Keys.A
                 ' Alt+A and Alt+C work only when multi-select made the buttons visible and
                 ' enabled.
-                If e.Alt And btnAll.Enabled Then e.Handled = True : btnAll.Focus() : SelectRowsAllOrNone(True)
+                If e.Alt And m_InitialCond.CanMultiSelect And btnAll.Enabled Then e.Handled = True : btnAll.Focus() : SelectRowsAllOrNone(True)
             Case Keys.C
-                If e.Alt And btnNone.Enabled Then e.Handled = True : btnNone.Focus() : SelectRowsAllOrNone(False)
+                If e.Alt And m_InitialCond.CanMultiSelect And btnNone.Enabled Then e.Handled = True : btnNone.Focus() : SelectRowsAllOrNone(False)
 
             Case Keys.F5 : If btnSelect.Enabled Then e.Handled = True : btnSelect.Focus() : SelectData()
             ' Close goes through FormClosing, so Escape normally hides the form.
