@@ -311,8 +311,8 @@ Partial Public Class FRM_FK03_URI
                         Else
 
                             ' The previous row is kept only on a refresh-only requery with a
-                            ' recorded row. Every other search starts at the first row.
-                            If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then
+                            ' recorded row that still exists. Every other search starts at the first row.
+                            If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                                 m_nSelectRowIdx = 0
                             End If
 
