@@ -398,6 +398,7 @@ Partial Module MDL_BI01_001
                 strSQL.AppendLine(" INNER JOIN (")
                 strSQL.AppendLine("SELECT")
                 strSQL.AppendLine(" WK.HIN_CD,")
+                strSQL.AppendLine(" MAX(SH.DEN_YMD) AS MAX_SIR_YMD,")
                 strSQL.AppendLine(" MAX(SH.CHG_YMD) AS MAX_CHG_YMD ")
                 strSQL.AppendLine("FROM")
                 strSQL.AppendLine(" D31_SIR_HD AS SH ")
@@ -449,9 +450,11 @@ Partial Module MDL_BI01_001
                 ' The outer query takes lines of the item whose slip header CHG_YMD equals that
                 ' latest change date and keeps the highest DATA_NO.
                 strSQL.AppendLine(" S2.HIN_CD = SB.HIN_CD AND ")
+                strSQL.AppendLine(" S2.MAX_SIR_YMD = SH.DEN_YMD AND ")
                 strSQL.AppendLine(" S2.MAX_CHG_YMD = SH.CHG_YMD ")
 
                 strSQL.AppendLine("WHERE ")
+                strSQL.AppendLine(" SB.DENKU_CD IN (SELECT DN.DENKU_CD FROM C06_DENKU AS DN WHERE DN.TANKA_UPD_FL = " & CInt(FKDef.genmTankaUpdFl.Kousin) & " AND DN.KAISYA_CD = SB.KAISYA_CD) AND ")
                 strSQL.AppendLine(" SH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
                 strSQL.AppendLine("GROUP BY S2.HIN_CD ")
