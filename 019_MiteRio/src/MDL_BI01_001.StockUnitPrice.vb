@@ -387,9 +387,9 @@ Partial Module MDL_BI01_001
 
                 strSQL.AppendLine("WHERE")
                 strSQL.AppendLine(" TANA_HOU = " & 2 & " AND")
-                strSQL.AppendLine(" TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+                strSQL.AppendLine(" TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND SETL_YMD = @p0 AND KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
-                If gcnnMain.RunSql(strSQL.ToString(), 0) <> Com01Def.Com01Err.Ok Then
+                If gcnnMain.RunSql(strSQL.ToString(), 0, PI_KET_YMD) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "在庫1次ワークの移動平均ｹｰｽ単価更新に失敗しました。"
                     Exit Try
                 End If
