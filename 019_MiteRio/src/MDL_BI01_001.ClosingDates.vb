@@ -171,6 +171,11 @@ Partial Module MDL_BI01_001
 
                 record_cnt = FK01.FK01_CalcSimeYmd(wkDenYMD, _
                                 SimeType, Simebi, ChukeTuki, wkSimeYmd)
+                If record_cnt <> 0 Then
+                    PO_ErrMsg = "締日を算出できませんでした。" & vbNewLine & _
+                                "(請求先/支払先コード[" & CStr(dr.Item("SEQSK_CD")).Trim & "]　データ年月日[" & CStr(dr.Item("DEN_YMD")).Trim & "])"
+                    Exit Function
+                End If
 
                 ''STEP3対応
                 ''請求データ全体の処理に変更したため、1つのレコードで面倒を見る。
