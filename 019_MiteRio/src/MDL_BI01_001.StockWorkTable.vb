@@ -399,11 +399,14 @@ ExitProc:
 
                     '決算期間
                     dtDD = CDate(strDD)
-                    dtDDF = dtDD.AddMonths(-12)
-                    ' The period start is one day after the same date twelve months earlier. For
-                    ' 20220331 that gives 20210331 + 1 day = 20210401. For 20240229, AddMonths
-                    ' gives 20230228, so the start is 20230301.
-                    dtDDF = dtDDF.AddDays(1)
+                    ' The period starts the day after the settlement twelve months earlier. A month-end
+                    ' settlement steps back to that month's end: 20250228 gives 20240301 and 20220331
+                    ' gives 20210401. A day-28 settlement such as 20240228 gives 20230301.
+                    If dtDD.AddDays(1).Day = 1 Then
+                        dtDDF = dtDD.AddDays(1).AddMonths(-12)
+                    Else
+                        dtDDF = dtDD.AddMonths(-12).AddDays(1)
+                    End If
                     strDDF = CStr(dtDDF)
 
                     ' Removing the slashes yields yyyyMMdd only when CStr formats the date as
