@@ -600,7 +600,7 @@ Module MDL_C30_001
             Select Case gcnnMain.ExecuteAdapter(sql.ToString, rec)
                 Case Is = Com01Err.Ok
                     '売掛残高の取得に成功した場合
-                    PO_UrikKin = rec.Tables(0).Rows(0)("URZN_KIN")
+                    If Not IsDBNull(rec.Tables(0).Rows(0)("URZN_KIN")) Then PO_UrikKin = rec.Tables(0).Rows(0)("URZN_KIN")
                     GetUriZan = CFr_Err_OK
                 ' Com01Err.Inv counts as success and leaves PO_UrikKin at 0.
                 Case Is = Com01Err.Inv
@@ -683,7 +683,7 @@ Module MDL_C30_001
             Select Case gcnnMain.ExecuteAdapter(sql.ToString, rec)
                 Case Is = Com01Err.Ok
                     '前受残高の取得に成功した場合
-                    PO_MaeuKin = rec.Tables(0).Rows(0)("MAZN_KIN")
+                    If Not IsDBNull(rec.Tables(0).Rows(0)("MAZN_KIN")) Then PO_MaeuKin = rec.Tables(0).Rows(0)("MAZN_KIN")
                     GetMaeuZan = CFr_Err_OK
                 ' Com01Err.Inv counts as success and leaves PO_MaeuKin at 0.
                 Case Is = Com01Err.Inv
