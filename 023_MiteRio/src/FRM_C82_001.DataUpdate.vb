@@ -558,7 +558,7 @@ Partial Public Class FRM_C82_001
     End Function
     Private Sub bgwKick_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwKick.DoWork
         Dim wkErrMsg As String = ""
-        Dim prcPG As Process
+        Dim prcPG As Process = Nothing
 
         Try
             'プロセス引数セット
@@ -577,6 +577,10 @@ Partial Public Class FRM_C82_001
                                      & sf.GetMethod().ReflectedType.ToString & vbCrLf _
                                      & sf.GetMethod().Name
         Finally
+            If Not prcPG Is Nothing Then
+                prcPG.Dispose()
+                prcPG = Nothing
+            End If
             If wkErrMsg <> "" Then
                 ' Messages are appended after a blank line, so an earlier message is kept.
                 If m_BgKick.ErrMsg <> "" Then
