@@ -183,7 +183,7 @@ Partial Public Class FRM_C82_002
             Dim enmTyp As enmBunKmkType = enmBunKmkType.None
             With g_DenBnr(g_nDenBnrIdx).KmkLst(g_nKmkLstIdx)
                 Select Case .DENKU_CD
-                    Case "610", "680" '--- 仮受 ---
+                    Case "610", "613", "680", "683" '--- 仮受 ---
                         enmDispKari = enmBunKmkDisp.Kari
                         enmTyp = enmBunKmkType.Koza
                     Case "310", "313", "380", "383" '--- 仮払 ---
