@@ -506,7 +506,7 @@ Public Module SpdComm2
                     End If
                     ' ***************************
                     ' 検索起点Rowの項目で次がなかったら以降の行でスキップされない項目を追う
-                    For d_row = strRow + PI_SpdInfo.DanSuu To PI_Sheet.RowCount - PI_SpdInfo.DanSuu
+                    For d_row = strRow + PI_SpdInfo.DanSuu To PI_Sheet.RowCount - PI_SpdInfo.DanSuu Step PI_SpdInfo.DanSuu
                         For d_dan_b = 0 To PI_SpdInfo.FldCnt_Dsp - 1
                             If (PI_Sheet.Rows(d_row + PI_SpdInfo.Fld(d_dan_b).Dan).Visible) AndAlso _
                                (PI_Sheet.Columns(PI_SpdInfo.Fld(d_dan_b).Retu).Visible) AndAlso _
