@@ -568,6 +568,7 @@ Partial Public Class FRM_D45_001
                 ' m_PreVal is kept in step so later per-field checks compare against this date.
                 If m_PreVal.TaxKjnYmd <> m_KjnDate.TaxKjnYmd Then
                     m_PreVal.TaxKjnYmd = m_KjnDate.TaxKjnYmd
+                    bIsChengedKjnYmd = True
                 End If
 
             End With
