@@ -123,7 +123,7 @@ Partial Public Class FRM_D45_001
                 Exit Try
             End If
 
-            If txtKykYmd.Value.HasValue AndAlso txtKikanYmFrom.Text.Trim() < txtKykYmd.Text.Trim() & "01" Then
+            If txtKykYmd.Value.HasValue AndAlso txtKikanYmFrom.Text.Trim() & "01" < txtKykYmd.Text.Trim() Then
                 If MessageBox.Show("契約期間が契約日より前から始まっています。このまま登録してもよろしいですか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
                     PO_FocusCtl = txtKykYmd
                     Exit Try
