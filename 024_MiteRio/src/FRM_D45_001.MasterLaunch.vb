@@ -242,10 +242,12 @@ Ext:
             beEntry_PG = True
 
             'マスターの起動
-            If System.Diagnostics.Process.Start(exeFullPath, exeCmdLine) Is Nothing Then
+            Dim startedProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(exeFullPath, exeCmdLine)
+            If startedProc Is Nothing Then
                 errMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 GoTo Ext
             End If
+            startedProc.Dispose()
             beStartPg = True
 
             'バックグラウンド処理
@@ -755,7 +757,7 @@ Ext:
                     ' The active cell is moved to the current row's first field before the dialog
                     ' opens.
                     spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
-                    Dim wFRM_D45_002 As New FRM_D45_011
+                    Using wFRM_D45_002 As New FRM_D45_011
                     If wFRM_D45_002.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                         Call ChangeFromSettei_Hyoji()
                         ' The header is shrunk only when the panel is visible and the mode is not
@@ -767,6 +769,7 @@ Ext:
                         Call ChangeFromSettei_Kinou()
 
                     End If
+                    End Using
 
                 Case "フォントサイズ大(&B)" 'フォントサイズ大
                     ' Font size steps by one point, and no bound is applied here.
@@ -801,6 +804,7 @@ Ext:
             If errMsg <> "" Then
                 MessageBox.Show(errMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
