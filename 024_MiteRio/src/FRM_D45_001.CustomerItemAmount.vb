@@ -446,6 +446,7 @@ Partial Public Class FRM_D45_001
             End If
             ' The Modified flag of cboKazei is reset here, after the item lookup.
             DirectCast(cboKazei, EditBase).Modified = False
+            DirectCast(txtHinCd, EditBase).Modified = False
         End If
     End Sub
 
@@ -470,19 +471,23 @@ Partial Public Class FRM_D45_001
                 ' read it back from txtKaisu.
                 txtKaisu.Value = wTukisu
 
-                ' Quantity, unit price and month count are read with .Value.Value, so all of them
-                ' must hold a value here. An empty field throws, and this handler has no Catch.
-                AutoCalc_Hd_Kin(txtSur.Value.Value, txtTanka.Value.Value, txtKaisu.Value.Value, m_Toksk.KNG_HSU_FL, intKin)
-                txtKin.Value = intKin
+                ' Quantity, unit price and month count are read with .Value.Value, so each amount
+                ' is recalculated only when its fields hold a value.
+                If txtSur.Value.HasValue AndAlso txtTanka.Value.HasValue Then
+                    AutoCalc_Hd_Kin(txtSur.Value.Value, txtTanka.Value.Value, txtKaisu.Value.Value, m_Toksk.KNG_HSU_FL, intKin)
+                    txtKin.Value = intKin
 
-                ' The cost amount always uses the UpDown flag, whatever rounding flag the customer
-                ' has, while the sales amount above uses the customer's KNG_HSU_FL.
-                AutoCalc_Hd_Kin(txtSur.Value.Value, txtGentanka.Value.Value, txtKaisu.Value.Value, FKDef.genmKngHsuFl.UpDown, intGenKin)
-                txtGenZeioff.Value = intGenKin
+                    ' The cost amount always uses the UpDown flag, whatever rounding flag the customer
+                    ' has, while the sales amount above uses the customer's KNG_HSU_FL.
+                    If txtGentanka.Value.HasValue Then
+                        AutoCalc_Hd_Kin(txtSur.Value.Value, txtGentanka.Value.Value, txtKaisu.Value.Value, FKDef.genmKngHsuFl.UpDown, intGenKin)
+                        txtGenZeioff.Value = intGenKin
+                    End If
 
-                ' HdInput_On_Kin runs only after both txtKin and txtGenZeioff are set, so it sees
-                ' the new sales and cost amounts together.
-                Call HdInput_On_Kin()
+                    ' HdInput_On_Kin runs only after both txtKin and txtGenZeioff are set, so it sees
+                    ' the new sales and cost amounts together.
+                    Call HdInput_On_Kin()
+                End If
 
             Else
                 txtKaisu.Value = 0
