@@ -37,10 +37,10 @@ Partial Public Class FRM_D45_001
                             ' cancelled, which keeps it from reaching FncItiranKeyDown at the end
                             ' of this handler.
                             e.Handled = True
-                            ' The name editor's current text is handed to the warehouse search.
+                            ' The code editor's current text is handed to the warehouse search.
                             ' Only an OK result changes the code, so cancelling leaves the cell as
                             ' it was.
-                            If FK02.FK02_Search_Souko(Me.txtEditorStr_Nm.Text, _
+                            If FK02.FK02_Search_Souko(Me.txtEditorStr_Cd.Text, _
                                                       True, _
                                                       FK02.FK02Siyokbn.SiyoOn, _
                                                       Me.m_Tanto.JIGYOU_CD) = FK02.FK02Result.OK Then
