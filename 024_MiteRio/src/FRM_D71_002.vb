@@ -1017,6 +1017,8 @@ Public Class FRM_D71_002
             'CONDITION部分 -----------------------------------
             sbSql.Length = 0
             sbSql.AppendLine(" D45.KYK_URI_TYPE_FL = " & 1 & " AND ")    '契約売上タイプ指定
+            ' Contract rows are always in yen, so they are listed only when yen is selected.
+            If g_TukaLst(cboTuka.SelectedIndex).TUKA_CD <> FK01.GC_TUKA_CD_JPY Then sbSql.AppendLine(" 1 = 0 AND ")
             ' The contract query takes the same customer, date and salesperson filters as the slip
             ' query, but applies them to KYK_YMD instead of DEN_YMD.
             sbSql.AppendLine(" D45.SEQSK_CD = '" & Replace(g_UriDenSelect.Seqsk.CD.Trim, "'", "''") & "' AND ")         ' 請求先指定
