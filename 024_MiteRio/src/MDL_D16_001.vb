@@ -1028,6 +1028,8 @@ Module MDL_D16_001
             Else
                 If PI_ReadJoken.KesiKbn_All Then
                     strSQL.AppendLine(" UD.KESI_KBN = " & genmKesiKbn.All & " ")
+                Else
+                    strSQL.AppendLine(" UD.KESI_KBN IS NOT NULL ")
                 End If
             End If
         End If
@@ -1575,12 +1577,15 @@ Module MDL_D16_001
                         '--------------------------------
                         RtnCode = -200
                         Exit Try
-                    ' Inv (no payment header row) carries on to the writes exactly like Ok.
-                    Case Com01Def.Com01Err.Inv, Com01Def.Com01Err.Ok
+                    ' Inv (no payment header row) ends the save with -255.
+                    Case Com01Def.Com01Err.Inv
                         '-----------------------------
                         'データが取得できない場合
                         '  すでに削除されている。
                         '-----------------------------
+                        PO_ErrMsg = "対象の入金データは他端末もしくは自端末により削除されています。"
+                        Exit Try
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         Exit Try
                 End Select
