@@ -1821,6 +1821,8 @@ Public Class Ctl_GcCdBox
 
                         If w_KakuteiData = 0 Then
 
+                            w_Sentaku = True
+
                             '運送手マスタ
                             usrUnsou = gusrFK02_Unsou
 
