@@ -523,6 +523,8 @@ Partial Public Module FK01
             Dim RunObj As Process = System.Diagnostics.Process.Start(appfName, strComLine)
             If RunObj Is Nothing Then
                 msg = "プログラムの起動に失敗しました。" & vbCrLf & msg
+            Else
+                RunObj.Dispose()
             End If
 
         Catch ex As Exception
