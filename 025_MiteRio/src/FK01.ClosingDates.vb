@@ -345,10 +345,9 @@ Partial Public Module FK01
             dtmCurYmd = DateAdd(DateInterval.Year, -1, dtmSetlYmd)
             dtmCurYmd = DateAdd(DateInterval.Day, 1, dtmCurYmd)
 
-            ' DateDiff with DateInterval.Year compares only the calendar years of the two dates,
-            ' not elapsed time. The loop moves both dates on one year at a time until dtmCurYmd
-            ' lies in the same calendar year as the date, or a later one.
-            Do While DateDiff(DateInterval.Year, dtmCurYmd, dtmPI_Ymd) >= 1
+            ' The loop moves both dates on one year at a time until dtmSetlYmd falls on or after
+            ' the date, so the period ending at dtmSetlYmd covers it.
+            Do While dtmSetlYmd < dtmPI_Ymd
                 dtmSetlYmd = DateAdd(DateInterval.Year, 1, dtmSetlYmd)
                 dtmCurYmd = DateAdd(DateInterval.Year, 1, dtmCurYmd)
             Loop
@@ -598,7 +597,7 @@ Partial Public Module FK01
                         ' is used. E.g. document 20250425 with days "10", "20" gives 20250510.
                         ' AddMonths clips to the last day of a shorter month.
                         PO_SimeYmd = strDen & "/" & PI_SimeDD(1)
-                        PO_SimeYmd = Com06.Com06_ToDate(PO_SimeYmd, Com06.DATESTR_TYPE.YMD).AddMonths(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                        PO_SimeYmd = Com06.Com06_ToDate(PO_SimeYmd, Com06.DATESTR_TYPE.SLASH_YMD).AddMonths(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                         hitIndex2 = 1
 
                     End If
