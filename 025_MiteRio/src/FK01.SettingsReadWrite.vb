@@ -80,10 +80,10 @@ Partial Public Module FK01
             ' Catch with -255.
             For introw = 0 To cobjDs.Tables(0).Rows.Count - 1
                 With cobjDs.Tables(0).Rows(introw)
-                    ' Each record takes TAN_CD and the program ID from the arguments, not from the
-                    ' row, so with an empty PI_TanCd every record carries an empty TAN_CD even
-                    ' when rows for several users were read.
-                    objRec.SetItem(PI_TanCd, _
+                    ' Each record takes TAN_CD from the row and the program ID from the argument,
+                    ' which the check above keeps non-empty, so every record carries its own
+                    ' user's TAN_CD even when rows for several users were read.
+                    objRec.SetItem(CStr(.Item("TAN_CD")), _
                                    PI_PgId, _
                                    CStr(.Item("UNYO_KEY")), _
                                    CStr(.Item("KEY_NM")), _
