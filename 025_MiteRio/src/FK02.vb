@@ -208,7 +208,7 @@ Public Module FK02
             ' The left join keeps customers with no offsetting supplier. IsNull turns the missing
             ' name into '', so the later String cast does not hit DBNull.
             strWork &= " LEFT JOIN M42_SIRSK AS SK ON "
-            strWork &= " SK.SIRSK_CD = SQ.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
+            strWork &= " SK.SIRSK_CD = TK.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             strWork &= "WHERE"
 
             '表示検索の場合
