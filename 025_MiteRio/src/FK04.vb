@@ -993,6 +993,11 @@ Public Module FK04
 									 rsMain_ds.Tables(0).Rows(i).Item("NYUKIN_GRP_KBN").ToString().Trim())
 						End If
 					Next
+					If .Items.Count = 0 Then
+						FK04_SetCombo_NyukinGrp = 15
+						PO_ErrMsg = "登録されている入金ｸﾞﾙｰﾌﾟはありません。"
+						Exit Function
+					End If
 					CType(PO_CboBox(i_ComboBox), Ctl_GcColorCombo).SelectedIndex = 0
 				End With
 			Next i_ComboBox
