@@ -24,10 +24,10 @@ Partial Public Class FRM_FK02_001
             Dim mod_ret As Integer = -255
 
             '文字列検索対象
-            Dim kensaku() As String = Split(txtAimai.Text, " ")
+            Dim kensaku() As String = Split(CStr(Me.Invoke(New Func(Of String)(Function() txtAimai.Text))), " ")
 
             '検索条件
-            If cboBasyo.SelectedIndex = 0 Then
+            If CInt(Me.Invoke(New Func(Of Integer)(Function() cboBasyo.SelectedIndex))) = 0 Then
                 ' Index 0 puts "%" in front of each term so it can match anywhere in the value;
                 ' any other index leaves it empty, so only values that start with the term match.
                 ' This must agree with the label text set in cboBasyo_SelectedIndexChanged.
@@ -122,7 +122,7 @@ Partial Public Class FRM_FK02_001
         Finally
             If Sql <> "" Then
                 ' The message is shown only when an exception was caught above.
-                MessageBox.Show(Sql, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, Sql, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
 
