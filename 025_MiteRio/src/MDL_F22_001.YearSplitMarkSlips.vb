@@ -246,6 +246,7 @@ Partial Module MDL_F22_001
                         If Com05_PathSeparate(g_sSiwakeTxt_FullPath, strDirName, strFileName) <> 0 Then
                             PO_ErrMsg = "フルパス文字列の分割に失敗しました。" & vbCrLf _
                                         & "（フルパス＝" & g_sSiwakeTxt_FullPath & "）"
+                            Exit Function
                         End If
 
                         ' InStrRev finds the last dot, so for "A.B.txt" only ".txt" counts as the
