@@ -237,6 +237,7 @@ Module MDL_LU33_001
                 ' so the result has one row per payee and month.
                 s_Sql.AppendLine("GROUP BY")
                 s_Sql.AppendLine(" S.SIHSK_CD,")
+                s_Sql.AppendLine(" S.DATA_NO,")
                 s_Sql.AppendLine(" S.SIRSK_CD,")
                 s_Sql.AppendLine(" S.SIRSK_RM,")
                 s_Sql.AppendLine(" S.DEN_YM,")
@@ -815,6 +816,7 @@ Module MDL_LU33_001
                 ' so the result has one row per SEQSK_CD and month.
                 s_Sql.AppendLine("GROUP BY")
                 s_Sql.AppendLine(" S.SEQSK_CD,")
+                s_Sql.AppendLine(" S.DATA_NO,")
                 s_Sql.AppendLine(" S.TOKSK_CD,")
                 s_Sql.AppendLine(" S.TOKSK_RM,")
                 s_Sql.AppendLine(" S.DEN_YM,")
