@@ -783,7 +783,7 @@ Public Class FRM_LU44_001
                                 dblWork += CDec(dr(0).Item("KIN")) * -1
                             End If
                         End If
-                    ElseIf pt.denkuCd = "689" Then
+                    ElseIf pt.denkuCd = "689" Or pt.denkuCd = "389" Then
                         If m_Joken.Torihiki <> enmJokenTorihiki.Mae Then
                             dr = dt.Select("DENKU_CD = '" & pt.denkuCd.Replace("_MAE", "") & "'")
                             If dr.Length <> 0 Then
@@ -1190,15 +1190,18 @@ Public Class FRM_LU44_001
                 New FRM_COM01_Preview(C_XLS_SHEET_NM, _
                                       gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, _
                                       firstPNm)
-            pView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                pView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            If chkPreview.Checked Then
-                pView.ShowDialog(Me)
-            Else
-                pView.PrintDirect()
-            End If
-            pView.Dispose()
-            pView = Nothing
+                If chkPreview.Checked Then
+                    pView.ShowDialog(Me)
+                Else
+                    pView.PrintDirect()
+                End If
+            Finally
+                pView.Dispose()
+                pView = Nothing
+            End Try
         Catch ex As Exception
             Dim st As New StackTrace(0)
             msgText = ex.Message & vbCrLf & vbCrLf _
