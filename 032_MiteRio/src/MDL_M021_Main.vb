@@ -175,7 +175,7 @@ Module MDL_M021_Main
         Catch ex As Exception
             '例外が発生した時の処理
             'エラー内容表示
-            SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, New StackTrace().GetFrame(1))
+            SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, New StackTrace().GetFrame(0))
 
         Finally
             '○Mutex解放　2010/01/10
@@ -287,6 +287,7 @@ Module MDL_M021_Main
             '例外が発生した時の処理
             'エラー内容表示
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, New StackTrace().GetFrame(1))
+            Return False
         End Try
 
         Return True
