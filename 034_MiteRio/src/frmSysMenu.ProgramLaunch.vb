@@ -115,6 +115,9 @@ Partial Public Class frmSysMenu
 
             '呼び出し元PGが表示中の場合は最前面に表示する
             intRtn = FK01.FK01_FncCheckHyojiPG(strBtnNm, hPg, strErrMsg)
+            If intRtn < 0 Then
+                Exit Sub
+            End If
             ' 15 means this program already has a window shown. It is brought to the front, and no
             ' new registration or launch is made.
             If intRtn = 15 Then
@@ -222,6 +225,9 @@ Partial Public Class frmSysMenu
             ' Runs only after a successful registration whose launch did not go through.
             If blnErr = False And Trim(mstrPgid) <> "" Then
                 intRtn = FK01.FK01_FncClear_PGID(mstrPgid, strErrMsg)
+                If intRtn < 0 Then
+                    MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                End If
             End If
 
             If blnErr = False Then
@@ -311,9 +317,9 @@ Partial Public Class frmSysMenu
                         pnl = Me.pnlZaiko1
                     Case 4
                         pnl = Me.pnlKaikei
-                    Case 6
+                    Case 5
                         pnl = Me.pnlMaster
-                    Case 7
+                    Case 6
                         pnl = Me.pnlSystem
                 End Select
 
