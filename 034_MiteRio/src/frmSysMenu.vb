@@ -75,6 +75,7 @@ Partial Public Class frmSysMenu
             intRet = FK01.FK01_FncCheckHyojiPG("", pobjPrev, pstrMsg)
             If intRet < 0 Then
                 MessageBox.Show(pstrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                pstrMsg = ""
 
             End If
 
@@ -91,6 +92,9 @@ Partial Public Class frmSysMenu
                 ' ends up in front once the dialog is dismissed.
                 intRet = FK01.FK01_FncToTopGamen(pobjPrev, pstrMsg)
                 If intRet < 0 Then
+                    Me.Enabled = True
+                    Me.Cursor = Cursors.Default
+                    e.Cancel = True
                     Exit Sub
 
                 End If
