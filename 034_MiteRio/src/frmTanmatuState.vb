@@ -33,7 +33,10 @@ Public Class frmTanmatuState
         ' setup did not finish.
         Try
             rtn = SetSpdDefine()
-            If rtn <> 0 Then Return
+            If rtn <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Return
+            End If
 
             pnlLicence.Visible = True
             pnlKaiho.Visible = False
