@@ -209,6 +209,7 @@ Public Module FK15
                     gykkOpenObj = Nothing
                 End If
             Catch ex2 As Exception
+                gykkOpenObj = Nothing
 
             End Try
 
