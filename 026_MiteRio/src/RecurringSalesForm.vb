@@ -846,6 +846,7 @@ Public Class RecurringSalesForm
                             If loopCnt > 50 Then Exit Do
 
                         Case Else  'エラー終了
+                            strErrMsg = ""
                             Exit Sub
                     End Select
                 Loop

@@ -279,6 +279,7 @@ Partial Public Class FRM_LU54_001
                             Exit While
                         End If
                     Case Else
+                        ErrMsg = ""
                         Exit Sub
                 End Select
             End While
