@@ -76,6 +76,9 @@ Partial Public Class frmSysMenu
             '3.プログラムの実行状態を確認する。
             '--------------------------------------
             iRtn = FK01.FK01_FncCheckHyojiPG(strPgId, lngHwnd, strMsg)
+            If iRtn < 0 Then
+                Exit Sub
+            End If
             ' A return of 15 means this program is already shown on this terminal. It is brought
             ' to the front and nothing new is started.
             If iRtn = 15 Then
@@ -162,10 +165,12 @@ Partial Public Class frmSysMenu
 
             ''パラメータ引数付で子プロセス起動
             ''----------------------------------
-            If System.Diagnostics.Process.Start(strFullPath, strParam) Is Nothing Then
+            Dim prcRun As System.Diagnostics.Process = System.Diagnostics.Process.Start(strFullPath, strParam)
+            If prcRun Is Nothing Then
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            prcRun.Dispose()
             blnStartFlg = True
 
             bgWorker.RunWorkerAsync()
@@ -206,7 +211,9 @@ Partial Public Class frmSysMenu
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             If blnStartFlg = False And Trim(mstrPgid) <> "" Then
-                FK01.FK01_FncClear_PGID(mstrPgid, strMsg)
+                If FK01.FK01_FncClear_PGID(mstrPgid, strMsg) < 0 Then
+                    MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                End If
             End If
         End Try
     End Sub
@@ -644,10 +651,12 @@ Partial Public Class frmSysMenu
             ''****************************************************************
             ''パラメータ引数付で子プロセス起動
             ''----------------------------------
-            If System.Diagnostics.Process.Start(strExeFilePath, strChildPrm) Is Nothing Then
+            Dim prcRun As System.Diagnostics.Process = System.Diagnostics.Process.Start(strExeFilePath, strChildPrm)
+            If prcRun Is Nothing Then
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            prcRun.Dispose()
             blnStartFlg = True
             Me.bgWorker.RunWorkerAsync()
         Catch ex As Exception
@@ -661,7 +670,9 @@ Partial Public Class frmSysMenu
             End If
             'プロセスに起動したフラグががFalse、及び、PgIDが存在する場合、PGIDを抹消する
             If blnStartFlg = False And Trim(mstrPgid) <> "" Then
-                FK01.FK01_FncClear_PGID(mstrPgid, strMsg)
+                If FK01.FK01_FncClear_PGID(mstrPgid, strMsg) < 0 Then
+                    MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                End If
             End If
 
             ' After a successful launch the form stays disabled with the wait cursor. This method

@@ -622,7 +622,9 @@ Partial Public Class frmSysMenu
 
 
             'STEP1 表示可能PGチェック
-            If (FK01_FncCheckHyojiPG(strMyPgId, pHwnd, strMsg)) = 15 Then
+            Dim intChk As Integer = FK01_FncCheckHyojiPG(strMyPgId, pHwnd, strMsg)
+            If intChk < 0 Then Exit Try
+            If intChk = 15 Then
                 If FK01_FncToTopGamen(pHwnd, strMsg) < 0 Then
                     Exit Try
                 End If
@@ -696,10 +698,12 @@ Partial Public Class frmSysMenu
 
 
             'STEP3　起動処理
-            If System.Diagnostics.Process.Start(strExePath_test, strKaisakuUser) Is Nothing Then
+            Dim prcRun As System.Diagnostics.Process = System.Diagnostics.Process.Start(strExePath_test, strKaisakuUser)
+            If prcRun Is Nothing Then
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Try
             Else
+                prcRun.Dispose()
                 blnFlg = True
             End If
 
@@ -727,6 +731,9 @@ Partial Public Class frmSysMenu
             If Not blnFlg And Trim(mstrPgid) <> "" Then
 
                 Dim intret As Integer = FK01_FncClear_PGID(mstrPgid, strMsg)
+                If intret < 0 Then
+                    Call MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                End If
 
             End If
 
@@ -800,6 +807,7 @@ Partial Public Class frmSysMenu
             intRet = FK01_FncCheckHyojiPG("", pHwnd, strMsg)
             If intRet < 0 Then
                 Call MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                strMsg = ""
             End If
 
             ' A result of 15 is shown to the user, its window is brought to the front, and it is
@@ -808,6 +816,9 @@ Partial Public Class frmSysMenu
             If intRet = 15 Then
                 Call MessageBox.Show("表示中の画面があります。" & vbCrLf & "メインメニュー終了の前に終了してください。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 If FK01_FncToTopGamen(pHwnd, strMsg) < 0 Then
+                    Me.Enabled = True
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
+                    e.Cancel = True
                     Exit Try
                 End If
                 intRet = 7

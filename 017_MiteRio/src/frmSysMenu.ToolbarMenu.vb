@@ -649,10 +649,12 @@ Partial Public Class frmSysMenu
                 Exit Sub : End If
 
             '会社データ登録機能処理の起動
-            If Process.Start(m_exePath__InsKaisya, tmpArg) Is Nothing Then
+            Dim prcRun As Process = Process.Start(m_exePath__InsKaisya, tmpArg)
+            If prcRun Is Nothing Then
                 ErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & ErrMsg
                 Exit Sub
             End If
+            prcRun.Dispose()
 
             '処理起動時メニューに渡すハンドルの取得
             Dim wait_cnt As Integer = 0
