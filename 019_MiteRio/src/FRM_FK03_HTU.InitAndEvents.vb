@@ -460,14 +460,14 @@ Partial Public Class FRM_FK03_HTU
             Case System.Windows.Forms.Keys.A    ' すべて選択
                 ' Both Alt+A and Alt+C are live only in multi-select mode, since the buttons are
                 ' made visible only there.
-                If e.Alt = True And Me.btnAll.Enabled = True Then
+                If e.Alt = True And Me.btnAll.Enabled = True And m_InitialCond.CanMultiSelect Then
                     e.Handled = True
                     Me.btnAll.Focus()
                     Call SelectRowsAllOrNone(True)
                 End If
 
             Case System.Windows.Forms.Keys.C    ' すべて解除
-                If e.Alt = True And Me.btnNone.Enabled = True Then
+                If e.Alt = True And Me.btnNone.Enabled = True And m_InitialCond.CanMultiSelect Then
                     e.Handled = True
                     Me.btnNone.Focus()
                     Call SelectRowsAllOrNone(False)

@@ -305,9 +305,9 @@ Partial Public Class FRM_FK03_HTU
                         '契約取引先コンボボックス切換え時 再検索のみの場合は
                         '選択行を変更前のものに戻す(固定有効)
                         If m_RefreshOnly_On_Knsk _
-                                AndAlso m_nSelectRowIdx >= 0 Then
+                                AndAlso m_nSelectRowIdx >= 0 AndAlso m_nSelectRowIdx < .RowCount Then
                         Else
-                            ' Row 0 unless this is a refresh-only search with a stored row index.
+                            ' Row 0 unless this is a refresh-only search with a stored row index that still exists.
                             m_nSelectRowIdx = 0
                         End If
                         'ドラッグによる複数行選択が無効の場合は1行目のCellに初期フォーカスを移し、カーソルをその行の先頭に置く

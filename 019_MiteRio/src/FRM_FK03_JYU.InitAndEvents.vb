@@ -377,7 +377,7 @@ Partial Public Class FRM_FK03_JYU
                     Me.DispJoken2(Not m_IsDispJoken2)
                 End If
             Case Keys.F10
-                If btnDenpyo.Enabled = True Then
+                If btnDenpyo.Enabled = True AndAlso m_InitialCond.CanUseDenpyoHyouji Then
                     e.Handled = True
                     btnDenpyo.Focus()
 
@@ -386,7 +386,7 @@ Partial Public Class FRM_FK03_JYU
             ' Alt+A selects all rows.
             Case Keys.A
                 If e.Alt = True Then
-                    If btnAll.Enabled = True Then
+                    If btnAll.Enabled = True AndAlso m_InitialCond.CanMultiSelect Then
                         e.Handled = True
                         btnAll.Focus()
 
@@ -396,7 +396,7 @@ Partial Public Class FRM_FK03_JYU
             ' Alt+C clears the row selection.
             Case Keys.C
                 If e.Alt = True Then
-                    If btnNone.Enabled = True Then
+                    If btnNone.Enabled = True AndAlso m_InitialCond.CanMultiSelect Then
                         e.Handled = True
                         btnNone.Focus()
 

@@ -312,9 +312,9 @@ Partial Public Class FRM_FK03_JYU
                     If m_InitialCond.CanMultiSelect = True Then
                         Me.SelectRowsAllOrNone(True)
                     Else
-                        ' On a refresh the previously selected row is kept; otherwise, or when no
+                        ' On a refresh the previously selected row is kept if it still exists; otherwise, or when no
                         ' row was recorded, the first row is used.
-                        If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 Then
+                        If m_RefreshOnly_On_Knsk = False OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0
                         End If
                         .SetActiveCell(m_nSelectRowIdx, 0)

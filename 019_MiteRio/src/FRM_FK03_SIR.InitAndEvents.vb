@@ -245,7 +245,7 @@ Partial Public Class FRM_FK03_SIR
                     DispJoken2(Not m_IsDispJoken2)
                 End If
             Case Keys.F10
-                If btnDenpyo.Enabled Then
+                If btnDenpyo.Enabled AndAlso m_InitialCond.CanUseDenpyoHyouji Then
                     e.Handled = True
                     btnDenpyo.Focus()
                     DenpyoHyouji()
@@ -253,13 +253,13 @@ Partial Public Class FRM_FK03_SIR
             Case Keys.A
                 ' Alt+A selects all rows and Alt+C clears the selection, but only when the
                 ' multi-select buttons are enabled.
-                If e.Alt And btnAll.Enabled Then
+                If e.Alt And m_InitialCond.CanMultiSelect And btnAll.Enabled Then
                     e.Handled = True
                     btnAll.Focus()
                     SelectRowsAllOrNone(True)
                 End If
             Case Keys.C
-                If e.Alt And btnNone.Enabled Then
+                If e.Alt And m_InitialCond.CanMultiSelect And btnNone.Enabled Then
                     e.Handled = True
                     btnNone.Focus()
                     SelectRowsAllOrNone(False)

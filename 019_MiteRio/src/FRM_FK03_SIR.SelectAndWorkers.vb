@@ -292,7 +292,7 @@ Partial Public Class FRM_FK03_SIR
                     If m_InitialCond.CanMultiSelect Then
                         SelectRowsAllOrNone(True)
                     Else
-                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 Then
+                        If Not m_RefreshOnly_On_Knsk OrElse m_nSelectRowIdx < 0 OrElse m_nSelectRowIdx >= .RowCount Then
                             m_nSelectRowIdx = 0
                         End If
                         .SetActiveCell(m_nSelectRowIdx, CInt(colIdx.LOG_FL_Dsp))

@@ -363,7 +363,7 @@ Partial Public Class FRM_FK03_URI
             ' enabled, so a shortcut can never do what its disabled button cannot.
             Case Keys.F1 : If btnSearch.Enabled Then e.Handled = True : btnSearch.Focus() : SearchData(False)
             Case Keys.F8 : If btnSyousai.Enabled Then e.Handled = True : btnSyousai.Focus() : DispJoken2(Not m_IsDispJoken2)
-            Case Keys.F10 : If btnDenpyo.Enabled Then e.Handled = True : btnDenpyo.Focus() : DenpyoHyouji()
+            Case Keys.F10 : If btnDenpyo.Enabled And m_InitialCond.CanUseDenpyoHyouji Then e.Handled = True : btnDenpyo.Focus() : DenpyoHyouji()
 
             Case Keys.A
                 ' Alt+A and Alt+C work only when multi-select made the buttons visible and
