@@ -1713,11 +1713,14 @@ FinishNoMsg:
                                     .KET_KAISYU_CD(1) = nykDenInfo.seqskRec.HONKET_KAISYU_CD.Trim()
                                 End With
 
-                                Call FK01_CalcSimeYmd(.NykYmd _
+                                If FK01_CalcSimeYmd(.NykYmd _
                                              , .simeYmdChkArgs.SIME_TYPE _
                                              , .simeYmdChkArgs.SIME_YMD _
                                              , .simeYmdChkArgs.KET_MD _
-                                             , .simeYmd)
+                                             , .simeYmd) <> 0 Then
+                                    PO_ErrMsg = "締日を算出できませんでした。" & vbCrLf & "(請求先ｺｰﾄﾞ= " & .SeqskCd & " )"
+                                    Exit Function
+                                End If
 
                                 .simeYmd = Com06_DDto99(.simeYmd)
 
