@@ -804,8 +804,8 @@ Module MDL_C30_001
             Select Case gcnnMain.ExecuteAdapter(sql.ToString, rec)
                 Case Is = Com01Err.Ok
                     '買掛残高・未払残高の取得に成功した場合
-                    PO_KaikKin = rec.Tables(0).Rows(0)("KAIK_KIN")
-                    PO_MihaKin = rec.Tables(0).Rows(0)("MIHA_KIN")
+                    If Not IsDBNull(rec.Tables(0).Rows(0)("KAIK_KIN")) Then PO_KaikKin = rec.Tables(0).Rows(0)("KAIK_KIN")
+                    If Not IsDBNull(rec.Tables(0).Rows(0)("MIHA_KIN")) Then PO_MihaKin = rec.Tables(0).Rows(0)("MIHA_KIN")
                     GetSirZan_KaikakeMiharai = CFr_Err_OK
                 ' Com01Err.Inv counts as success and leaves both outputs at 0.
                 Case Is = Com01Err.Inv
