@@ -257,15 +257,17 @@ Partial Public Class RegularSalesScheduleForm
             Dim frmPreview As New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\定期売上予定表", strPrinterNm)
             ' The preview form is used for both paths; only the last step differs between showing
             ' and direct printing.
-            frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            If chkPreview.Checked Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-
-            frmPreview.Dispose()
-            frmPreview = Nothing
+            Try
+                frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                If chkPreview.Checked Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End Try
 
         Catch ex As System.Exception
             Dim st As New StackTrace

@@ -1054,15 +1054,18 @@ FinishNoMsg:
 
             Dim frm2 As FRM_COM01_Preview
             frm2 = New FRM_COM01_Preview("回収予定表", gstrMyTmpDirNm & "\回収予定表", usePrtNm)
-            frm2.SetDocument(XlsxReport1.GetDocument("回収予定表"))
+            Try
+                frm2.SetDocument(XlsxReport1.GetDocument("回収予定表"))
 
-            If chkPreview.Checked = True Then
-                frm2.ShowDialog(Me)
-            Else
-                frm2.PrintDirect()
-            End If
-            frm2.Dispose()
-            frm2 = Nothing
+                If chkPreview.Checked = True Then
+                    frm2.ShowDialog(Me)
+                Else
+                    frm2.PrintDirect()
+                End If
+            Finally
+                frm2.Dispose()
+                frm2 = Nothing
+            End Try
 
 
         Catch ex As Exception

@@ -1625,10 +1625,13 @@ Public Class FRM_F22_001
             XlsxReport1.Report.End()
 
       PL_PreviewFrm = New FRM_COM01_Preview(C_GAMEN_NAME, FK01.gstrMyTmpDirNm & "\" & "奉行仕訳作成", "")
-      PL_PreviewFrm.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
-      PL_PreviewFrm.ShowDialog(Me)
-      PL_PreviewFrm.Dispose()
-      PL_PreviewFrm = Nothing
+      Try
+        PL_PreviewFrm.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
+        PL_PreviewFrm.ShowDialog(Me)
+      Finally
+        PL_PreviewFrm.Dispose()
+        PL_PreviewFrm = Nothing
+      End Try
 
       ' The progress form stays open through the preview and is closed only after the preview
       ' returns.

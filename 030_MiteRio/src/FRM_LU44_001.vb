@@ -1262,11 +1262,14 @@ Public Class FRM_LU44_001
                 New FRM_COM01_Preview(C_XLS_SHEET_NM, _
                                       rtnFilePath, _
                                       "")
-            pView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                pView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            pView.ExcelOutDirect()
-            pView.Dispose()
-            pView = Nothing
+                pView.ExcelOutDirect()
+            Finally
+                pView.Dispose()
+                pView = Nothing
+            End Try
 
             ' Opens the written file with the program associated with it.
             System.Diagnostics.Process.Start(rtnFilePath)
