@@ -988,6 +988,7 @@ Public Class RecurringSalesForm
                 MessageBox.Show(strErrMsg, "定期売上作成",
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
