@@ -134,6 +134,7 @@ Ext:
 
             '終了待ち
             kickProc.WaitForExit()
+            kickProc.Dispose()
             m_BgKick_WithWait.IsKickOk = False
             ' Both flags are cleared after a normal exit, so AfterBgwKick skips FK01_FncClear_PGID
             ' then. That release runs only when IsEntryOk was set but the start failed before
