@@ -303,7 +303,7 @@ Partial Public Class FRM_FK02_001
             Exit Sub
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
@@ -422,7 +422,7 @@ Partial Public Class FRM_FK02_001
             Exit Sub
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub

@@ -124,8 +124,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                MessageBox.Show(strErrorMsg,
-                                C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
@@ -379,8 +378,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                MessageBox.Show(strErrorMsg,
-                                C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
@@ -446,8 +444,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                MessageBox.Show(strErrorMsg,
-                                C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
@@ -530,8 +527,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                MessageBox.Show(strErrorMsg,
-                                C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
@@ -615,8 +611,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                MessageBox.Show(strErrorMsg,
-                                C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
