@@ -57,6 +57,24 @@ Public Class Bi01Tests
         End Try
     End Function
 
+    '閏年の翌年2月末の決算期は、前期の決算日（2月29日）の翌日から始まる
+    <Fact>
+    Public Sub KikanSet_StartsTheDayAfterALeapYearSettlement()
+        Dim joken As MDL_BI01_001.Joken = MDL_BI01_Main.m_joken
+        Try
+            DbFixture.Exec("INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, FROM_YMD, TO_YMD) VALUES ('0001', '20250299', '20240301', '20250228')")
+            MDL_BI01_Main.m_joken.ZaiYmdFr = "20240301"
+            MDL_BI01_Main.m_joken.ZaiYmdTo = "20250228"
+            Dim strMsg As String = ""
+            Assert.True(MDL_BI01_001.chkZai_KikanSet(strMsg) = 0, strMsg)
+            Dim kikan As Object = CType(GetType(MDL_BI01_001).GetField("m_KikanLst", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), IList)(0)
+            Assert.Equal("20240301", CStr(kikan.GetType.GetField("KIKAN_FROM").GetValue(kikan)))
+        Finally
+            MDL_BI01_Main.m_joken = joken
+            DbFixture.Exec("DELETE FROM C02_HANB_NDO WHERE KAISYA_CD = '0001' AND SETL_YMD = '20250299'")
+        End Try
+    End Sub
+
     Private Function ReadCsv(ByVal PI_Name As String) As String()
         Return System.IO.File.ReadAllLines(System.IO.Path.Combine(m_Dir, PI_Name), System.Text.Encoding.Unicode)
     End Function

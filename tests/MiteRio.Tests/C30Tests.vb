@@ -46,6 +46,15 @@ Public Class C30Tests
         Return String.Join(" ", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join("/", r.ItemArray)))
     End Function
 
+    '残高マスタにまだ行のない都度の請求先・支払先があっても、繰り越しは止まらない
+    <Fact>
+    Public Sub DelData_PartnersWithoutBalanceRowAreSkipped()
+        DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, SEQSK_CD, OYA_FL, SIME_TYPE) VALUES ('0001', 'ZC04', '都度新', 'ZC04', 1, 2)")
+        DbFixture.Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIHSK_CD, OYA_FL, SIME_TYPE) VALUES ('0001', 'ZC08', '都度仕入先', 'ZC08', 1, 2)")
+        Assert.Equal(0, Run("支払"))
+        Assert.Equal("", Rows("SELECT SEQSK_CD FROM M63_SEQSK_ZAN WHERE SEQSK_CD = 'ZC04' UNION ALL SELECT SIHSK_CD FROM M64_SIHSK_ZAN WHERE SIHSK_CD = 'ZC08'"))
+    End Sub
+
     '請求先（締め: 最終請求締日に、都度: 基準日に）と支払先の残高を繰り越し、基準日までの締済み伝票を種類ごとに消す
     <Fact>
     Public Sub DelData_CarriesTheBalancesAndDeletesEachKind()

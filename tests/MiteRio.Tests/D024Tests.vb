@@ -85,6 +85,43 @@ Public Class D024Tests
         End Try
     End Sub
 
+    '消込状況の条件を三つとも外すと、状況で絞らずに読む
+    <Fact>
+    Public Sub D16_ReadUriKesiData_WithNoStatusTickedReadsAll()
+        Dim strMsg As String = ""
+        Dim uriHd() As MiteRio.MDL_D16_001.gtypUriHd = Nothing
+        Try
+            InsertD16Rows("ZT1")
+            MiteRio.MDL_D16_001.m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
+            Assert.Equal(0, MiteRio.MDL_D16_001.Read_NykData(99601, strMsg))
+            Dim joken As New MiteRio.MDL_D16_001.gtypReadJoken
+            joken.Initialize()
+            joken.SeznYmd = "20261031"
+            Assert.True(MiteRio.MDL_D16_001.Read_UriKesiData(joken, uriHd, strMsg) = 0, strMsg)
+            Assert.Equal(2, uriHd.Length - 1)
+        Finally
+            DeleteD16Rows()
+        End Try
+    End Sub
+
+    '入金が他端末で消されていれば、消込は書かずに失敗で返る
+    <Fact>
+    Public Sub D16_UpdateDbFromArray_RefusesADeletedPayment()
+        Dim strMsg As String = ""
+        Dim uriHd() As MiteRio.MDL_D16_001.gtypUriHd = Nothing
+        Try
+            InsertD16Rows("ZT1")
+            Assert.Equal(0, ReadD16(uriHd, strMsg))
+            SetKesi(uriHd, 1, 1, 1000)
+            DbFixture.Exec("DELETE FROM D71_NYUKN_HD WHERE DATA_NO = 99601")
+            Assert.NotEqual(0, MiteRio.MDL_D16_001.UpdateDbFromArray(uriHd, FK01.gcnnMain.GetSvrTime(False), strMsg))
+            Assert.Contains("削除されています", strMsg)
+            Assert.Equal(0L, CLng(DbFixture.Scalar("SELECT COUNT(*) FROM D16_URI_KESI WHERE NYUKN_DATA_NO = 99601")))
+        Finally
+            DeleteD16Rows()
+        End Try
+    End Sub
+
     '課税区分の無い明細が消込対象にあると、読込は失敗で返る（メッセージだけ立てて続けない）
     <Fact>
     Public Sub D16_ReadUriKesiData_FailsOnALineWithoutTaxCategory()
@@ -278,7 +315,7 @@ Public Class D024Tests
     ' D71 入金入力－売上伝票指定（FRM_D71_002）
     '-------------------------------------------------------------------------------------------------
     '起動（FkHb_D71_002 の MDL_Main、プロジェクト内のモジュール）が入れる請求先・通貨を入れて画面を開き、検索の終わりを待つ
-    Private Shared Function OpenD71_002(ByVal PI_SeqskCd As String, ByVal PI_Mdl As Type) As MiteRio.FRM_D71_002
+    Private Shared Function OpenD71_002(ByVal PI_SeqskCd As String, ByVal PI_Mdl As Type, Optional ByVal PI_TukaCd As String = "JPY") As MiteRio.FRM_D71_002
         Dim strMsg As String = ""
         Dim clsToksk As New CLS_M32_Toksk(FK01.gcnnMain)
         Assert.Equal(0, clsToksk.GetOneToksk(PI_SeqskCd, strMsg, MstDef.defFindSiyoKbn.All))
@@ -287,10 +324,10 @@ Public Class D024Tests
             sel.GetType.GetField(strFld).SetValue(sel, "")
         Next
         sel.GetType.GetField("Seqsk").SetValue(sel, clsToksk.myData)
-        sel.GetType.GetField("TUKA_CD").SetValue(sel, "JPY")
+        sel.GetType.GetField("TUKA_CD").SetValue(sel, PI_TukaCd)
         sel.GetType.GetField("SelLst").SetValue(sel, Activator.CreateInstance(GetType(List(Of )).MakeGenericType(PI_Mdl.GetNestedType("typUriDen"))))
         PI_Mdl.GetField("g_UriDenSelect").SetValue(Nothing, sel)
-        PI_Mdl.GetField("g_TukaLst").SetValue(Nothing, New List(Of MDL_FK25.gtypFK25Tuka) From {New MDL_FK25.gtypFK25Tuka With {.TUKA_CD = "JPY"}})
+        PI_Mdl.GetField("g_TukaLst").SetValue(Nothing, New List(Of MDL_FK25.gtypFK25Tuka) From {New MDL_FK25.gtypFK25Tuka With {.TUKA_CD = PI_TukaCd}})
         Dim frm As New MiteRio.FRM_D71_002(0)
         frm.Show()
         Dim dtmEnd As Date = Now.AddSeconds(30)
@@ -327,6 +364,27 @@ Public Class D024Tests
             DbFixture.Exec("DELETE FROM D12_URI_BD WHERE DATA_NO IN (99131, 99132)")
             DbFixture.Exec("DELETE FROM D11_URI_HD WHERE DATA_NO IN (99131, 99132)")
             DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD IN ('ZT31', 'ZT32')")
+        End Try
+    End Sub
+
+    '契約（円建て）は、円を選んだときだけ一覧に出て、外貨の合計には入らない
+    <Fact>
+    Public Sub D71_002_ListsYenContractsOnlyForYen()
+        Dim mdl As Type = GetType(MiteRio.FRM_D71_002).Assembly.GetType("MiteRio.MDL_Main")
+        Try
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, SEQSK_CD, OYA_FL) VALUES ('0001', 'ZT33', 'テスト', 'ZT33', 1)")
+            DbFixture.Exec("INSERT INTO D45_KYK_HD (KAISYA_CD, DATA_NO, KYK_NO, KYK_YMD, SEQSK_CD, TOKSK_CD, KYK_URI_TYPE_FL, KIN) VALUES ('0001', 99133, '000099133', '20261201', 'ZT33', 'ZT33', 1, 5000)")
+            Using closer As New MsgBoxCloser
+                For Each strTuka As String In {"JPY", "USD"}
+                    Using frm As MiteRio.FRM_D71_002 = OpenD71_002("ZT33", mdl, strTuka)
+                        Assert.Empty(closer.Texts)
+                        Assert.Equal(If(strTuka = "JPY", 1, 0), CType(frm.Controls.Find("spd1", True)(0), FarPoint.Win.Spread.FpSpread).ActiveSheet.RowCount)
+                    End Using
+                Next
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM D45_KYK_HD WHERE DATA_NO = 99133")
+            DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'ZT33'")
         End Try
     End Sub
 

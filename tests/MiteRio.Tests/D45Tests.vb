@@ -124,6 +124,22 @@ Public Class D45Tests
         End Try
     End Sub
 
+    '期間を変えると、原価単価が空でも金額を新しい月数で計算し直す
+    <Fact>
+    Public Sub PeriodChange_RecalculatesTheAmountWithoutACostPrice()
+        Dim saiban() As Object = InsertMasters()
+        Try
+            Using closer As New MsgBoxCloser, frm As FRM_D45_001 = OpenAdd2(False)
+                frm.txtGentanka.Value = Nothing
+                frm.txtKikanYmTo.Value = New Date(2026, 12, 1)
+                Assert.Equal(3, frm.txtKaisu.Value)
+                Assert.Equal(7200D, frm.txtKin.Value)
+            End Using
+        Finally
+            DeleteRows(saiban)
+        End Try
+    End Sub
+
     '前受請求の売上予定作成は契約金額を月数で均等に割り、端数を最終行に寄せる
     <Fact>
     Public Sub MaeSeiqSchedule_SplitsTheAmountWithTheRemainderOnTheLastLine()

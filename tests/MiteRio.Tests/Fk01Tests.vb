@@ -21,6 +21,14 @@ Public Class Fk01Tests
         End Try
     End Sub
 
+    '登録された期間より後の日付は、その日を含む年度の決算日になる（期首が1月でない年度）
+    <Fact>
+    Public Sub CalcKessanYmd_BeyondTheStoredYearsTakesTheCoveringYear()
+        Dim strKessan As String = ""
+        Assert.Equal(0, FK01.FK01_CalcKessanYmd("20280215", strKessan))
+        Assert.Equal("20280399", strKessan)
+    End Sub
+
     Private Shared Function SimeYmd(ByVal PI_DenYmd As String, ByVal PI_Type As FKDef.genmSimeType, ByVal PI_Days() As String, Optional ByVal PI_Ket As String = "") As String
         Dim strSime As String = ""
         Assert.Equal(0, FK01.FK01_CalcSimeYmd(PI_DenYmd, PI_Type, PI_Days, New String() {PI_Ket, ""}, strSime))

@@ -8,7 +8,7 @@ Public Class LU33Tests
     Private Shared Sub Cleanup()
         DbFixture.Exec("DELETE FROM R11_URINYUKN WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T983'")
         DbFixture.Exec("DELETE FROM R14_URINYUKNMAE WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T983'")
-        DbFixture.Exec("DELETE FROM D16_URI_KESI WHERE KAISYA_CD = '0001' AND DATA_NO = 998303")
+        DbFixture.Exec("DELETE FROM D16_URI_KESI WHERE KAISYA_CD = '0001' AND DATA_NO IN (998303, 998305)")
         DbFixture.Exec("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 998301")
         DbFixture.Exec("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 998301")
         DbFixture.Exec("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = '0001' AND SEQSK_CD = 'T983'")
@@ -43,6 +43,30 @@ Public Class LU33Tests
                 Assert.Equal({"前月繰越||||||5500|0", "2026/02|5500|1100|300|800|0|6600|500", "2026/03|6600|0|0|0|-300|6300|0", "計|5500|1100|300|800|-300|6300|"}, rows.ToArray)
                 frm.Close()
             End Using
+        Finally
+            Cleanup()
+        End Try
+    End Sub
+
+    '同じ月に消込額の同じ売上伝票が二枚あれば、消込額は伝票ごとに足す
+    <Fact>
+    Public Sub GetData_UriKeshi_CountsEqualMatchesPerSlip()
+        Try
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM) VALUES ('0001', 'T983', '丙')")
+            DbFixture.Exec("INSERT INTO R11_URINYUKN (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, TOKSK_CD, DEN_YMD, KEIJO_FL, ZEIOFF, ZEI, IKKATUZEI) VALUES " &
+                           "('0001', '5', 998303, '510', 'T983', 'T983', '20260205', 1, 1000, 0, 0), ('0001', '5', 998305, '510', 'T983', 'T983', '20260215', 1, 1000, 0, 0)")
+            DbFixture.Exec("INSERT INTO D16_URI_KESI (KAISYA_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, NYUKN_DATA_NO, KESI_KIN) VALUES ('0001', '5', 998303, 1, 998304, 300), ('0001', '5', 998305, 1, 998304, 300)")
+            MDL_LU33_Main.m_Joken.Initialize()
+            MDL_LU33_Main.m_Joken.Tyohyo = MDL_LU33_001.TyohyoSyu.SeqKake
+            MDL_LU33_Main.m_Joken.KikanFr = "20260201"
+            MDL_LU33_Main.m_Joken.KikanTo = "20260228"
+            MDL_LU33_Main.m_Joken.CdFr = "T983"
+            MDL_LU33_Main.m_Joken.CdTo = "T983"
+            MDL_LU33_Main.m_Joken.Jisya = MDL_LU33_001.JisyaSyuturyoku.Ari
+            MDL_LU33_Main.m_Joken.JigyouCd = ""
+            Dim ds As New DataSet, strMsg As String = ""
+            Assert.True(MDL_LU33_001.GetData_UriKeshi(ds, strMsg) = 0, strMsg)
+            Assert.Equal({600D, 1400D}, {CDec(ds.Tables(0).Rows(0)("KESI_KIN")), CDec(ds.Tables(0).Rows(0)("MIKESHI_KIN"))})
         Finally
             Cleanup()
         End Try

@@ -31,4 +31,29 @@ Public Class LU44Tests
         End Try
     End Sub
 
+    '前受・前払の絞り込みでは、389 は 689 と同じく符号を反転した前払の行だけに出て、支払合計に一度だけ入る
+    <Fact>
+    Public Sub Search_AdvanceFilterCountsTransferCode389Once()
+        Try
+            DbFixture.Exec("INSERT INTO D81_SHA_HD (KAISYA_CD, DATA_NO, DEN_YMD, SHADEN_SYU_FL) VALUES ('0001', 998651, '20261203', 4)")
+            DbFixture.Exec("INSERT INTO D82_SHA_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, KIN) VALUES ('0001', 998651, 1, '389', -500)")
+            FK01.gstrPgID = "LU44"
+            Using closer As New MsgBoxCloser, frm As New FRM_LU44_001
+                frm.Show()
+                frm.radTorihikiMae.Checked = True
+                frm.txtDenYmd_F.Value = New Date(2026, 12, 1)
+                frm.txtDenYmd_T.Value = New Date(2026, 12, 31)
+                MsgBoxCloser.CallPrivate(frm, "btnSearch_Click", Nothing, EventArgs.Empty)
+                Dim sh As FarPoint.Win.Spread.SheetView = frm.spd1_Sheet1
+                Dim x As Integer = Enumerable.Range(0, sh.ColumnCount).First(Function(c) sh.Cells(37, c).Text = "* 支払合計 *")
+                Assert.Equal(500D, CDec(sh.Cells(37, x + 1).Value))
+                frm.Close()
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM D82_SHA_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 998651")
+            DbFixture.Exec("DELETE FROM D81_SHA_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 998651")
+            DbFixture.Exec("DELETE FROM C16_OPE_LOG WHERE PG_ID = 'LU44'")
+        End Try
+    End Sub
+
 End Class

@@ -107,6 +107,20 @@ Public Class LookupTests
         End Try
     End Sub
 
+    '得意先の相殺仕入先名は、請求先のではなく得意先自身の相殺仕入先のもの
+    <Fact>
+    Public Sub SearchToksk_OffsettingSupplierNameIsTheCustomersOwn()
+        Try
+            DbFixture.Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_RM) VALUES ('0001', 'ZS1', '相殺A'), ('0001', 'ZS2', '相殺B')")
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, SOUSAI_SIRSK_CD) VALUES ('0001', 'ZT02', 'ZT02', 'ZS2'), ('0001', 'ZT01', 'ZT02', 'ZS1')")
+            Assert.Equal(0, FK02.FK02_Search_Toksk("ZT01", False))
+            Assert.Equal({"ZS1", "相殺A"}, {FK02.gusrFK02_Toksk.SOUSAI_SIRSK_CD, FK02.gusrFK02_Toksk.SOUSAI_SIRSK_RM})
+        Finally
+            DbFixture.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD IN ('ZT01', 'ZT02')")
+            DbFixture.Exec("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD IN ('ZS1', 'ZS2')")
+        End Try
+    End Sub
+
     '発注検索: 画面で検索して選ぶと、選んだ発注が返る
     <Fact>
     Public Sub FK03Htu_ShowSansyo_SearchAndPick()

@@ -44,4 +44,27 @@ Public Class MR32Tests
         End Try
     End Sub
 
+    '変更後の行が見つからない変更は、変更後の列を隠し、自分の行の入力者と日時で表示する
+    <Fact>
+    Public Sub ShowData_ChangeWithoutAfterRow()
+        Try
+            DbFixture.Exec("INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, CNTER, LOG_FL, TELNO, ADR1, INPMAN) VALUES " &
+                           "('0001', 'T902', 1, 0, '03-1', '東京', '9999'), ('0001', 'T902', 2, 1, '03-2', '東京', '9999')")
+            FK01.gstrPgID = "MR32"
+            Using closer As New MsgBoxCloser, frm As New FRM_MR32_001
+                frm.Show()
+                frm.txtCd.Text = "T902"
+                MsgBoxCloser.CallPrivate(frm, "ShowData")
+                Assert.Empty(closer.Texts)
+                Assert.Equal("  2/  2", frm.lblCounter.Text)
+                Assert.NotEqual("", frm.txtUpdTime.Text)
+                Assert.False(frm.spd1_Sheet1.Columns(3).Visible)
+                frm.Close()
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM MR32_TOKSK_LOG WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T902'")
+            DbFixture.Exec("DELETE FROM C16_OPE_LOG WHERE PG_ID = 'MR32'")
+        End Try
+    End Sub
+
 End Class

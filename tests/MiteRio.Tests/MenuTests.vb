@@ -37,6 +37,24 @@ Public Class MenuTests
         End Try
     End Sub
 
+    '操作ログのプログラムが起動できなければ、登録した起動中の行を消して、ほかのプログラムを塞がない
+    <Fact>
+    Public Sub OpeLog_FailedStartLeavesNoActiveRow()
+        Try
+            DbFixture.Exec("INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM, SIYO_KBN) VALUES ('0001', 'C16', '操作ログ', 1)")
+            Using frm As New frmSysMenu, closer As New MsgBoxCloser
+                frm.Show()
+                System.Windows.Forms.Application.DoEvents()
+                MsgBoxCloser.CallPrivate(frm, "menuItemopelog_Click", frm, EventArgs.Empty)
+                Assert.NotEmpty(closer.Texts)
+            End Using
+            Assert.Equal(0L, CLng(DbFixture.Scalar("SELECT COUNT(*) FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0001' AND TANID = 'PC01' AND PG_ID = 'C16'")))
+        Finally
+            DbFixture.Exec("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'C16'")
+            DbFixture.Exec("DELETE FROM C12_PROGRAM WHERE KAISYA_CD = '0001' AND PG_ID = 'C16'")
+        End Try
+    End Sub
+
     '承認待ちの通知: ログイン担当者を承認者にしている担当者の、承認の途中（保存・承認完了以外）の伝票を数える
     <Fact>
     Public Sub Notice_CountsTheSlipsAwaitingTheLoginApprover()
