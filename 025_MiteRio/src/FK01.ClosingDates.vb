@@ -338,18 +338,13 @@ Partial Public Module FK01
             Dim dtmPI_Ymd As Date = Com06.Com06_ToDate(Com06.Com06_DayFmt(PI_Ymd), Com06.DATESTR_TYPE.YMD)
             Dim dtmSetlYmd As Date = Com06.Com06_ToDate(Com06.Com06_DayFmt(Com06.Com06_99toDD(strSetlYMD)), Com06.DATESTR_TYPE.YMD)
             ' This is reached only when no period covers the date. Row 0's SETL_YMD moves on one
-            ' year, and dtmCurYmd becomes the day after the old value. E.g. SETL_YMD 20240331
-            ' gives dtmSetlYmd 20250331 and dtmCurYmd 20240401.
+            ' year, e.g. SETL_YMD 20240331 gives dtmSetlYmd 20250331.
             dtmSetlYmd = DateAdd(DateInterval.Year, 1, dtmSetlYmd)
-            Dim dtmCurYmd As Date
-            dtmCurYmd = DateAdd(DateInterval.Year, -1, dtmSetlYmd)
-            dtmCurYmd = DateAdd(DateInterval.Day, 1, dtmCurYmd)
 
-            ' The loop moves both dates on one year at a time until dtmSetlYmd falls on or after
-            ' the date, so the period ending at dtmSetlYmd covers it.
+            ' The loop moves dtmSetlYmd on one year at a time until it falls on or after the
+            ' date, so the period ending at dtmSetlYmd covers it.
             Do While dtmSetlYmd < dtmPI_Ymd
                 dtmSetlYmd = DateAdd(DateInterval.Year, 1, dtmSetlYmd)
-                dtmCurYmd = DateAdd(DateInterval.Year, 1, dtmCurYmd)
             Loop
 
             ' The invariant culture keeps the digits Gregorian whatever the user's culture.
