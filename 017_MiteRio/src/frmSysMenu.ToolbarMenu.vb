@@ -37,10 +37,10 @@ Partial Public Class frmSysMenu
             Dim minPt As New Point(4, 8)
             ' Clears the previous notices so a refresh after a company switch does not stack
             ' duplicates.
+            ' Disposing a label also removes it from the panel.
             Do While pnlInfoMain.Controls.Count > 0
                 pnlInfoMain.Controls(0).Dispose()
             Loop
-            pnlInfoMain.Controls.Clear()
 
             ' VB gives And priority over Or, so this reads as "option is Nasi, or all five
             ' approval types are SiyoOff"; either case hides the approval button.
