@@ -390,14 +390,10 @@ Public Class FRM_BI01_001
             ' The converted value must be at least 8 characters in yyyyMMdd form. A shorter value
             ' throws, and the exception message is shown.
             dtSetlYmd = CDate(strSeikyuYmd.Substring(0, 4) & "/" & strSeikyuYmd.Substring(4, 2) & "/" & strSeikyuYmd.Substring(6, 2))
-            ' The inventory start is the day after the settlement a year earlier. Example: a
-            ' SETL_YMD of March 31 gives April 1 of the previous year. A month-end settlement steps
-            ' back to that month's end, so February 28 after a leap year gives March 1.
-            If dtSetlYmd.AddDays(1).Day = 1 Then
-                dtSetlYmd = dtSetlYmd.AddDays(1).AddYears(-1)
-            Else
-                dtSetlYmd = dtSetlYmd.AddYears(-1).AddDays(1)
-            End If
+            ' The inventory start is the first day of the period that ends with this settlement,
+            ' as the export itself works it out. Example: a SETL_YMD of March 31 gives April 1 of
+            ' the previous year.
+            dtSetlYmd = MDL_BI01_001.KikanFromYmd(dtSetlYmd)
             strFromZaiYmd = Format(dtSetlYmd, "yyyyMMdd")
             ' The inventory range ends at day 99 of last month, passed through Com06_99toDD.
             strToZaiYmd = Com06.Com06_99toDD(Format(Now.AddMonths(-1), "yyyyMM") & "99")

@@ -319,6 +319,17 @@ ExitProc:
     End Function
 
 
+    ''' <summary>
+    ''' The first day of the period that ends with the settlement PI_SetlYmd: the day after the
+    ''' settlement twelve months earlier. A month-end settlement steps back to that month's end:
+    ''' 20250228 gives 20240301 and 20220331 gives 20210401. A day-28 settlement such as 20240228
+    ''' gives 20230301.
+    ''' </summary>
+    Public Function KikanFromYmd(ByVal PI_SetlYmd As Date) As Date
+        If PI_SetlYmd.AddDays(1).Day = 1 Then Return PI_SetlYmd.AddDays(1).AddMonths(-12)
+        Return PI_SetlYmd.AddMonths(-12).AddDays(1)
+    End Function
+
     '============================================================================================
     ' [機  能] エクスポートファイル出力対象日付設定
     '		   一年度分の在庫金額推移で、見る年度集計
@@ -399,14 +410,7 @@ ExitProc:
 
                     '決算期間
                     dtDD = CDate(strDD)
-                    ' The period starts the day after the settlement twelve months earlier. A month-end
-                    ' settlement steps back to that month's end: 20250228 gives 20240301 and 20220331
-                    ' gives 20210401. A day-28 settlement such as 20240228 gives 20230301.
-                    If dtDD.AddDays(1).Day = 1 Then
-                        dtDDF = dtDD.AddDays(1).AddMonths(-12)
-                    Else
-                        dtDDF = dtDD.AddMonths(-12).AddDays(1)
-                    End If
+                    dtDDF = KikanFromYmd(dtDD)
                     strDDF = CStr(dtDDF)
 
                     ' Removing the slashes yields yyyyMMdd only when CStr formats the date as
