@@ -303,7 +303,7 @@ Partial Public Class FRM_FK02_001
             Exit Sub
         Finally
             If strErrMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -422,7 +422,7 @@ Partial Public Class FRM_FK02_001
             Exit Sub
         Finally
             If strErrMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub

@@ -124,7 +124,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrorMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -378,7 +378,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrorMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -444,7 +444,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrorMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -527,7 +527,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrorMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -611,7 +611,7 @@ Partial Public Class FRM_FK02_001
                 & sf.GetMethod().Name
         Finally
             If strErrorMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strErrorMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strErrorMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub

@@ -122,10 +122,15 @@ Partial Public Class FRM_FK02_001
         Finally
             If Sql <> "" Then
                 ' The message is shown only when an exception was caught above.
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, Sql, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(Sql, C_MSGBOX_TITLE)
             End If
         End Try
 
+    End Sub
+
+    ''' <summary>Shows a warning owned by this dialog, on its own thread, also when called from the search worker.</summary>
+    Private Sub ShowOwnedMessage(ByVal PI_Msg As String, ByVal PI_Title As String)
+        Me.Invoke(New Action(Sub() MessageBox.Show(Me, PI_Msg, PI_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
     End Sub
     'バックグラウンドワーカープログレス更新イベント
     Private Sub bgWorker_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgWorker.ProgressChanged

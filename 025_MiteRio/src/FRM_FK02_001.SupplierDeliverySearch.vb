@@ -113,7 +113,7 @@ Partial Public Class FRM_FK02_001
             strMsg = ex.Message + vbCrLf + vbCrLf + lcCurrentStack.GetMethod().ReflectedType.ToString + vbCrLf + lcCurrentStack.GetMethod().Name
         Finally
             If strMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -227,7 +227,7 @@ Partial Public Class FRM_FK02_001
             strMsg = ex.Message + vbCrLf + vbCrLf + lcCurrentStack.GetMethod().ReflectedType.ToString + vbCrLf + lcCurrentStack.GetMethod().Name
         Finally
             If strMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -332,7 +332,7 @@ Partial Public Class FRM_FK02_001
             strMsg = ex.Message + vbCrLf + vbCrLf + lcCurrentStack.GetMethod().ReflectedType.ToString + vbCrLf + lcCurrentStack.GetMethod().Name
         Finally
             If strMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -437,7 +437,7 @@ Partial Public Class FRM_FK02_001
             strMsg = ex.Message + vbCrLf + vbCrLf + lcCurrentStack.GetMethod().ReflectedType.ToString + vbCrLf + lcCurrentStack.GetMethod().Name
         Finally
             If strMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
@@ -521,7 +521,7 @@ Partial Public Class FRM_FK02_001
             strMsg = ex.Message + vbCrLf + vbCrLf + lcCurrentStack.GetMethod().ReflectedType.ToString + vbCrLf + lcCurrentStack.GetMethod().Name
         Finally
             If strMsg <> "" Then
-                Me.Invoke(New Action(Sub() MessageBox.Show(Me, strMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
+                ShowOwnedMessage(strMsg, C_MODULE_NAME)
             End If
         End Try
     End Sub
