@@ -39,12 +39,12 @@ Public Class D024Tests
     End Sub
 
     '入金を読んで請求先の消込対象を読む（画面の F5 表示）
-    Private Shared Function ReadD16(ByRef PO_UriHd() As MiteRio.MDL_D16_001.gtypUriHd, ByRef PO_ErrMsg As String) As Integer
+    Private Shared Function ReadD16(ByRef PO_UriHd() As MiteRio.MDL_D16_001.gtypUriHd, ByRef PO_ErrMsg As String, Optional ByVal PI_Status As Boolean = True) As Integer
         MiteRio.MDL_D16_001.m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
         Assert.Equal(0, MiteRio.MDL_D16_001.Read_NykData(99601, PO_ErrMsg))
         Dim joken As New MiteRio.MDL_D16_001.gtypReadJoken
         joken.Initialize()
-        joken.KesiKbn_Mi = True : joken.KesiKbn_Itibu = True : joken.KesiKbn_All = True
+        joken.KesiKbn_Mi = PI_Status : joken.KesiKbn_Itibu = PI_Status : joken.KesiKbn_All = PI_Status
         joken.SeznYmd = "20261031"
         Return MiteRio.MDL_D16_001.Read_UriKesiData(joken, PO_UriHd, PO_ErrMsg)
     End Function
@@ -92,12 +92,7 @@ Public Class D024Tests
         Dim uriHd() As MiteRio.MDL_D16_001.gtypUriHd = Nothing
         Try
             InsertD16Rows("ZT1")
-            MiteRio.MDL_D16_001.m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
-            Assert.Equal(0, MiteRio.MDL_D16_001.Read_NykData(99601, strMsg))
-            Dim joken As New MiteRio.MDL_D16_001.gtypReadJoken
-            joken.Initialize()
-            joken.SeznYmd = "20261031"
-            Assert.True(MiteRio.MDL_D16_001.Read_UriKesiData(joken, uriHd, strMsg) = 0, strMsg)
+            Assert.True(ReadD16(uriHd, strMsg, False) = 0, strMsg)
             Assert.Equal(2, uriHd.Length - 1)
         Finally
             DeleteD16Rows()

@@ -15,6 +15,18 @@ Public Class LU33Tests
         DbFixture.Exec("DELETE FROM M32_TOKSK WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'T983'")
     End Sub
 
+    '二月の T983 だけを、自社分ありで読む条件
+    Private Shared Sub SetFebruaryJoken(ByVal PI_Tyohyo As MDL_LU33_001.TyohyoSyu)
+        MDL_LU33_Main.m_Joken.Initialize()
+        MDL_LU33_Main.m_Joken.Tyohyo = PI_Tyohyo
+        MDL_LU33_Main.m_Joken.KikanFr = "20260201"
+        MDL_LU33_Main.m_Joken.KikanTo = "20260228"
+        MDL_LU33_Main.m_Joken.CdFr = "T983"
+        MDL_LU33_Main.m_Joken.CdTo = "T983"
+        MDL_LU33_Main.m_Joken.Jisya = MDL_LU33_001.JisyaSyuturyoku.Ari
+        MDL_LU33_Main.m_Joken.JigyouCd = ""
+    End Sub
+
     '売掛金元帳：前月繰越、月ごとの売上・消込・入金と残高、月末の未落手形、計の行に期末残高
     <Fact>
     Public Sub F5_ReceivablesLedgerPerMonth()
@@ -56,14 +68,7 @@ Public Class LU33Tests
             DbFixture.Exec("INSERT INTO R11_URINYUKN (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, TOKSK_CD, DEN_YMD, KEIJO_FL, ZEIOFF, ZEI, IKKATUZEI) VALUES " &
                            "('0001', '5', 998303, '510', 'T983', 'T983', '20260205', 1, 1000, 0, 0), ('0001', '5', 998305, '510', 'T983', 'T983', '20260215', 1, 1000, 0, 0)")
             DbFixture.Exec("INSERT INTO D16_URI_KESI (KAISYA_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, NYUKN_DATA_NO, KESI_KIN) VALUES ('0001', '5', 998303, 1, 998304, 300), ('0001', '5', 998305, 1, 998304, 300)")
-            MDL_LU33_Main.m_Joken.Initialize()
-            MDL_LU33_Main.m_Joken.Tyohyo = MDL_LU33_001.TyohyoSyu.SeqKake
-            MDL_LU33_Main.m_Joken.KikanFr = "20260201"
-            MDL_LU33_Main.m_Joken.KikanTo = "20260228"
-            MDL_LU33_Main.m_Joken.CdFr = "T983"
-            MDL_LU33_Main.m_Joken.CdTo = "T983"
-            MDL_LU33_Main.m_Joken.Jisya = MDL_LU33_001.JisyaSyuturyoku.Ari
-            MDL_LU33_Main.m_Joken.JigyouCd = ""
+            SetFebruaryJoken(MDL_LU33_001.TyohyoSyu.SeqKake)
             Dim ds As New DataSet, strMsg As String = ""
             Assert.True(MDL_LU33_001.GetData_UriKeshi(ds, strMsg) = 0, strMsg)
             Assert.Equal({600D, 1400D}, {CDec(ds.Tables(0).Rows(0)("KESI_KIN")), CDec(ds.Tables(0).Rows(0)("MIKESHI_KIN"))})
@@ -81,14 +86,7 @@ Public Class LU33Tests
             DbFixture.Exec("INSERT INTO R14_URINYUKNMAE (KAISYA_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, SEQSK_CD, DEN_YMD, KEIJO_FL, ZEIOFF, ZEI, IKKATUZEI) VALUES " &
                            "('0001', '5', 998311, '530', 'T983', '20251215', 1, -700, 0, 0), ('0001', '5', 998312, '530', 'T983', '20260110', 1, -400, 0, 0)," &
                            "('0001', '6', 998313, '680', 'T983', '20260210', 1, 200, 0, 0)")
-            MDL_LU33_Main.m_Joken.Initialize()
-            MDL_LU33_Main.m_Joken.Tyohyo = MDL_LU33_001.TyohyoSyu.SeqMae
-            MDL_LU33_Main.m_Joken.KikanFr = "20260201"
-            MDL_LU33_Main.m_Joken.KikanTo = "20260228"
-            MDL_LU33_Main.m_Joken.CdFr = "T983"
-            MDL_LU33_Main.m_Joken.CdTo = "T983"
-            MDL_LU33_Main.m_Joken.Jisya = MDL_LU33_001.JisyaSyuturyoku.Ari
-            MDL_LU33_Main.m_Joken.JigyouCd = ""
+            SetFebruaryJoken(MDL_LU33_001.TyohyoSyu.SeqMae)
             Dim ds As New DataSet, strMsg As String = ""
             Assert.True(MDL_LU33_001.GetUriZandaka(ds, strMsg) = 0, strMsg)
             Assert.Equal(600D, CDec(ds.Tables(0).Rows(0)("START_ZAN")))
