@@ -107,8 +107,15 @@ Public Class frmAutoUpdate
                 Exit Sub
             End If
 
+            ' The password is the 運用設定 "Menu" ADMIN_PWD of company 0001, where the copy source
+            ' is kept; while that row is missing or empty it is "@MAGIC@". A failed read shows its
+            ' message and closes the dialog without saving.
+            Dim strPwd As String = ""
+            gstrKaiCd = "0001"
+            If FK01_GetUnyoInfoOne("Menu", "", "ADMIN_PWD", strPwd, strMsg) < 0 Then Exit Sub
+            If strPwd = "" Then strPwd = "@MAGIC@"
             ' The comparison ignores case. Answering No closes the dialog without saving.
-            If txtPassword.Text.ToUpper <> "@MAGIC@".ToUpper Then
+            If txtPassword.Text.ToUpper <> strPwd.ToUpper Then
                 If MessageBox.Show("パスワードが違います。もう一度入力しますか？", "メインメニュー", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     blnUnloadFl = False
                     Exit Sub
@@ -119,8 +126,8 @@ Public Class frmAutoUpdate
             End If
 
 
-            ' The company code is forced only while the two values are written. Finally restores
-            ' it, even after an exception or early exit.
+            ' The company code is forced from the password read until the two values are written.
+            ' Finally restores it, even after an exception or early exit.
             gstrKaiCd = "0001"
             ' If strMsg is set here, Finally shows it and the form still closes.
             FK01_WriteUnyoInfo("Menu", "", "COPY_MOTO_PC", txtPcNm.Text.Trim, strMsg, True, True, "", "", "")

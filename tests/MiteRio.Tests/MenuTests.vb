@@ -132,6 +132,23 @@ Public Class MenuTests
         End Try
     End Sub
 
+    '自動更新設定のパスワードは運用設定（Menu / ADMIN_PWD）の値で通り、コピー元が書かれる
+    <Fact>
+    Public Sub AutoUpdate_AcceptsThePasswordKeptInTheSettings()
+        Try
+            DbFixture.Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES ('0001', 'Menu', '', 'ADMIN_PWD', 'ZPW19')")
+            Using frm As New frmAutoUpdate, msg As New MsgBoxCloser
+                frm.Controls.Find("txtPcNm", True)(0).Text = "ZPC19"
+                frm.Controls.Find("txtPassword", True)(0).Text = "zpw19"
+                MsgBoxCloser.CallPrivate(frm, "btnOK_Click", Nothing, EventArgs.Empty)
+                Assert.Empty(msg.Texts)
+            End Using
+            Assert.Equal("ZPC19", CStr(DbFixture.Scalar("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'Menu' AND UNYO_KEY = 'COPY_MOTO_PC'")))
+        Finally
+            DbFixture.Exec("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'Menu' AND UNYO_KEY IN ('ADMIN_PWD', 'COPY_MOTO_PC', 'COPY_MOTO_DIR')")
+        End Try
+    End Sub
+
     'テストデータ削除（処理中の会社）: 伝票とともに、伝票から作った台帳・予定（R*）の行も消え、マスタは残る
     <Fact>
     Public Sub DelDenData_DeletesTheLedgerRowsWithTheSlips()
