@@ -488,9 +488,18 @@ Public Class CLS_M02_Kaisya
         Try
             PO_ErrMsg = ""
 
-            ' The counter check runs before the UPDATE is built and before any transaction is
-            ' begun here. A CNTER of -1, as left by Initialize, skips the check. The codes -100,
+            ' The transaction is begun before the counter check, so the UPDLOCK taken there is
+            ' held until Commit or RollBack and no other terminal can pass the same check before
+            ' this UPDATE. A CNTER of -1, as left by Initialize, skips the check. The codes -100,
             ' -115 and -150 from the check are returned unchanged.
+            If PI_CanCommit Then
+                wErr = m_Com01.BeginTrans()
+                If Not (wErr = Com01Def.Com01Err.Ok) Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                WkInTrans = True
+            End If
             wLockRtn = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
             If Not (wLockRtn = 0) Then
                 wFncRtn = wLockRtn
@@ -522,14 +531,6 @@ Public Class CLS_M02_Kaisya
             wSql = wSql & " CNTER = (CNTER + 1) "
             wSql = wSql & "WHERE "
             wSql = wSql & " KAISYA_CD = '" & Replace(PI_UpdStruct.CD, "'", "''") & "' "
-            If PI_CanCommit Then
-                wErr = m_Com01.BeginTrans()
-                If Not (wErr = Com01Def.Com01Err.Ok) Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                WkInTrans = True
-            End If
             wErr = m_Com01.RunSql(wSql, wRecCnt)
             Select Case wErr
                 Case Com01Def.Com01Err.Ok
