@@ -583,9 +583,8 @@ EndSub:
             '3.0. D450_IF01：得意先別品売上単価取得APIを共通利用     2020/12/17
 
             Dim decSurTnk As Decimal = 0
-            ' Amounts are recomputed only when the lookup returns 0 and the price came from the
-            ' quantity-tiered table. With any other source, or a failed lookup, txtKin and
-            ' txtGenZeioff keep their previous values.
+            ' Only a price from the quantity-tiered table replaces the unit price. The amounts are
+            ' then recomputed from the unit price shown, whatever the price source.
             If FK08.GetUriTnk(m_FK08UriTnkArg,
                            0, txtNounyuCd.Text, m_Hin.HIN_CD,
                            FKDef.genmTankaFl.parSur, txtSur.Value.Value, Decimal.Zero, decSurTnk, intFindMode, FKDef.genmKakerituYouhi.Need) = 0 Then
@@ -595,18 +594,20 @@ EndSub:
                         '単価に数量単価を設定
                         txtTanka.Value = decSurTnk
                     End If
-
-                    Call AutoCalc_Hd_Kin(decSur, txtTanka.Value.Value, txtKaisu.Value.Value, m_Toksk.KNG_HSU_FL, decKin)
-                    txtKin.Value = decKin
-
-                    ' The cost amount is always rounded with UpDown here, whereas the sales amount
-                    ' above uses the customer's KNG_HSU_FL setting.
-                    Call AutoCalc_Hd_Kin(decSur, txtGentanka.Value.Value, txtKaisu.Value.Value, FKDef.genmKngHsuFl.UpDown, decGenkagaku)
-                    txtGenZeioff.Value = decGenkagaku
-
-                    HdInput_On_Kin()
                 End If
             End If
+
+            Call AutoCalc_Hd_Kin(decSur, txtTanka.Value.Value, txtKaisu.Value.Value, m_Toksk.KNG_HSU_FL, decKin)
+            txtKin.Value = decKin
+
+            ' The cost amount is always rounded with UpDown here, whereas the sales amount
+            ' above uses the customer's KNG_HSU_FL setting.
+            If txtGentanka.Value.HasValue Then
+                Call AutoCalc_Hd_Kin(decSur, txtGentanka.Value.Value, txtKaisu.Value.Value, FKDef.genmKngHsuFl.UpDown, decGenkagaku)
+                txtGenZeioff.Value = decGenkagaku
+            End If
+
+            HdInput_On_Kin()
 
         Catch ex As Exception
             Dim st As New StackTrace()

@@ -140,6 +140,22 @@ Public Class D45Tests
         End Try
     End Sub
 
+    '数量を変えると、数量別単価の無い商品でも金額・原価・消費税を新しい数量で計算し直す
+    <Fact>
+    Public Sub QuantityChange_RecalculatesTheAmountsWithAMasterPrice()
+        Dim saiban() As Object = InsertMasters()
+        Try
+            Using closer As New MsgBoxCloser, frm As FRM_D45_001 = OpenAdd2(False)
+                frm.txtSur.Value = 3
+                frm.txtSur.Modified = True
+                MsgBoxCloser.CallPrivate(frm, "txtSur_Validating", frm.txtSur, New System.ComponentModel.CancelEventArgs)
+                Assert.Equal({14400D, 6000D, 1440D}, {frm.txtKin.Value.Value, frm.txtGenZeioff.Value.Value, frm.txtZei.Value.Value})
+            End Using
+        Finally
+            DeleteRows(saiban)
+        End Try
+    End Sub
+
     '前受請求の売上予定作成は契約金額を月数で均等に割り、端数を最終行に寄せる
     <Fact>
     Public Sub MaeSeiqSchedule_SplitsTheAmountWithTheRemainderOnTheLastLine()
