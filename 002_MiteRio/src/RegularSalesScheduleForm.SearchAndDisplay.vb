@@ -268,6 +268,7 @@ Partial Public Class RegularSalesScheduleForm
 
             'データ見えない
             SalesPlanSpread.Visible = False
+            SubChangeMode(MyMode.Init)
 
             '処理中画面の表示
             m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})

@@ -34,4 +34,29 @@ Public Class LU25Tests
         End Try
     End Sub
 
+    '集計で一覧が出た後、0件の集計ではエクセル（F11）が前の一覧を出せない
+    <Fact>
+    Public Sub Search_EmptyResultAfterAListDisablesTheExcelOutput()
+        Try
+            DbFixture.Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM) VALUES ('0001', 'T8025', '予定商事')")
+            DbFixture.Exec("INSERT INTO D45_KYK_HD (KAISYA_CD, DATA_NO, KYK_NO, KYK_YMD, TOKSK_CD, HIN_CD) VALUES ('0001', 9025, '   800025', '20260501', 'T8025', 'HA')")
+            DbFixture.Exec("INSERT INTO D46_KYK_BD (KAISYA_CD, DATA_NO, MEI_SEQ, KYK_NO, LINE_NO, URI_YMD, YOTEI_KIN) VALUES ('0001', 9025, 1, '   800025', 1, '20260510', 100)")
+            FK01.gstrPgID = "LU25"
+            Using msg As New MsgBoxCloser, frm As New RegularSalesScheduleForm
+                frm.Show()
+                frm.txtUriYmFr.Value = New Date(2026, 5, 1)
+                frm.txtUriYmTo.Value = New Date(2026, 5, 1)
+                For Each strTokskCd As String In {"T8025", "T8026"}
+                    frm.txtTokskCd.Text = strTokskCd
+                    MsgBoxCloser.CallPrivate(frm, "btnSearch_Click", Nothing, EventArgs.Empty)
+                    Assert.Equal(strTokskCd = "T8025", frm.Controls.Find("btnF11", True)(0).Enabled)
+                Next
+            End Using
+        Finally
+            DbFixture.Exec("DELETE FROM D46_KYK_BD WHERE DATA_NO = 9025")
+            DbFixture.Exec("DELETE FROM D45_KYK_HD WHERE DATA_NO = 9025")
+            DbFixture.Exec("DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'T8025'")
+        End Try
+    End Sub
+
 End Class
