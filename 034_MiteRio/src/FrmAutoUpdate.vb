@@ -109,7 +109,9 @@ Public Class frmAutoUpdate
 
             ' The password is the 運用設定 "Menu" ADMIN_PWD of company 0001, where the copy source
             ' is kept; while that row is missing or empty it is "@MAGIC@". A failed read shows its
-            ' message and closes the dialog without saving.
+            ' message and closes the dialog without saving. The company code stays forced from here
+            ' until the two values below are written; Finally restores it, even after an exception
+            ' or early exit.
             Dim strPwd As String = ""
             gstrKaiCd = "0001"
             If FK01_GetUnyoInfoOne("Menu", "", "ADMIN_PWD", strPwd, strMsg) < 0 Then Exit Sub
@@ -126,9 +128,6 @@ Public Class frmAutoUpdate
             End If
 
 
-            ' The company code is forced from the password read until the two values are written.
-            ' Finally restores it, even after an exception or early exit.
-            gstrKaiCd = "0001"
             ' If strMsg is set here, Finally shows it and the form still closes.
             FK01_WriteUnyoInfo("Menu", "", "COPY_MOTO_PC", txtPcNm.Text.Trim, strMsg, True, True, "", "", "")
             FK01_WriteUnyoInfo("Menu", "", "COPY_MOTO_DIR", txtSrcDir.Text.Trim, strMsg, True, True, "", "", "")
