@@ -475,10 +475,10 @@ Partial Public Class FRM_FK03_HTU
                     ' 伝票日付
                     If radSortOrder_Desc.Checked Then
                         ' 降順
-                        vl_sbSql.AppendLine(" HH.DEN_YMD DESC, HH.DEN_NO DESC ")
+                        vl_sbSql.AppendLine(" HH.DEN_YMD DESC, HH.HTU_NO DESC ")
                     Else
                         ' 昇順
-                        vl_sbSql.AppendLine(" HH.DEN_YMD ASC, HH.DEN_NO ASC ")
+                        vl_sbSql.AppendLine(" HH.DEN_YMD ASC, HH.HTU_NO ASC ")
                     End If
                 ElseIf radSortField_ChgYmd.Checked Then
                     ' 発注日付
@@ -493,10 +493,10 @@ Partial Public Class FRM_FK03_HTU
                     ' その他は、伝票番号と看做す
                     If radSortOrder_Desc.Checked Then
                         ' 降順
-                        vl_sbSql.AppendLine(" HH.DEN_NO DESC ")
+                        vl_sbSql.AppendLine(" HH.HTU_NO DESC ")
                     Else
                         ' 昇順
-                        vl_sbSql.AppendLine(" HH.DEN_NO ASC ")
+                        vl_sbSql.AppendLine(" HH.HTU_NO ASC ")
                     End If
                 End If
             End If
@@ -882,10 +882,10 @@ Partial Public Class FRM_FK03_HTU
                         ' 伝票日付
                         If radSortOrder_Desc.Checked Then
                             ' 降順
-                            vl_sbSql.AppendLine(" HHL.DEN_YMD DESC, HHL.DEN_NO DESC ")
+                            vl_sbSql.AppendLine(" HHL.DEN_YMD DESC, HHL.HTU_NO DESC ")
                         Else
                             ' 昇順
-                            vl_sbSql.AppendLine(" HHL.DEN_YMD ASC, HHL.DEN_NO ASC ")
+                            vl_sbSql.AppendLine(" HHL.DEN_YMD ASC, HHL.HTU_NO ASC ")
                         End If
                     ElseIf radSortField_ChgYmd.Checked Then
                         ' 発注日付
@@ -900,10 +900,10 @@ Partial Public Class FRM_FK03_HTU
                         ' その他は、伝票番号と看做す
                         If radSortOrder_Desc.Checked Then
                             ' 降順
-                            vl_sbSql.AppendLine(" HHL.DEN_NO DESC ")
+                            vl_sbSql.AppendLine(" HHL.HTU_NO DESC ")
                         Else
                             ' 昇順
-                            vl_sbSql.AppendLine(" HHL.DEN_NO ASC ")
+                            vl_sbSql.AppendLine(" HHL.HTU_NO ASC ")
                         End If
                     End If
                 End If

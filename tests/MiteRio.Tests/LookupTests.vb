@@ -162,6 +162,11 @@ Public Class LookupTests
             Using frm As New FRM_FK03_HTU(cond)
                 CType(Member(frm, "txtSirskNm_Like"), System.Windows.Forms.Control).Text = "ZT発注先"
                 Assert.Equal({"99001", "99002"}, Found(frm, "HTU_NO"))
+                '上位１００件の発注日順・発注No順も、削除ログを含めて引ける
+                CType(Member(frm, "radSortField_DenYmd"), System.Windows.Forms.RadioButton).Checked = True
+                Assert.Equal({"99001", "99002"}, Found(frm, "HTU_NO"))
+                CType(Member(frm, "radSortField_DenNo"), System.Windows.Forms.RadioButton).Checked = True
+                Assert.Equal({"99001", "99002"}, Found(frm, "HTU_NO"))
                 CType(Member(frm, "txtPrdNo"), System.Windows.Forms.Control).Text = "7001"
                 Assert.Equal({"99001"}, Found(frm, "HTU_NO"))
                 CType(Member(frm, "txtPrdNo"), System.Windows.Forms.Control).Text = ""
