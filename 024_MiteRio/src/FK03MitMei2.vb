@@ -569,6 +569,7 @@ Public Module FK03MitMei2
         D02_MMEI_SEQ
         D01_TOKSK_NM2
         D01_TAX_PROC_FL
+        D01_DEN_YMD
         SEQSK_CD
         ListEnd
     End Enum

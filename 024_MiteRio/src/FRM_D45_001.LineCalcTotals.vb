@@ -491,8 +491,8 @@ Partial Public Class FRM_D45_001
 
                     '選択行，明細区分の行でなければ処理に入る
                     If WW_Selected = False And WW_MeisaiKbn = False Then
-                        ' Only lines that are neither selected nor flagged in the delivery column
-                        ' are counted.
+                        ' Only lines that are neither selected nor marked stopped (STOP_FL) are
+                        ' counted.
                         WW_GenkaValue = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + .Fld(fldId.YOTEI_GEN_ZEIOFF).Dan, .Fld(fldId.YOTEI_GEN_ZEIOFF).Retu)        '原価
                         WW_KinValue = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I + .Fld(fldId.YOTEI_KIN).Dan, .Fld(fldId.YOTEI_KIN).Retu)    '売上金額
 

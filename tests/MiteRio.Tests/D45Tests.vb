@@ -317,4 +317,27 @@ Public Class D45Tests
         End Try
     End Sub
 
+    '見積明細検索：伝票日付順を指定すると、見積日の順に並ぶ（見積No 順とは逆の 2 件）
+    <Fact>
+    Public Sub FK03MitMei2_SortByDenYmd_ListsByQuoteDate()
+        DbFixture.Exec("INSERT INTO D01_MIT_HD (KAISYA_CD, DATA_NO, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD) VALUES " &
+                       "('0001', 99861, 99861, '     9861', '20261201', @p0), ('0001', 99862, 99862, '     9862', '20261101', @p0)", C_TOK)
+        DbFixture.Exec("INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, DENKU_CD) VALUES ('0001', 99861, 1, 1, 'C10'), ('0001', 99862, 1, 1, 'C10')")
+        Try
+            With FK03MitMei2.m_JokenFk03MitMei2
+                .Initialize()
+                .TOKSK_CD = C_TOK
+                .SortField = FK03MitMei2.genmFK03MitMei2Sort.DEN_YMD
+            End With
+            Dim strSql As String = "", strMsg As String = "", ds As New DataSet
+            Assert.Equal(0, FK03MitMei2.MakeSqlRead_FK03MitMei2(strSql, strMsg))
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(strSql, ds, ""))
+            Assert.Equal({99862, 99861}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("MDATA_NO"))).ToArray)
+        Finally
+            FK03MitMei2.m_JokenFk03MitMei2.Initialize()
+            DbFixture.Exec("DELETE FROM D02_MIT_BD WHERE MDATA_NO IN (99861, 99862)")
+            DbFixture.Exec("DELETE FROM D01_MIT_HD WHERE DATA_NO IN (99861, 99862)")
+        End Try
+    End Sub
+
 End Class
