@@ -260,14 +260,18 @@ Partial Public Class frmSysMenu
 
             For intCntTab As Integer = 0 To tabMenu.TabPages.Count - 1
                 tabCurrent = tabMenu.TabPages(intCntTab)
-                SetSyoriBtn_Saiki(tabCurrent, PO_ErrMsg)
+                If SetSyoriBtn_Saiki(tabCurrent, PO_ErrMsg) < 0 Then
+                    Exit Try
+                End If
 
             Next
 
             'ToolStripMenu生成
             For intCntTab As Integer = 0 To TabTyouhyou.TabPages.Count - 1
                 tabCurrent = TabTyouhyou.TabPages(intCntTab)
-                SetSyoriBtn_Saiki(tabCurrent, PO_ErrMsg)
+                If SetSyoriBtn_Saiki(tabCurrent, PO_ErrMsg) < 0 Then
+                    Exit Try
+                End If
             Next
 
             For intCntMenuItemOne As Integer = 0 To 帳票ToolStripMenuItem.DropDownItems.Count - 1
@@ -295,7 +299,9 @@ Partial Public Class frmSysMenu
                         cntl.Text = MenuItemOne.DropDownItems(intCntMenuItemTwo).Text
                         panel.Controls.Add(cntl)
 
-                        SetSyoriBtn_Saiki(panel, PO_ErrMsg)
+                        If SetSyoriBtn_Saiki(panel, PO_ErrMsg) < 0 Then
+                            Exit Try
+                        End If
 
                         MenuItemOne.DropDownItems(intCntMenuItemTwo).Visible = cntl.Visible
                         MenuItemOne.DropDownItems(intCntMenuItemTwo).Enabled = cntl.Enabled
@@ -321,7 +327,9 @@ Partial Public Class frmSysMenu
                         cntl.Text = MenuItemOne.DropDownItems(intCntMenuItemTwo).Text
                         panel.Controls.Add(cntl)
 
-                        SetSyoriBtn_Saiki(panel, PO_ErrMsg)
+                        If SetSyoriBtn_Saiki(panel, PO_ErrMsg) < 0 Then
+                            Exit Try
+                        End If
 
                         MenuItemOne.DropDownItems(intCntMenuItemTwo).Visible = cntl.Visible
                         MenuItemOne.DropDownItems(intCntMenuItemTwo).Enabled = cntl.Enabled
@@ -393,7 +401,9 @@ Partial Public Class frmSysMenu
 
                 '再帰処理
                 If TypeOf PI_conteiner.Controls(intCnt) Is Panel OrElse TypeOf PI_conteiner.Controls(intCnt) Is GroupBox Then
-                    Call SetSyoriBtn_Saiki(PI_conteiner.Controls(intCnt), PO_ErrMsg)
+                    If SetSyoriBtn_Saiki(PI_conteiner.Controls(intCnt), PO_ErrMsg) < 0 Then
+                        Exit Try
+                    End If
 
                 Else
                     ctCurrent = PI_conteiner.Controls(intCnt)
