@@ -270,14 +270,14 @@ Module MDL_LU20_001
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD2, ")
             Case TyohyoSyu.EigTanto_YoteiYmd_SeqskCd
                 sbSql.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ")
-                sbSql.AppendLine(" TN.TAN_RM AS GRP_RM, ")
+                sbSql.AppendLine(" ISNULL(TN.TAN_RM, '') AS GRP_RM, ")
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD1, ")
                 sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD2, ")
             Case TyohyoSyu.EigTanto_SeqskCd_YoteiYmd
                 sbSql.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ")
-                sbSql.AppendLine(" TN.TAN_RM AS GRP_RM, ")
+                sbSql.AppendLine(" ISNULL(TN.TAN_RM, '') AS GRP_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD1, ")
                 sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
@@ -299,14 +299,14 @@ Module MDL_LU20_001
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD2, ")
             Case TyohyoSyu.EigTanto_YoteiYmd_SeqskKm
                 sbSql.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ")
-                sbSql.AppendLine(" TN.TAN_RM AS GRP_RM, ")
+                sbSql.AppendLine(" ISNULL(TN.TAN_RM, '') AS GRP_RM, ")
                 sbSql.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD1, ")
                 sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD2, ")
             Case TyohyoSyu.EigTanto_SeqskKm_YoteiYmd
                 sbSql.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ")
-                sbSql.AppendLine(" TN.TAN_RM AS GRP_RM, ")
+                sbSql.AppendLine(" ISNULL(TN.TAN_RM, '') AS GRP_RM, ")
                 sbSql.AppendLine(" '' AS KAISYU_YMD1, ")
                 sbSql.AppendLine(" YOT.SEQSK_CD, ")
                 sbSql.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ")

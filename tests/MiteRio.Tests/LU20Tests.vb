@@ -65,4 +65,13 @@ Public Class LU20Tests
                             End Sub)
     End Sub
 
+    '営業担当者別の一覧でも、営業担当の無い請求先が出て入金伝票を作れる
+    <Fact>
+    Public Sub F5_ByRepListsACustomerWithoutARep()
+        WithSchedule(1000D, Sub()
+                                Dim texts As List(Of String) = SearchAndCreate(MDL_LU20_001.TyohyoSyu.EigTanto_YoteiYmd_SeqskCd)
+                                Assert.Contains(texts, Function(t) t.Contains("1件の入金伝票を作成しました"))
+                            End Sub)
+    End Sub
+
 End Class
