@@ -1178,9 +1178,11 @@ Public Class BtoBOrderImportForm
                     End If      '希望納期
 
                     '所定納期設定
-                    Dim workDate As Date = CDate(wkCell.Cells(i, enmCol.HtuYmd).Text)
-                    workDate = workDate.AddDays(CInt(wkCell.Cells(i, enmCol.LeadTime).Value))
-                    wkCell.Cells(i, enmCol.KaitoNouki).Text = CStr(workDate)
+                    If wkCell.Cells(i, enmCol.HtuYmd).Text <> "" Then
+                        Dim workDate As Date = CDate(wkCell.Cells(i, enmCol.HtuYmd).Text)
+                        workDate = workDate.AddDays(CInt(wkCell.Cells(i, enmCol.LeadTime).Value))
+                        wkCell.Cells(i, enmCol.KaitoNouki).Text = CStr(workDate)
+                    End If
                     wkCell.Cells(i, enmCol.TaniJur).Value = CStr(m_ds.Tables(0).Rows(i)("Hin_TANI_JUR"))           '単位
 
                     SpdHideFld.Initialize()

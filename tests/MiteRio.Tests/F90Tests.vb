@@ -121,4 +121,27 @@ Public Class F90Tests
         End Try
     End Sub
 
+    '発注日の無いカート行も一覧に出る（所定納期は空欄）
+    <Fact>
+    Public Sub List_ShowsALineWithoutOrderDate()
+        Dim c() As Object = Counters()
+        Try
+            DbFixture.Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, LEAD_TIME, GENKA_HOU, HGEN_TNK_NUKI) VALUES ('0001', 'Z901', 'ペン', '本', 2, 0, 60)")
+            DbFixture.Exec("INSERT INTO App_BB11_CartList (RECORD_NO, TOKSK_CD, HTU_YMD, HTU_NO, HIN_CD, OUTHIN_NM, SUR, TANI_NM, TANKA_NUKI, KIN_NUKI, KIBOU_NOUKI_YMD," &
+                           " GOKEI_SORYO_NUKI, SORYO_KAZEI_URICD, SORYO_ZEIRIT, TAX_PROC_FL, KAZEI_URICD, ZEIRIT, STATE) VALUES " &
+                           "('R901', 'T901', '', @p0, 'Z901', 'ペン', 10, '本', 100, 1000, '', 0, 'Z1', 10, 1, 'Z1', 10, 2)", m_HtuA)
+            FK01.gstrPgID = "F90"
+            Using closer As New MsgBoxCloser, frm As New BtoBOrderImportForm
+                frm.Show()
+                MsgBoxCloser.CallPrivate(frm, "FncShowItiran")
+                Assert.Empty(closer.Texts)
+                Assert.Equal(1, frm.spdMain.ActiveSheet.RowCount)
+                Assert.Equal("", frm.spdMain.ActiveSheet.Cells(0, BtoBOrderImportForm.enmCol.KaitoNouki).Text)
+                frm.Close()
+            End Using
+        Finally
+            Cleanup(c(0), c(1))
+        End Try
+    End Sub
+
 End Class
