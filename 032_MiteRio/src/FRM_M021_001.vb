@@ -565,6 +565,7 @@ Public Class FRM_M021_001
         Try
 
             dtHanbaiNendoMst = GetHanbaiNendoData(False)
+            cboSettlingDayOld.Items.Clear()
             For i As Integer = 0 To dtHanbaiNendoMst.Rows.Count - 1
                 ' Items are added in the newest-first order of GetHanbaiNendoData, which
                 ' ChkInputRelation relies on.
@@ -1400,7 +1401,7 @@ Public Class FRM_M021_001
     ''' <summary>
     ''' Builds one row for each fiscal year from the selected year onward. Each row holds the old
     ''' and new settle dates, the accounting period, twelve monthly closing dates and the remark.
-    ''' Returns Nothing when a monthly calculation yields no dates.
+    ''' Returns Nothing when a monthly calculation yields no dates or a row cannot be built.
     ''' </summary>
     Private Function MakeKessanYmdData() As DataTable
 
@@ -1525,6 +1526,7 @@ Public Class FRM_M021_001
             SetExceptionMsg(ex, MessageBoxButtons.OK, _
                                    MessageBoxIcon.Warning, _
                                    New System.Diagnostics.StackTrace().GetFrame(0))
+            Return Nothing
         End Try
 
         Return dtWk

@@ -315,9 +315,8 @@ Public Class M021_Update
     ''' SQL設定　更新処理
     ''' </summary>
     Private Function SQL_UPD_TABLE(ByVal dtDataRow As DataRow) As String
-        ' The new code is picked by date window, not by matching the row's old code. With
-        ' DEN_USE_FL other than "1" the subquery is not filtered, so the change master must
-        ' hold one row, or the scalar subquery returns several values and fails.
+        ' With DEN_USE_FL "1" the new code is picked by date window, not by matching the
+        ' row's old code. Otherwise it is the new code of the row's old code.
         Dim str As New StringBuilder
         Dim bufSUB As New StringBuilder
         Dim bufSQL As New StringBuilder
@@ -338,6 +337,8 @@ Public Class M021_Update
                     ' matches two rows and the subquery fails.
                     .AppendFormat(" WHERE {0}.{1} BETWEEN NEW_AD_START AND NEW_AD_END" & vbCrLf, tableNm, dtDataRow("DEN_YMD").ToString)
 
+                Else
+                    .AppendFormat(" WHERE OLD_SETL_YMD = {0}.{1}" & vbCrLf, tableNm, dtDataRow("CD_COL_NM").ToString)
                 End If
             End With
 
@@ -370,8 +371,8 @@ Public Class M021_Update
             End With
         Catch ex As Exception
             '例外が発生した時の処理
-            'エラー内容表示
-            MDL_M021_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, New StackTrace().GetFrame(1))
+            ' Rethrown so ExecuteUpdate's handler shows the error and rolls back.
+            Throw ex
         End Try
 
         Return str.ToString
@@ -417,8 +418,8 @@ Public Class M021_Update
             End With
         Catch ex As Exception
             '例外が発生した時の処理
-            'エラー内容表示
-            MDL_M021_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, New StackTrace().GetFrame(1))
+            ' Rethrown so ExecuteUpdate's handler shows the error and rolls back.
+            Throw ex
         End Try
 
         Return str.ToString
